@@ -1,0 +1,3 @@
+Imports raltadex.Layout
+Imports raltadex.Strategies
+Imports raltadex.Events

@@ -1,0 +1,59 @@
+Imports Microsoft.VisualBasic
+
+''' <summary>
+''' The hide dialogs differ only in the event type they create. The URL and text variants cast
+''' the copy source to HideMultimediaEvent, so copying requires that type or a subclass of it.
+''' </summary>
+Public Class HideUrlEventDialog
+
+    Inherits FileDialog.HideDialog
+
+    Public Sub New()
+        MyBase.new()
+    End Sub
+
+    Public Overrides Function getCorrespondingEventInstance() As Object
+        Return New HideUrlEvent
+    End Function
+
+    Public Overrides Function getCorrespondingEventInstance(ByVal e As Events.BaseEvent) As Object
+        Return New HideUrlEvent(CType(e, HideMultimediaEvent))
+    End Function
+
+End Class
+
+Public Class HideTextEventDialog
+
+    Inherits FileDialog.HideDialog
+
+    Public Sub New()
+        MyBase.new()
+    End Sub
+
+    Public Overrides Function getCorrespondingEventInstance() As Object
+        Return New HideTextEvent
+    End Function
+
+    Public Overrides Function getCorrespondingEventInstance(ByVal e As Events.BaseEvent) As Object
+        Return New HideTextEvent(CType(e, HideMultimediaEvent))
+    End Function
+
+End Class
+
+Public Class HideMultimediaEventDialog
+
+    Inherits FileDialog.HideDialog
+
+    Public Sub New()
+        MyBase.new()
+    End Sub
+
+    Public Overrides Function getCorrespondingEventInstance() As Object
+        Return New HideMultimediaEvent
+    End Function
+
+    Public Overrides Function getCorrespondingEventInstance(ByVal e As Events.BaseEvent) As Object
+        Return New HideMultimediaEvent(CType(e, HideMultimediaEvent))
+    End Function
+
+End Class

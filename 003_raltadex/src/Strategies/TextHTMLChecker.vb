@@ -1,0 +1,28 @@
+Imports System.IO
+
+Namespace Strategies
+
+  Public Class TextHTMLChecker
+    Private contents As String
+
+    Public Sub New(ByVal fname As String)
+      Dim sr As StreamReader
+
+      ' Throws if the file cannot be opened. The whole file is held in memory.
+      sr = File.OpenText(fname)
+      contents = sr.ReadToEnd()
+      sr.Close()
+    End Sub
+
+    Public Function checkFrameset() As Boolean
+      ' Case-sensitive substring match, so any occurrence of "frameset", even in plain text,
+      ' counts.
+      Return Not (contents.IndexOf("frameset") = -1)
+    End Function
+
+    Public Function checkExternalURLs() As Boolean
+      Return False
+    End Function
+
+  End Class
+End Namespace

@@ -1,0 +1,21 @@
+Public Module TimeConversion
+    ''' <summary>
+    ''' Returns "" for negative input. Example: 3725.5 gives 1 h, 2 min, 5 s and 50, formatted as
+    ''' "01:02:05:50".
+    ''' </summary>
+    Public Function formatTime(ByVal t As [Double]) As [String]
+        If t < 0 Then
+            t = 0
+            Return [String].Empty
+        End If
+
+        Dim milli As Integer = CInt(Math.Floor(t))
+        Dim cent As Integer = CInt((t - milli) * 100)
+
+        Dim hr As Integer = CInt(Math.Floor(milli / 3600))
+        Dim min As Integer = CInt(Math.Floor((milli - 3600 * hr) / 60))
+        Dim sec As Integer = milli - 3600 * hr - 60 * min
+
+        Return [String].Format("{0:00}:{1:00}:{2:00}:{3:00}", hr, min, sec, cent)
+    End Function
+End Module
