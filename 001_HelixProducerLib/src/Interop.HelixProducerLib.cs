@@ -122,11 +122,38 @@ namespace HelixProducerLib
     [Guid("66F8592D-33E8-11D7-8A24-00045A785B71"), ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType((short) 2), ComSourceInterfaces("HelixProducerLib._IProducerCtrlEvents\0\0")]
     public class HelixProducerClass : IProducerCtrl, HelixProducer, _IProducerCtrlEvents_Event
     {
+        public virtual extern event _IProducerCtrlEvents_OnProgressEventHandler OnProgress;
+        public virtual extern event _IProducerCtrlEvents_OnLogMessageEventHandler OnLogMessage;
+        public virtual extern event _IProducerCtrlEvents_OnEventEventHandler OnEvent;
+        public virtual extern event _IProducerCtrlEvents_OnJobDoneEventHandler OnJobDone;
+        public virtual extern event _IProducerCtrlEvents_OnJobStartedEventHandler OnJobStarted;
         /// <summary>
         /// Declarations carry no managed body; InternalCall hands each call to the COM object
         /// behind this wrapper, so argument order and types must match the native interface
         /// exactly.
         /// </summary>
+        [DispId(1)]
+        public virtual extern string VersionString { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(2)]
+        public virtual extern int MajorVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(3)]
+        public virtual extern int MinorVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(4)]
+        public virtual extern double JobDuration { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(5)]
+        public virtual extern double ElapsedDuration { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(6)]
+        public virtual extern double JobStartTime { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(7)]
+        public virtual extern bool IsRunning { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(8)]
+        public virtual extern bool IsReady { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(9)]
+        public virtual extern string JobFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(10)]
+        public virtual extern string JobXMLString { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(11)]
+        public virtual extern double AudioGain { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(12)]
         public virtual extern void StartJob();
         [MethodImpl(MethodImplOptions.InternalCall), DispId(13)]
@@ -159,8 +186,24 @@ namespace HelixProducerLib
         public virtual extern void LoadAudioDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
         [DispId(0x15), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void LoadVideoDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
+        [DispId(22)]
+        public virtual extern string LogFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(23)]
+        public virtual extern string LogFileCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(24)]
+        public virtual extern string LogEventsCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(25)]
+        public virtual extern bool DoLogEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(0x1a), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void FlushLog();
+        [DispId(27)]
+        public virtual extern string TempDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(28)]
+        public virtual extern string AudiencesDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(29)]
+        public virtual extern string ServersDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(30)]
+        public virtual extern string CodecMappingFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x1f)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetAudiences();
@@ -174,6 +217,8 @@ namespace HelixProducerLib
         /// Start time and duration are in seconds as doubles, so events can be placed at sub-second
         /// positions in the stream.
         /// </summary>
+        [DispId(34)]
+        public virtual extern bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(0x23), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void AddCustomRealMediaEvent([MarshalAs(UnmanagedType.BStr), In] string bstrEventName, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x24)]
@@ -211,6 +256,28 @@ namespace HelixProducerLib
     [ComImport, TypeLibType(TypeLibTypeFlags.FOleAutomation | TypeLibTypeFlags.FDual), Guid("D5D9D0A5-4E61-489D-BE07-7A16674D9895")]
     public interface IProducerCtrl
     {
+        [DispId(1)]
+        string VersionString { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(2)]
+        int MajorVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(3)]
+        int MinorVersion { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(4)]
+        double JobDuration { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(5)]
+        double ElapsedDuration { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(6)]
+        double JobStartTime { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(7)]
+        bool IsRunning { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(8)]
+        bool IsReady { [MethodImpl(MethodImplOptions.InternalCall)] get; }
+        [DispId(9)]
+        string JobFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(10)]
+        string JobXMLString { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(11)]
+        double AudioGain { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(12), MethodImpl(MethodImplOptions.InternalCall)]
         void StartJob();
         [DispId(13), MethodImpl(MethodImplOptions.InternalCall)]
@@ -235,8 +302,24 @@ namespace HelixProducerLib
         void LoadAudioDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x15)]
         void LoadVideoDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
+        [DispId(22)]
+        string LogFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(23)]
+        string LogFileCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(24)]
+        string LogEventsCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(25)]
+        bool DoLogEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(0x1a), MethodImpl(MethodImplOptions.InternalCall)]
         void FlushLog();
+        [DispId(27)]
+        string TempDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(28)]
+        string AudiencesDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(29)]
+        string ServersDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
+        [DispId(30)]
+        string CodecMappingFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [return: MarshalAs(UnmanagedType.Struct)]
         [DispId(0x1f), MethodImpl(MethodImplOptions.InternalCall)]
         object GetAudiences();
@@ -246,9 +329,88 @@ namespace HelixProducerLib
         [MethodImpl(MethodImplOptions.InternalCall), DispId(0x21)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetSystemConfig([In] eEnumerationType eEnType);
+        [DispId(34)]
+        bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(0x23), MethodImpl(MethodImplOptions.InternalCall)]
         void AddCustomRealMediaEvent([MarshalAs(UnmanagedType.BStr), In] string bstrEventName, [MarshalAs(UnmanagedType.BStr), In] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
         [DispId(0x24), MethodImpl(MethodImplOptions.InternalCall)]
         void AddRealMediaEvent([In] eRMEventType RMEventType, [MarshalAs(UnmanagedType.BStr), In] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
+    }
+
+    /// <summary>
+    /// The control's outgoing (event) interface, as the connection point sees it.
+    /// </summary>
+    [ComImport, Guid("B9F6B2A1-3D0E-4C8A-9E55-6F1A2C7D8E01"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1000)]
+    public interface _IProducerCtrlEvents
+    {
+        [DispId(1)]
+        void OnProgress([In] eProducerCrtlEventType eEventType, [In] int lEventCode, [In] double lfPercentDone, [In, MarshalAs(UnmanagedType.BStr)] string bstrUserMsg);
+        [DispId(2)]
+        void OnLogMessage([In] int lMessageCode, [In, MarshalAs(UnmanagedType.BStr)] string bstrMessage, [In] DateTime bstrLocalTime, [In] eLogCategory eLogCategory);
+        [DispId(3)]
+        void OnEvent([In] eProducerCrtlEventType eEventType, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventName, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue);
+        [DispId(4)]
+        void OnJobDone();
+        [DispId(5)]
+        void OnJobStarted();
+    }
+
+    public delegate void _IProducerCtrlEvents_OnProgressEventHandler(eProducerCrtlEventType eEventType, int lEventCode, double lfPercentDone, string bstrUserMsg);
+    public delegate void _IProducerCtrlEvents_OnLogMessageEventHandler(int lMessageCode, string bstrMessage, DateTime bstrLocalTime, eLogCategory eLogCategory);
+    public delegate void _IProducerCtrlEvents_OnEventEventHandler(eProducerCrtlEventType eEventType, string bstrEventName, string bstrEventValue);
+    public delegate void _IProducerCtrlEvents_OnJobDoneEventHandler();
+    public delegate void _IProducerCtrlEvents_OnJobStartedEventHandler();
+
+    /// <summary>
+    /// The .NET events of the coclass; adding a handler advises a _IProducerCtrlEvents_SinkHelper.
+    /// </summary>
+    [ComVisible(false), ComEventInterface(typeof(_IProducerCtrlEvents), typeof(_IProducerCtrlEvents_SinkHelper)), TypeLibType((short) 0x10)]
+    public interface _IProducerCtrlEvents_Event
+    {
+        event _IProducerCtrlEvents_OnProgressEventHandler OnProgress;
+        event _IProducerCtrlEvents_OnLogMessageEventHandler OnLogMessage;
+        event _IProducerCtrlEvents_OnEventEventHandler OnEvent;
+        event _IProducerCtrlEvents_OnJobDoneEventHandler OnJobDone;
+        event _IProducerCtrlEvents_OnJobStartedEventHandler OnJobStarted;
+    }
+
+    [ComImport, Guid("99A69374-E4A2-4609-8F04-1B0B53325FFC"), CoClass(typeof(HelixDurationClass))]
+    public interface HelixDuration : IDuration
+    {
+    }
+
+    [ComImport, Guid("D5D9D0A5-4E61-489D-BE07-7A16674D9895"), CoClass(typeof(HelixProducerClass))]
+    public interface HelixProducer : IProducerCtrl, _IProducerCtrlEvents_Event
+    {
+    }
+
+    public enum eProducerCrtlEventType
+    {
+        eEventTypeInfo = 0,
+        eEventTypeWarning = 1,
+        eEventTypeError = 2
+    }
+
+    public enum eLogCategory
+    {
+        eLogCategoryInfo = 0,
+        eLogCategoryWarning = 1,
+        eLogCategoryError = 2,
+        eLogCategoryDebug = 3
+    }
+
+    public enum eEnumerationType
+    {
+        eEnumerationAudiences = 0,
+        eEnumerationServers = 1,
+        eEnumerationCodecs = 2
+    }
+
+    public enum eRMEventType
+    {
+        eRMEventTypeURL = 0,
+        eRMEventTypeTitle = 1,
+        eRMEventTypeAuthor = 2,
+        eRMEventTypeCopyright = 3
     }
 }
