@@ -35,14 +35,14 @@ Partial Public Class MainWindow
             .StatusLabel.Text = ar.GetValue("mLoadProgressBar.StatusLabel.State1.Text", GetType(System.String))
 
             ' Positionnement de l'observation pour la mise à jour de l'etat de l'application'
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.BrowserVideo1, Me)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.LayoutSettings, Me)
             ' Me is registered as the observer for six item types before InitializeComponent has
             ' created any controls.
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.BrowserVideo2, Me)
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.EventVideoPlane, Me)
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.Publish, Me)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.VideoSettings, Me)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.PublicationSettings, Me)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.Events, Me)
             Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.Menu1, Me)
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.Menu2, Me)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.Progress, Me)
 
             .StatusLabel.Text = ar.GetValue("mLoadProgressBar.StatusLabel.State2.Text", GetType(System.String))
             .ProgressBar1.Value = 10
@@ -58,13 +58,13 @@ Partial Public Class MainWindow
             ' Création de objets
             mDestinationDialog = New DestinationDialog()
             ' Ajout de l'objet e l'etat pour l'interface graphique
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.DestinationWindow, mDestinationDialog)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.PublicationServerSettings, mDestinationDialog)
 
             ' Each dialog is created once here and registered with the application state under its
             ' own item type.
             mEventChooser = New EventChooser()
             ' Ajout de l'objet e l'etat pour l'interface graphique
-            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.EventChooserWindow, mEventChooser)
+            Application.ApplicationProxy.GetInstance().ApplicationState.AddItemState(Application.ApplicationState.ItemType.EventChooser, mEventChooser)
 
 
             .ProgressBar1.Value = 75

@@ -308,7 +308,7 @@ Partial Public Class MainWindow
         End If
         ' The settings state is set even when settings are disabled, the input is not numeric or
         ' no video is loaded.
-        ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.VideoSettings, ApplicationState.VideoSettingsState.S_SETTINGS_SET)
+        ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
 
     End Sub 'VideoTextBox1_Validated
 
@@ -356,7 +356,7 @@ Partial Public Class MainWindow
                 End If
             End If
         End If
-        ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.VideoSettings, ApplicationState.VideoSettingsState.S_SETTINGS_SET)
+        ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
 
     End Sub 'VideoTextBox2_Validated
 

@@ -115,7 +115,7 @@ Partial Public Class MainWindow
             UpdateItem(ApplicationState.ItemType.Events)
         End If
         ' UpdateItem above runs before TargetAudience changes.
-        If ApplicationProxy.GetInstance.EncodingJobProxy.getAudienceType(Me.Audience_ComboBox.Text) <> EncodingJobProxy.AudienceType.None Then ' returns none if no type corresponds to the text
+        If ApplicationProxy.GetInstance.EncodingJobProxy.getAudienceType(Me.Audience_ComboBox.Text) <> CType(-1, EncodingJobProxy.AudienceType) Then ' returns none if no type corresponds to the text
             ApplicationProxy.GetInstance.TargetAudience = ApplicationProxy.GetInstance.EncodingJobProxy.getAudienceType(Me.Audience_ComboBox.Text)
         End If
         ' do nothing with combobox in order to avoid to change target audience value if no type corresponds

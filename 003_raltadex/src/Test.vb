@@ -4,7 +4,7 @@ Imports System.IO
 
 Module Test
 
-    Sub main()
+    Sub main(ByVal args() As String)
 
         Dim strProcess As String = Process.GetCurrentProcess.MainModule.ModuleName
         Dim strFilename As String = System.IO.Path.GetFileNameWithoutExtension(strProcess)
@@ -14,7 +14,14 @@ Module Test
         ' The list includes this process, so more than one means another instance with the same
         ' executable name is already running.
         If ap.Length > 1 Then Exit Sub
-        GuiUnitTest.Main()
+
+        ' The splash shows while the main window is built; the constructor closes it.
+        Dim fp As New FirstProgress
+        fp.Show()
+        fp.Refresh()
+        Dim project As String = ""
+        If args.Length > 0 Then project = args(0)
+        System.Windows.Forms.Application.Run(New MainWindow(fp, New String() {project}))
     End Sub
 
     Sub BrowserVideoUnitTestMain()

@@ -73,9 +73,9 @@ Public Class Menu1State
                 If (ApplicationProxy.GetInstance.BroadcastEnabled) Then
                     mApplicationState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebAndBroadcast)
                 End If
-                ' Runs before EventChooser is reset to State0.
+                ' Runs before EventChooser is reset to MultiPurpose.
                 ApplicationProxy.GetInstance.SetEventState()
-                mApplicationState.GotoState(ApplicationState.ItemType.EventChooser, EventChooserState.EventChooserStateType.State0)
+                mApplicationState.GotoState(ApplicationState.ItemType.EventChooser, EventChooserState.EventChooserStateType.MultiPurpose)
         End Select
 
         mObserver.UpdateItem(ApplicationState.ItemType.Menu1)
