@@ -165,7 +165,7 @@ Partial Public Class MainWindow
         Me.Focus()
     End Sub
     Private Sub LoadProject_Button_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LoadProject_Button.MouseUp
-        Me.SaveProject_Button.SetNormalState()
+        Me.LoadProject_Button.SetNormalState()
     End Sub
 
     Private Sub Save_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveProject_Button.Click, SaveItem.Click

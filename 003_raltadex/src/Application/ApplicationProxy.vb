@@ -243,6 +243,7 @@ Public Class ApplicationProxy
 
         'set mLayoutBuilder
         mLayoutBuilder = mProject.GetLayoutBuilder
+        mDefaultLayout.SetCurrent(mProject.Layout)
 
         Me.mProject.Events.CollectionModified = True
 

@@ -513,7 +513,7 @@ Namespace Events
                 Me.CollectionModified = CBool(manager.ReadProperty("mCollectionModified"))
             End With
 
-            If Not manager.IsEmpty("mcurevent") Then
+            If Not manager.IsEmpty("mCurEvent") Then
                 manager.SetReadElement("mCurEvent")
                 ' Setting CurrentEvent clears the modified flag, so whenever a current event was
                 ' saved, the flag read above ends up False. This runs after the loop because the

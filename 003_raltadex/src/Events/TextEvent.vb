@@ -7,8 +7,8 @@ Namespace Events
         Inherits URLEvent
         Private mHTMLData As HTMLData
         ''' <summary>
-        ''' mHTMLData stays Nothing here; set HTMLData before Save or Load, because both call into
-        ''' it.
+        ''' mHTMLData stays Nothing here; set HTMLData before Save, which calls into it. Load
+        ''' creates it.
         ''' </summary>
         Public Sub New()
             MyBase.New()
@@ -40,6 +40,7 @@ Namespace Events
         Public Shadows Sub Load(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOReader)
             MyBase.Load(manager)
             manager.SetReadElement("mHTMLData")
+            mHTMLData = New HTMLData
             mHTMLData.Load(manager)
             manager.SetReadParentElement()
         End Sub
