@@ -1064,17 +1064,17 @@ Partial Public Class MainWindow
             ' if the current selected path is empty
             If mDirectoryChooser.SelectedPath = "" Then
                 ' The first browse starts in the default folder under the user's personal folder.
-                mDirectoryChooser.SelectedPath = (New clsFolderBrowser).getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False) + WEBTVPRODUCER_DEFAULTPATH
+                mDirectoryChooser.SelectedPath = (New clsFolderBrowser).getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False) + "\" + WEBTVPRODUCER_DEFAULTPATH
             End If
 
             ' A cancelled dialog leaves the folder and project name unchanged.
             If mDirectoryChooser.ShowDialog() = DialogResult.OK Then
 
                 ApplicationProxy.GetInstance().LocalFolderName = mDirectoryChooser.SelectedPath
-                ' The chosen path is split at its last backslash. For example, D:\Work\Show1 gives
+                ' The chosen path is split at its last separator. For example, D:\Work\Show1 gives
                 ' the folder D:\Work and the project name Show1.
-                Dim tmp As String = ApplicationProxy.GetInstance().LocalFolderName.Substring(0, ApplicationProxy.GetInstance().LocalFolderName.LastIndexOf("\"))
-                ApplicationProxy.GetInstance().ProjectName = ApplicationProxy.GetInstance().LocalFolderName.Replace(tmp + "\", "")
+                Dim tmp As String = System.IO.Path.GetDirectoryName(ApplicationProxy.GetInstance().LocalFolderName)
+                ApplicationProxy.GetInstance().ProjectName = System.IO.Path.GetFileName(ApplicationProxy.GetInstance().LocalFolderName)
                 PublishDestinationFolderTextBox.Text = ApplicationProxy.GetInstance().ProjectName
                 ApplicationProxy.GetInstance().LocalFolderName = tmp
             End If

@@ -557,6 +557,7 @@ Private Function OtherPortPut(ByVal intDataPort As Integer, ByVal strFN As Strin
          mBytes = New Byte(FileSystem.FileLen(strFN)) {}
          Dim fs As FileStream = File.OpenRead(strFN)
          intBytesRec = fs.Read(mBytes, 0, FileSystem.FileLen(strFN))
+         fs.Close()
          mmsData.Write(mBytes, 0, mBytes.Length - 1) ' Minus 1 cause last byte is 0
          mmsData.WriteTo(mDataStream)
          ' Closing the data stream marks the end of the upload for the server, which then sends

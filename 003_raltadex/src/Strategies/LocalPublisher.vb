@@ -1,4 +1,3 @@
-Imports raltadex.Application.StandardPaths
 Imports raltadex.Application.Project
 Imports System.Xml
 
@@ -329,6 +328,8 @@ endtry:
                 mProducer.CancelJob()
             Catch
             End Try
+            ' Ends the wait loop in Publish once the producer has stopped.
+            mFinished = True
         End Sub
 
         ''' <summary>

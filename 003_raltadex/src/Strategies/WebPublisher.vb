@@ -6,6 +6,7 @@ Namespace Strategies
     Private mDirName As String
     Private mFtp As FtpTransfer
     Private mPublisher As LocalPublisher
+    Private mCanceled As Boolean
 
     Public Sub New(ByVal dir As String, ByVal type As Application.Project.PresentationType)
       mPublisher = New LocalPublisher(dir, type, False)
@@ -19,17 +20,19 @@ Namespace Strategies
     End Property
 
     Public Sub Cancel() Implements Publisher.Cancel
+      mCanceled = True
       mPublisher.Cancel()
     End Sub
 
     ''' <summary>
     ''' Builds the presentation into the local directory, uploads that directory over FTP, then
     ''' deletes it. The order matters, and an exception in any step skips the steps after it.
+    ''' A publish canceled during the build is not uploaded.
     ''' </summary>
     Public Sub Publish() Implements Publisher.Publish
       mPublisher.StopRatio = 99
       mPublisher.Publish()
-      mFtp.Transfer(mDirName)
+      If Not mCanceled Then mFtp.Transfer(mDirName)
       LocalSiteMap.DeleteDirectory(mDirName)
     End Sub
 
