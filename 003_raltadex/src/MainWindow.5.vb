@@ -689,7 +689,7 @@ Partial Public Class MainWindow
            '
            'TwoPassCheckBox
            '
-           Me.TwoPassCheckBox.Location = New System.Drawing.Point(584, 488)
+           Me.TwoPassCheckBox.Location = New System.Drawing.Point(520, 320)
            Me.TwoPassCheckBox.Name = "TwoPassCheckBox"
            Me.TwoPassCheckBox.Size = New System.Drawing.Size(80, 24)
            Me.TwoPassCheckBox.TabIndex = 17
@@ -1090,6 +1090,7 @@ Partial Public Class MainWindow
            '
            Me.Step4Panel.BackColor = System.Drawing.Color.Transparent
            Me.Step4Panel.Controls.Add(Me.AxHelixProducer1)
+           Me.Step4Panel.Controls.Add(Me.TwoPassCheckBox)
            Me.Step4Panel.Controls.Add(Me.Publish_PersonalizedButton)
            Me.Step4Panel.Controls.Add(Me.DestinationAndClipInfoPanel)
            Me.Step4Panel.Location = New System.Drawing.Point(80, 40)
