@@ -1,6 +1,6 @@
 Namespace BrowserVideo
 Partial Class GreatCursor
-    Inherits raltadex.BrowserVideo.PersonalizedButton
+    Inherits raltadex.PersonalizedButton
 
     'UserControl overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
