@@ -326,9 +326,8 @@ Partial Public Class BrowserVideo
 
         zoomEndTime = endTimeProp - ((endTimeProp - Cursor1.Value) / 3)
 
-        ' Once the zoom window starts after 0, the next zoom shrinks that window rather than the
-        ' full range.
-        If ZoomMin <> 0 And ZoomMin <> 0 Then
+        ' Once zoomed, the next zoom shrinks the zoom window rather than the full range.
+        If isZoomedProp Then
             zoomBeginTime = ZoomMin + ((Cursor1.Value - ZoomMin) / 3)
 
             zoomEndTime = ZoomMax - ((ZoomMax - Cursor1.Value) / 3)
@@ -386,18 +385,21 @@ Partial Public Class BrowserVideo
             Dim [step] As Double
             Dim autoMove As Double
 
-            [step] = Me.zoneRatio * (Timeline1.EndTime - Timeline1.BeginTime)
+            [step] = Me.zoneRatio * (ZoomMax - ZoomMin)
 
             autoMove = 10 * [step]
-            If Timeline1.BeginTime - autoMove <= beginTimeProp Then
+            If ZoomMin - autoMove <= beginTimeProp Then
 
-                UpdateChild(beginTimeProp, Timeline1.EndTime)
+                ZoomMin = beginTimeProp
 
             Else
 
-                UpdateChild(Timeline1.BeginTime - autoMove, Timeline1.EndTime - autoMove)
+                ZoomMin = ZoomMin - autoMove
+                ZoomMax = ZoomMax - autoMove
 
             End If
+
+            UpdateChild(ZoomMin, ZoomMax)
 
             Cursor1.UpdatePosition()
 
@@ -445,19 +447,22 @@ Partial Public Class BrowserVideo
             Dim [step] As Double
             Dim autoMove As Double
 
-            [step] = Me.zoneRatio * (Timeline1.EndTime - Timeline1.BeginTime)
+            [step] = Me.zoneRatio * (ZoomMax - ZoomMin)
 
             autoMove = 10 * [step]
 
-            If Timeline1.EndTime + autoMove >= endTimeProp Then
+            If ZoomMax + autoMove >= endTimeProp Then
 
-                UpdateChild(Timeline1.BeginTime, endTimeProp)
+                ZoomMax = endTimeProp
 
             Else
 
-                UpdateChild(Timeline1.BeginTime + autoMove, Timeline1.EndTime + autoMove)
+                ZoomMin = ZoomMin + autoMove
+                ZoomMax = ZoomMax + autoMove
 
             End If
+
+            UpdateChild(ZoomMin, ZoomMax)
 
             Cursor1.UpdatePosition()
 

@@ -318,9 +318,9 @@ Public Class GreatCursor
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim Actual As Integer
-        ' Until SetLRBounds runs both bounds are 0, so any centre at or right of 0 counts as the
-        ' right zone on every tick.
-        Actual = Me.Left + CursorIcon.Width / 2
+        ' The bounds are limits for Left, so Left is tested. Until SetLRBounds runs both bounds
+        ' are 0, so any Left at or right of 0 counts as the right zone on every tick.
+        Actual = Me.Left
         If isInRightZone(Actual) Then
             RaiseEvent RightZone()
         End If
