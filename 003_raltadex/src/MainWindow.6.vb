@@ -285,9 +285,12 @@ Partial Public Class MainWindow
 
                 ' The timeline is reset only when a video is set and it differs from the one
                 ' already loaded. The range is set to 0..length before InitializeZoom so the zoom
-                ' starts from the new bounds.
+                ' starts from the new bounds. The cursor goes back to 0 first, unzoomed, because
+                ' endTime refuses a range that leaves the cursor out.
                 If Not (lApp.VideoFileName = "") And Not (EventVideoPlane.fileName = lApp.VideoFileName) Then
                     EventVideoPlane.fileName = lApp.VideoFileName
+                    BrowserVideo1.DoZoomOut()
+                    BrowserVideo1.value = 0
                     BrowserVideo1.beginTime = 0
                     BrowserVideo1.endTime = EventVideoPlane.length
                     BrowserVideo1.InitializeZoom()
