@@ -23,10 +23,10 @@ Partial Public Class MainWindow
         ' If one image fails to load, the assignments after it are skipped, those panels keep
         ' their current background, and no message is shown.
         Try
-            Step1Panel.BackgroundImage = System.Drawing.Image.FromFile(".\Graphics\Screen01\" & size & "01" & GRAPHICS_EXTENSION)
-            Panel1.BackgroundImage = System.Drawing.Image.FromFile(".\Graphics\Screen02\" & size & "02" & GRAPHICS_EXTENSION)
-            BrowserVideo1.BackgroundImage = System.Drawing.Image.FromFile(".\Graphics\Screen03\browser_video.png")
-            DestinationAndClipInfoPanel.BackgroundImage = System.Drawing.Image.FromFile(".\Graphics\Screen04\" & size & "04" & GRAPHICS_EXTENSION)
+            Step1Panel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen01\" & size & "01" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            Panel1.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen02\" & size & "02" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            BrowserVideo1.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen03\browser_video.png").Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            DestinationAndClipInfoPanel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen04\" & size & "04" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
         Catch
         End Try
     End Sub

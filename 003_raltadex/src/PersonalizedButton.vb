@@ -26,7 +26,7 @@ Partial Public Class PersonalizedButton
     ''' </summary>
     Public Shared Sub setImagesRessourcesInformations(ByVal path As String, ByVal [extension] As String)
 
-        raltadex.PersonalizedButton.mPath = path
+        raltadex.PersonalizedButton.mPath = path.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
         raltadex.PersonalizedButton.mExtension = [extension]
 
     End Sub
