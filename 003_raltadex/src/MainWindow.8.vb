@@ -407,10 +407,10 @@ Partial Public Class MainWindow
 #Region "Main Menu visibility Management"
     Private Function GetExePath() As String
         Dim path As String = System.Environment.GetCommandLineArgs.GetValue(0)
-        ' Returns the folder of argument 0 without a trailing backslash. For example,
-        ' "C:\Apps\tool.exe" gives "C:\Apps". Argument 0 must contain a backslash, or Substring
+        ' Returns the folder of argument 0 without a trailing separator. For example,
+        ' "C:\Apps\tool.exe" gives "C:\Apps". Argument 0 must contain a separator, or Substring
         ' gets a length of -1 and throws.
-        Return path.Substring(0, path.LastIndexOf("\"c))
+        Return path.Substring(0, path.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
     End Function
 
 
