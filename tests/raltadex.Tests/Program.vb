@@ -1,0 +1,96 @@
+Imports System.Reflection
+Imports System.Threading
+Imports raltadex.Application
+
+''' <summary>
+''' Runs the program's code for the tests on one STA thread, so that every form shares one message
+''' loop; starts the program afresh; closes the message boxes it shows and keeps their texts.
+''' </summary>
+Public Module Program
+    Public ReadOnly Messages As New Generic.List(Of String)
+    Private ReadOnly mWork As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private mThread As Thread
+
+    Public Sub OnUi(ByVal work As Action)
+        If mThread Is Nothing Then
+            mThread = New Thread(AddressOf UiLoop)
+            mThread.IsBackground = True
+            mThread.SetApartmentState(ApartmentState.STA)
+            mThread.Start()
+        End If
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEvent(False)
+        mWork.Add(Sub()
+                      Try
+                          work()
+                      Catch ex As Exception
+                          failure = ex
+                      End Try
+                      done.Set()
+                  End Sub)
+        done.WaitOne()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    Private Sub UiLoop()
+        Dim watcher As New System.Windows.Forms.Timer
+        watcher.Interval = 200
+        AddHandler watcher.Tick, AddressOf CloseMessageBoxes
+        watcher.Start()
+        For Each work As Action In mWork.GetConsumingEnumerable()
+            work()
+        Next
+    End Sub
+
+    Private Sub CloseMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In New Generic.List(Of Form)(System.Windows.Forms.Application.OpenForms.Cast(Of Form)())
+            If f.GetType().Name = "MessageBoxForm" Then
+                Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Forgets the running program's ApplicationProxy, as a new start would.</summary>
+    Public Sub ResetProxy()
+        GetType(ApplicationProxy).GetField("mInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        Messages.Clear()
+    End Sub
+
+    ''' <summary>Builds and shows the main window as Test.main does, on a new ApplicationProxy.</summary>
+    Public Function StartWindow(Optional ByVal projectFile As String = "") As MainWindow
+        ResetProxy()
+        Dim w As New MainWindow(New FirstProgress, New String() {projectFile})
+        w.Show()
+        System.Windows.Forms.Application.DoEvents()
+        Return w
+    End Function
+
+    ''' <summary>Chooses a video or audio file with step 2's file dialog, as its OK button does.</summary>
+    Public Sub ChooseVideo(ByVal w As MainWindow, ByVal file As String)
+        w.OpenFileDialog2.FileName = file
+        GetType(FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog2, New Object() {New System.ComponentModel.CancelEventArgs})
+    End Sub
+
+    ''' <summary>A short test clip made with ffmpeg: a video with sound, or sound only.</summary>
+    Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True) As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        If Not IO.File.Exists(file) Then
+            Dim args As String = "-y -loglevel error -f lavfi -i sine=duration=" & seconds & " "
+            If withVideo Then args &= "-f lavfi -i testsrc=size=320x240:rate=25:duration=" & seconds & " "
+            Dim p As Process = Process.Start(New ProcessStartInfo("ffmpeg", args & """" & file & """") With {.UseShellExecute = False})
+            p.WaitForExit()
+        End If
+        Return file
+    End Function
+
+    ''' <summary>A new empty folder under the temp folder.</summary>
+    Public Function NewFolder(ByVal name As String) As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(dir)
+        Return dir
+    End Function
+End Module
