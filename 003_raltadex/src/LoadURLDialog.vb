@@ -76,16 +76,16 @@ Public Class LoadURLDialog
             mCurURLEvent = New raltadex.Events.URLEvent(mOldURLEvent) 'copy the event
             ' An empty URL marks an event as a local file, so it opens in local mode.
             If mCurURLEvent.File.URL = "" Then
-                App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, ApplicationState.LoadURLDialogState.LOADURLDIALOGSTATE_EDITLOCAL)
+                App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, LoadURLState.LoadURLStateType.Local)
             Else
-                App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, ApplicationState.LoadURLDialogState.LOADURLDIALOGSTATE_EDITONLINE)
+                App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, LoadURLState.LoadURLStateType.Online)
             End If
         Else
             mCurURLEvent = New raltadex.Events.URLEvent
             ' The default name is the prefix plus the event count in four digits, e.g. 7 events
             ' gives "URL_0007".
             mCurURLEvent.Name = mEventNamePrefix & App.Events.Count.ToString("D4")
-            App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, ApplicationState.LoadURLDialogState.LOADURLDIALOGSTATE_NEW)
+            App.ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, LoadURLState.LoadURLStateType.Initial)
         End If
     End Sub
 
@@ -176,10 +176,10 @@ Public Class LoadURLDialog
                 ' Online mode clears the stored file path, but local mode below only clears the
                 ' URL, so a path picked earlier stays set.
                 mCurURLEvent.File.Path = ""
-                ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, ApplicationState.LoadURLDialogState.LOADURLDIALOGSTATE_EDITONLINE)
+                ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, LoadURLState.LoadURLStateType.Online)
             Case LoadURLRadioButton2.Checked
                 mCurURLEvent.File.URL = ""
-                ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, ApplicationState.LoadURLDialogState.LOADURLDIALOGSTATE_EDITLOCAL)
+                ApplicationProxy.GetInstance().ApplicationState.GotoState(ApplicationState.ItemType.LoadURLDialog, LoadURLState.LoadURLStateType.Local)
         End Select
     End Sub
 #End Region

@@ -718,7 +718,7 @@ Partial Public Class MainWindow
         ' Check if the event is moving over an url or an incrustation
 
         ' check for te right first
-        enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsAfterTimePredicate(New raltadex.CollectionUtil.a, e.Begin))
+        enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsAfterTimePredicate(New raltadex.CollectionUtil.Predicate, e.Begin))
 
         While enumerator.MoveNext
 
@@ -776,7 +776,7 @@ Partial Public Class MainWindow
         End While 'While proc.moveNext
 
         ' check for the left mouvement
-        enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsBeforeTimePredicate(New raltadex.CollectionUtil.a, e.Begin))
+        enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsBeforeTimePredicate(New raltadex.CollectionUtil.Predicate, e.Begin))
 
         While enumerator.MoveNext
 

@@ -7,7 +7,7 @@ Namespace FileDialog
 
     <Serializable()> _
     Public Class IncrustationDialog
-        Inherits raltadex.BaseEventDialog
+        Inherits raltadex.FileDialog.BaseEventDialog
 
         Public Sub New()
             MyBase.New()

@@ -10,7 +10,7 @@ Namespace FileDialog
     ''' </summary>
     <Serializable()> _
     Public Class JavascriptDialog
-        Inherits raltadex.BaseEventDialog
+        Inherits raltadex.FileDialog.BaseEventDialog
 
         Public Sub New()
             MyBase.New()

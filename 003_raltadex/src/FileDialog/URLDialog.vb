@@ -7,7 +7,7 @@ Namespace FileDialog
 
     <Serializable()> _
     Public Class URLDialog
-        Inherits raltadex.BaseEventDialog
+        Inherits raltadex.FileDialog.BaseEventDialog
 
         Protected mLastDirectory As Object
 
