@@ -140,7 +140,7 @@ Public Class EventChooser
     ''' A raised cancel suppresses exactly one hide, because the flag is cleared either way.
     ''' </summary>
     Private Sub HideMe()
-        If Not mCancelRaised Then Me.Hide()
+        If Not mCancelRaised Then Me.Close()
         mCancelRaised = False
     End Sub
 
@@ -249,9 +249,10 @@ Public Class EventChooser
 #End Region
 
     Private Sub Quit_PButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Quit_PButton.Click
-        ' Hides rather than closes, so the stored dialog instances survive for the next time the
-        ' chooser is shown.
-        Me.Hide()
+        ' Closing a form shown with ShowDialog only hides it, so the stored dialog instances survive
+        ' for the next time the chooser is shown. (Hide would end ShowDialog too, but under Mono it
+        ' leaves the main window disabled.)
+        Me.Close()
     End Sub
 
     '   Drag Start handlers

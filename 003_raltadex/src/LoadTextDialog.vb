@@ -25,6 +25,8 @@ Partial Public Class LoadTextDialog
     Private mCurTextEvent As Events.TextEvent
     Private mEventNamePrefix As String = "showtxt_"
     Private mDialog As FileDialog.BaseEventDialog
+    Private mEdit As Boolean
+    Private mOldTextEvent As Events.TextEvent
 
     ''' <summary>
     ''' Handles Activated as well as Load, so this runs every time the form regains focus; the
@@ -61,9 +63,10 @@ Partial Public Class LoadTextDialog
     End Sub
 
     Private Sub LoadTextButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadTextButton3.Click
-        ' Hidden rather than closed, so the current event and fields survive a return to this
-        ' dialog.
-        Me.Hide()
+        ' Closing a dialog shown with ShowDialog only hides it, so the current event and fields
+        ' survive a return to this dialog. (Hide would end ShowDialog too, but under Mono it leaves
+        ' the owner window disabled.)
+        Me.Close()
         RaiseEvent ShowEventChooser()
     End Sub
 
@@ -78,11 +81,16 @@ Partial Public Class LoadTextDialog
             If Not (mCurTextEvent.CheckIt()) Then
                 Application.ApplicationProxy.GetInstance().SetError("One or more required fields are missing.")
             Else
-                RaiseEvent AddTypeEvent(mCurTextEvent)
+                If mEdit Then
+                    RaiseEvent UpdateTypeEvent(mOldTextEvent, mCurTextEvent)
+                Else
+                    RaiseEvent AddTypeEvent(mCurTextEvent)
+                End If
+                ' Closing validates the name box, whose handler still needs the event.
+                Me.Close()
                 ' Clearing the event makes the next activation start a fresh one with empty
                 ' fields.
                 mCurTextEvent = Nothing
-                Me.Hide()
             End If
         End If
     End Sub
@@ -150,12 +158,23 @@ Partial Public Class LoadTextDialog
         UpdateFields()
     End Sub
 
+    ''' <summary>
+    ''' An edit left by Cancel is dropped, so the next add starts a fresh event.
+    ''' </summary>
     Public Sub AddOneEvent() Implements raltadex.BaseDialog.AddOneEvent
-
+        If mEdit Then mCurTextEvent = Nothing
+        mEdit = False
     End Sub
 
+    ''' <summary>
+    ''' Edits go to a copy; the original is passed along with it to UpdateTypeEvent.
+    ''' </summary>
     Public Sub EditEvent(ByVal e As raltadex.Events.BaseEvent) Implements raltadex.BaseDialog.EditEvent
-
+        mEdit = True
+        mOldTextEvent = e
+        mCurTextEvent = New Events.TextEvent(mOldTextEvent)
+        LoadTextTextBox2.Text = mCurTextEvent.HTMLData.FileName
+        UpdateFields()
     End Sub
 
     Public Sub ShowTypedDialog(ByVal E As FileDialog.BaseEventDialog) Implements raltadex.BaseDialog.ShowTypedDialog

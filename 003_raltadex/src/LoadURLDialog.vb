@@ -130,7 +130,7 @@ Public Class LoadURLDialog
     End Sub
 
     Private Sub LoadURLButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadURLButton2.Click
-        Me.Hide()
+        Me.Close()
         RaiseEvent ShowEventChooser()
     End Sub
 
@@ -153,7 +153,7 @@ Public Class LoadURLDialog
 
         ' The dialog is hidden before the event is raised, so the caller gets control with this
         ' window already gone.
-        Me.Hide()
+        Me.Close()
         If mEdit Then
             RaiseEvent UpdateTypeEvent(mOldURLEvent, mCurURLEvent)
         Else

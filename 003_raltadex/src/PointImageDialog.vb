@@ -166,8 +166,9 @@ Public Class PointImageDialog
     End Sub
 
     Private Sub PointImageButton1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PointImageTextButton1.Click
-        ' Hide keeps the dialog for reuse.
-        Hide()
+        ' Closing a dialog shown with ShowDialog only hides it, so the dialog is kept for reuse.
+        ' (Hide would end ShowDialog too, but under Mono it leaves the owner window disabled.)
+        Close()
         RaiseEvent ShowEventChooser()
     End Sub
 
@@ -189,7 +190,7 @@ Public Class PointImageDialog
 
             RaiseEvent AddTypeEvent(curPointImageEvent)
         End If
-        Hide()
+        Close()
     End Sub
 
     Public Function RandomInteger() As Integer

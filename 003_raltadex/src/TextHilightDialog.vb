@@ -9,6 +9,8 @@ Partial Public Class TextHilightDialog
     Private curHilightEvent As Events.HilightTextEvent
     Private mEdit As Boolean
     Dim relTexteEvent As Events.TextEvent
+    ' The file the browser shows; the highlight is pasted into it.
+    Private mShownFile As String
 
     Public Sub New()
         MyBase.New()
@@ -18,6 +20,8 @@ Partial Public Class TextHilightDialog
 
         AddHandler HilightTextWebBrowser.DocumentComplete, AddressOf DocumentComplete
         AddHandler HilightTextButton2.Click, AddressOf HilightTextButton2_Click
+        ' Enabled by DocumentComplete once a text is shown.
+        HilightTextButton2.Enabled = False
     End Sub
 
     Private Sub TextHilightDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -107,6 +111,7 @@ Partial Public Class TextHilightDialog
         ' path.
         Dim t As String = Path.GetTempFileName()
         e.HTMLData.SaveToFile(t)
+        mShownFile = t
 
         Try
             ' Navigate returns before loading ends; the document is usable once DocumentComplete
@@ -119,10 +124,49 @@ Partial Public Class TextHilightDialog
     End Sub
 
     ''' <summary>
-    ''' Hides instead of closing, so the same instance can be shown again.
+    ''' OK is allowed only once the text is shown.
+    ''' </summary>
+    Private Sub DocumentComplete(ByVal sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_DocumentCompleteEvent)
+        HilightTextButton2.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Highlights the selection under a new name; without a text selection nothing happens. The
+    ''' highlighted page becomes the text event's HTML, copied under the HTML's own file name (the
+    ''' name it is published under). Adding links the text and the highlight to each other; an edit
+    ''' renames the highlight to the new name, so the earlier span is no longer the one shown.
+    ''' </summary>
+    Private Sub HilightTextButton2_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim nameval As String = "Hilight" & relTexteEvent.Name & RandomInteger()
+        If Not SetHilight(nameval) Then Exit Sub
+
+        Dim dir As String = Path.Combine(Path.GetTempPath(), Path.GetFileNameWithoutExtension(mShownFile))
+        Directory.CreateDirectory(dir)
+        Dim htmlFile As String = Path.Combine(dir, Path.GetFileName(relTexteEvent.HTMLData.FileName))
+        File.Copy(mShownFile, htmlFile, True)
+        relTexteEvent.HTMLData = New Events.HTMLData(htmlFile)
+
+        If mEdit Then
+            Dim newHilightEvent As New Events.HilightTextEvent
+            newHilightEvent.Name = nameval
+            newHilightEvent.Begin = curHilightEvent.Begin
+            newHilightEvent.Length = curHilightEvent.Length
+            RaiseEvent UpdateTypeEvent(curHilightEvent, newHilightEvent)
+        Else
+            curHilightEvent.Name = nameval
+            relTexteEvent.AddDependency(curHilightEvent)
+            curHilightEvent.AddDependency(relTexteEvent)
+            RaiseEvent AddTypeEvent(curHilightEvent)
+        End If
+        Close()
+    End Sub
+
+    ''' <summary>
+    ''' Closing a dialog shown with ShowDialog only hides it, so the same instance can be shown
+    ''' again. (Hide would end ShowDialog too, but under Mono it leaves the owner window disabled.)
     ''' </summary>
     Private Sub HilightTextButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HilightTextButton1.Click
-        Me.Hide()
+        Me.Close()
         RaiseEvent ShowEventChooser()
 
     End Sub
