@@ -29,7 +29,7 @@ Namespace mshtml
         ''' <summary>
         ''' Reads the file as UTF-8, or as Latin-1 when it is not valid UTF-8.
         ''' </summary>
-        Public Sub New(ByVal fileName As String, ByVal view As TextBox)
+        Friend Sub New(ByVal fileName As String, ByVal view As TextBox)
             Dim bytes() As Byte = File.ReadAllBytes(fileName)
             mFileName = fileName
             mView = view
