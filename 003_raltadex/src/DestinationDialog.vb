@@ -100,7 +100,7 @@ Public Class DestinationDialog
 	''' </summary>
 	Private Sub DestinationButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationButton1.Click
 
-	  Me.Hide()
+	  Me.Close()
 	End Sub
 
 	Private Sub DestinationButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationButton2.Click
@@ -116,7 +116,7 @@ Public Class DestinationDialog
               DestinationBroadcastTextBox4.Text, DestinationBroadcastTextBox5.Text, DestinationBroadcastTextBox6.Text)
       End If
 
-      Me.Hide()
+      Me.Close()
   End Sub
 
 	''' <summary>

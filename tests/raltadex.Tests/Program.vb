@@ -70,7 +70,7 @@ Public Module Program
     ''' <summary>Chooses a video or audio file with step 2's file dialog, as its OK button does.</summary>
     Public Sub ChooseVideo(ByVal w As MainWindow, ByVal file As String)
         w.OpenFileDialog2.FileName = file
-        GetType(FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog2, New Object() {New System.ComponentModel.CancelEventArgs})
+        GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog2, New Object() {New System.ComponentModel.CancelEventArgs})
     End Sub
 
     ''' <summary>A short test clip made with ffmpeg: a video with sound, or sound only.</summary>
