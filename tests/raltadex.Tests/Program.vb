@@ -8,6 +8,8 @@ Imports raltadex.Application
 ''' </summary>
 Public Module Program
     Public ReadOnly Messages As New Generic.List(Of String)
+    ''' <summary>The button the tests press in every message box (No: "save the project?" is declined).</summary>
+    Public Answer As DialogResult = DialogResult.No
     Private ReadOnly mWork As New System.Collections.Concurrent.BlockingCollection(Of Action)
     Private mThread As Thread
 
@@ -47,7 +49,7 @@ Public Module Program
             If f.GetType().Name = "MessageBoxForm" Then
                 Dim text As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, f.Text, CStr(text.GetValue(f))))
-                f.Close()
+                f.DialogResult = Answer
             End If
         Next
     End Sub
@@ -56,6 +58,7 @@ Public Module Program
     Public Sub ResetProxy()
         GetType(ApplicationProxy).GetField("mInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Messages.Clear()
+        Answer = DialogResult.No
     End Sub
 
     ''' <summary>Builds and shows the main window as Test.main does, on a new ApplicationProxy.</summary>

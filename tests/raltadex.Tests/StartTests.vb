@@ -3,32 +3,46 @@ Imports raltadex.Layout
 
 Public Class StartTests
 
-    ''' <summary>Runs Test.main with the arguments and gives back the main window it showed.</summary>
-    Private Function RunStart(ByVal args() As String) As MainWindow
-        Dim shown As MainWindow = Nothing
+    ''' <summary>
+    ''' Runs Test.main with the arguments; once its main window shows, runs check on it and closes it.
+    ''' </summary>
+    Private Sub RunStart(ByVal args() As String, ByVal check As Action(Of MainWindow))
+        Dim failure As Exception = Nothing
+        Dim checked As Boolean = False
         Dim closer As New System.Windows.Forms.Timer
         closer.Interval = 300
         AddHandler closer.Tick, Sub()
                                     For Each f As Form In System.Windows.Forms.Application.OpenForms
-                                        If TypeOf f Is MainWindow AndAlso f.Visible Then shown = f
+                                        If TypeOf f Is MainWindow AndAlso f.Visible Then
+                                            closer.Stop()
+                                            Try
+                                                check(CType(f, MainWindow))
+                                            Catch ex As Exception
+                                                failure = ex
+                                            End Try
+                                            checked = True
+                                            f.Close()
+                                            Exit For
+                                        End If
                                     Next
-                                    If shown IsNot Nothing Then closer.Stop() : shown.Close()
                                 End Sub
         closer.Start()
         Program.ResetProxy()
         raltadex.Test.main(args)
-        Return shown
-    End Function
+        Assert.True(checked)
+        If failure IsNot Nothing Then Throw failure
+    End Sub
 
     <Fact>
     Public Sub StartShowsTheMainWindowOnItsFourSteps()
         Program.OnUi(Sub()
-                         Dim w As MainWindow = RunStart(New String() {})
-                         Assert.NotNull(w)
-                         For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
-                             Assert.True(b.Visible)
-                         Next
-                         Assert.Equal("MyPresentation", ApplicationProxy.GetInstance().ProjectName)
+                         RunStart(New String() {}, Sub(w)
+                                                       For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
+                                                           Assert.True(b.Visible)
+                                                       Next
+                                                       Assert.True(w.Step1Panel.Visible)
+                                                       Assert.Equal("MyPresentation", ApplicationProxy.GetInstance().ProjectName)
+                                                   End Sub)
                      End Sub)
     End Sub
 
@@ -40,14 +54,15 @@ Public Class StartTests
                          Dim w As MainWindow = Program.StartWindow()
                          Program.ChooseVideo(w, video)
                          ApplicationProxy.GetInstance().Layout = LayoutCollection.LayoutType._h2_1
-                         ApplicationProxy.GetInstance().ProjectName = "Started"
                          ApplicationProxy.GetInstance().SaveProjectAs(file)
                          w.Close()
 
-                         RunStart(New String() {file})
-                         Assert.Equal("Started", ApplicationProxy.GetInstance().ProjectName)
-                         Assert.Equal(LayoutCollection.LayoutType._h2_1, ApplicationProxy.GetInstance().Layout)
-                         Assert.Equal(file, ApplicationProxy.GetInstance().Filename)
+                         RunStart(New String() {file}, Sub(started)
+                                                           Assert.True(started.Step2Panel.Visible)
+                                                           Assert.Equal(video, started.VideoFileTextBox.Text)
+                                                           Assert.Equal(file, ApplicationProxy.GetInstance().Filename)
+                                                           Assert.Equal(LayoutCollection.LayoutType._h2_1, ApplicationProxy.GetInstance().Layout)
+                                                       End Sub)
                      End Sub)
     End Sub
 
