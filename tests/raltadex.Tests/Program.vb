@@ -76,6 +76,12 @@ Public Module Program
         GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog2, New Object() {New System.ComponentModel.CancelEventArgs})
     End Sub
 
+    ''' <summary>Clicks a control as the mouse would: its Click handlers run.</summary>
+    Public Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
     ''' <summary>A short test clip made with ffmpeg: a video with sound, or sound only.</summary>
     Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)
