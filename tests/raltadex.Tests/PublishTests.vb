@@ -6,9 +6,10 @@ Imports raltadex.FileDialog
 Public Class PublishTests
 
     ''' <summary>
-    ''' A project as the steps make it: a layout (step 1: the WebTV site, or the RealOne slide show), a video (5 s), and on the
-    ''' layout's content layers a URL, an image, an HTML text and a JavaScript event, built as
-    ''' their dialogs build them.
+    ''' A project as the steps make it: a layout (step 1: the WebTV site, or the RealOne slide
+    ''' show), a video of the given length, and on the layout's content layers a URL, an image, an
+    ''' HTML text and a JavaScript event (1.2 s apart, so none is grouped), built as their dialogs
+    ''' build them.
     ''' </summary>
     Private Function StartProject(Optional ByVal realOne As Boolean = False, Optional ByVal seconds As Integer = 5) As MainWindow
         Dim w As MainWindow = Program.StartWindow()
@@ -122,6 +123,7 @@ Public Class PublishTests
         Dim folder As String = Program.NewFolder("publish-local")
         Program.OnUi(Sub()
                          Dim w As MainWindow = StartProject()
+                         ' The folder as the Settings button's folder dialog stores it.
                          ApplicationProxy.GetInstance().LocalFolderName = folder
                          FillStep4(w, False, "show")
                          Program.Click(w.Publish_PersonalizedButton)
