@@ -74,12 +74,14 @@ Namespace Job
     Public Sub Save(ByVal manager As FileIOWriter) Implements ISave.Save
         manager.Write("mFilename", mFilename)
         ' The block is written only when there are prefilters. Each prefilter saves its own
-        ' fields, including the type name it is recreated from.
+        ' fields, including the type name it is recreated from, inside its own i_n element.
         If mPrefilters.Count Then
             manager.WriteStart("mPrefilters", "Length", mPrefilters.Count)
             Dim i As Integer
             For i = 0 To mPrefilters.Count - 1
+                manager.WriteStart("i_" & CStr(i), "", "")
                 CType(mPrefilters.Item(i), Prefilter).Save(manager)
+                manager.WriteEnd()
             Next
             manager.WriteEnd()
         End If
@@ -89,16 +91,19 @@ Namespace Job
         Dim p As Prefilter
         ' The filename is read first, matching the order in Save.
         mFilename = manager.ReadProperty("mFilename")
-        If mPrefilters.Count Then
+        If Not manager.IsEmpty("mPrefilters") Then
             manager.SetReadElement("mPrefilters")
             Dim Length As Integer = manager.ReadAttribute("Length")
             Dim i As Integer
             For i = 0 To Length - 1
+                manager.SetReadElement("i_" & CStr(i))
                 ' The prefilter is recreated from its stored full type name. Type.GetType with a
                 ' name that has no assembly part resolves only types in the calling assembly or
                 ' mscorlib. The type needs a parameterless constructor.
                 p = System.Activator.CreateInstance(Type.GetType(manager.ReadProperty("GetType.FullName")))
                 p.Load(manager)
+                mPrefilters.Add(p)
+                manager.SetReadParentElement()
             Next
             manager.SetReadParentElement()
         End If

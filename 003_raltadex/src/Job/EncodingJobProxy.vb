@@ -1305,10 +1305,11 @@ Public Class EncodingJobProxy
         ' mAudience would leave the loaded job's own audiences in place.
         Audience = mAudience
         mMaintainAspectRatio = CBool(manager.ReadProperty("mMaintainAspectRatio"))
-        ' Restored into the fields only. No resize prefilter is added here, and the values are not
-        ' snapped again.
+        ' Restored into the fields only; the values are not snapped again. The resize prefilter
+        ' comes back with the input, and the flag follows it so that publishing puts it last.
         mOutputWidth = CInt(manager.ReadProperty("mOutputWidth"))
         mOutputHeight = CInt(manager.ReadProperty("mOutputHeight"))
+        mIsResizePrefilterOn = Not IsNothing(mJob.Input.GetPrefilter(VideoResizePrefilter.defaultName))
 
     End Sub
 End Class

@@ -145,7 +145,7 @@ Namespace Job
 #End Region
 
 #Region "Save/Load"
-        Public Overloads Sub Load(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOReader)
+        Public Overrides Sub Load(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOReader)
             MyBase.Load(manager)
             manager.SetReadElement("mProperties")
             SetBoolProperty(BoolPropertyType.Enabled, CBool(manager.ReadProperty("Enabled")))
@@ -155,7 +155,7 @@ Namespace Job
             manager.SetReadParentElement()
         End Sub
 
-        Public Overloads Sub Save(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOWriter)
+        Public Overrides Sub Save(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOWriter)
             MyBase.Save(manager)
             manager.Write("GetType.FullName", Me.GetType.FullName)
             manager.WriteStart("mProperties", "Length", CStr(mProperties.Count))
