@@ -141,15 +141,19 @@ Public Class EncodingTests
         Dim file As String = Path.Combine(folder, "show.wtp")
         Program.OnUi(Sub()
                          Dim w As MainWindow = PrepareProject(folder)
+                         ' Saved after a publish, the job holds the overlay besides the resize.
+                         Publish(w)
                          ApplicationProxy.GetInstance().SaveProjectAs(file)
                          w.Close()
                          w = Program.StartWindow(file)
+                         ' Step 4's name box is not filled from the opened project.
+                         w.PublishDestinationFolderTextBox.Text = "again"
                          Publish(w)
                          Assert.Empty(Program.Messages)
                          AssertJob(w, folder)
                          w.Close()
                      End Sub)
-        Assert.Equal("160,120", Probe(Path.Combine(folder, "show", "video", "show.rm"), "stream=width,height"))
+        Assert.Equal("160,120", Probe(Path.Combine(folder, "again", "video", "again.rm"), "stream=width,height"))
     End Sub
 
 End Class
