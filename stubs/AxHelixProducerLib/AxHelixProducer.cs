@@ -80,7 +80,9 @@ namespace AxHelixProducerLib {
             }
             // rv20 needs a width and a height that are multiples of 4.
             graph.AppendFormat("[{0}]scale=trunc(iw/4)*4:trunc(ih/4)*4,format=yuv420p[out]", cur);
-            args.Append(" -filter_complex " + Q(graph.ToString()) + " -map [out] -map 0:a?");
+            // A sound-only input has no picture for the prefilters: only its sound is encoded.
+            bool video = Run("ffprobe", "-v error -select_streams v -show_entries stream=index -of csv=p=0 " + Q(input)).StandardOutput.ReadToEnd().Trim() != "";
+            args.Append(video ? " -filter_complex " + Q(graph.ToString()) + " -map [out] -map 0:a?" : " -vn");
 
             string[] names = { "Title", "Author", "Copyright", "Description" }, keys = { "title", "author", "copyright", "comment" };
             foreach (XmlNode e in doc.SelectNodes("/j:job/j:clipInfo/j:entry", ns)) {
