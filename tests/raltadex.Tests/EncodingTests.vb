@@ -76,8 +76,8 @@ Public Class EncodingTests
         Return doc.SelectNodes(path, ns).Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToArray()
     End Function
 
-    Private Function Probe(ByVal file As String, ByVal entries As String) As String
-        Dim p As Process = Process.Start(New ProcessStartInfo("ffprobe", "-v error -select_streams v:0 -show_entries " & entries & " -of csv=p=0 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+    Private Function Probe(ByVal file As String, ByVal entries As String, Optional ByVal streams As String = "-select_streams v:0") As String
+        Dim p As Process = Process.Start(New ProcessStartInfo("ffprobe", "-v error " & streams & " -show_entries " & entries & " -of csv=p=0 """ & file & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim s As String = p.StandardOutput.ReadToEnd().Trim()
         p.WaitForExit()
         Return s
@@ -154,6 +154,45 @@ Public Class EncodingTests
                          w.Close()
                      End Sub)
         Assert.Equal("160,120", Probe(Path.Combine(folder, "again", "video", "again.rm"), "stream=width,height"))
+    End Sub
+
+    <Fact>
+    Public Sub CancelOnTheProgressBarEndsTheEncodeAndGivesTheWindowBack()
+        Dim folder As String = Program.NewFolder("encoding-cancel")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Program.ChooseVideo(w, Program.MakeMedia("encoding-long.avi", 60))
+                         ApplicationProxy.GetInstance().LocalFolderName = folder
+                         w.PublishDestinationFolderTextBox.Text = "show"
+                         Dim cancel As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEventHandler = Sub(s, e) w.BeginInvoke(New Action(Sub() Program.Click(w.mProgressBar.PersonalizedButton1)))
+                         AddHandler w.AxHelixProducer1.OnProgress, cancel
+                         Publish(w)
+                         RemoveHandler w.AxHelixProducer1.OnProgress, cancel
+                         Assert.Empty(Program.Messages)
+                         Assert.False(w.AxHelixProducer1.IsRunning)
+                         Assert.False(w.mProgressBar.Visible)
+                         Assert.True(w.Step1Button.Enabled)
+                         w.Close()
+                     End Sub)
+        Dim rm As String = Path.Combine(folder, "show", "video", "show.rm")
+        Dim size As Long = New FileInfo(rm).Length
+        Threading.Thread.Sleep(1000)
+        Assert.Equal(size, New FileInfo(rm).Length)
+    End Sub
+
+    <Fact>
+    Public Sub ASoundOnlyProjectIsEncodedToSound()
+        Dim folder As String = Program.NewFolder("encoding-sound")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Program.ChooseVideo(w, Program.MakeMedia("encoding.wav", 3, False))
+                         ApplicationProxy.GetInstance().LocalFolderName = folder
+                         w.PublishDestinationFolderTextBox.Text = "show"
+                         Publish(w)
+                         Assert.Empty(Program.Messages)
+                         w.Close()
+                     End Sub)
+        Assert.Equal("audio", Probe(Path.Combine(folder, "show", "video", "show.rm"), "stream=codec_type", ""))
     End Sub
 
 End Class
