@@ -96,6 +96,8 @@ Namespace Job
             Dim Length As Integer = manager.ReadAttribute("Length")
             Dim i As Integer
             For i = 0 To Length - 1
+                ' A file saved before each prefilter had its own element has none to restore.
+                If manager.IsEmpty("i_" & CStr(i)) Then Exit For
                 manager.SetReadElement("i_" & CStr(i))
                 ' The prefilter is recreated from its stored full type name. Type.GetType with a
                 ' name that has no assembly part resolves only types in the calling assembly or
