@@ -164,10 +164,14 @@ Public Class EncodingTests
                          Program.ChooseVideo(w, Program.MakeMedia("encoding-long.avi", 60))
                          ApplicationProxy.GetInstance().LocalFolderName = folder
                          w.PublishDestinationFolderTextBox.Text = "show"
-                         Dim cancel As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEventHandler = Sub(s, e) w.BeginInvoke(New Action(Sub() Program.Click(w.mProgressBar.PersonalizedButton1)))
+                         ' Cancel is pressed once the encoding has reported progress.
+                         Dim cancel As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEventHandler = Nothing
+                         cancel = Sub(s, e)
+                                      RemoveHandler w.AxHelixProducer1.OnProgress, cancel
+                                      w.BeginInvoke(New Action(Sub() Program.Click(w.mProgressBar.PersonalizedButton1)))
+                                  End Sub
                          AddHandler w.AxHelixProducer1.OnProgress, cancel
                          Publish(w)
-                         RemoveHandler w.AxHelixProducer1.OnProgress, cancel
                          Assert.Empty(Program.Messages)
                          Assert.False(w.AxHelixProducer1.IsRunning)
                          Assert.False(w.mProgressBar.Visible)
