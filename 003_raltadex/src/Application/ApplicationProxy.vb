@@ -231,6 +231,9 @@ Public Class ApplicationProxy
             ' LoadEvent handler. Events raised during Load then reach AddEvent.
             mProject = New Project
             f.SetReadElement("mProject")
+            ' The events are shown on the timeline rows as they load, so the project's layout
+            ' must be the current one first.
+            Me.Layout = CType(CInt(f.ReadProperty("mLayout")), LayoutCollection.LayoutType)
             mProject.Load(f)
             f.SetReadParentElement()
             f.Close()
