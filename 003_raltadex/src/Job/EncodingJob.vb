@@ -257,10 +257,12 @@ Namespace Job
         manager.Write("Title", GetClipInfo(ClipInfoType.Title))
         manager.WriteEnd()
 
-        'Save mInput
-        manager.WriteStart("mInput", "", "")
-        mInput.Save(manager)
-        manager.WriteEnd()
+        'Save mInput (Nothing until a video is chosen)
+        If IsNothing(mInput) = False Then
+            manager.WriteStart("mInput", "", "")
+            mInput.Save(manager)
+            manager.WriteEnd()
+        End If
 
         'Save mOutput
         If IsNothing(mOutput) = False Then
@@ -286,11 +288,13 @@ Namespace Job
         manager.SetReadParentElement()
 
         'Load mInput
-        manager.SetReadElement("mInput")
-        ' A fresh input replaces whatever input the job held before.
-        mInput = New AvFileInput
-        mInput.Load(manager)
-        manager.SetReadParentElement()
+        If manager.IsEmpty("mInput") = False Then
+            manager.SetReadElement("mInput")
+            ' A fresh input replaces whatever input the job held before.
+            mInput = New AvFileInput
+            mInput.Load(manager)
+            manager.SetReadParentElement()
+        End If
 
         'Load mOutput
         If manager.IsEmpty("mOutput") = False Then
