@@ -100,8 +100,14 @@ Partial Public Class MainWindow
                 ' value, joined in that order.
                 .StatusLabel.Text = ar.GetValue("mLoadProgressBar.StatusLabel.State6.Text", GetType(System.String)) & arguments(0) & ar.GetValue("etc.Text", GetType(System.String))
                 ' The project is loaded only after the producer has been handed to the proxy and
-                ' the layout state has been set.
-                Application.ApplicationProxy.GetInstance().LoadProject(arguments(0))
+                ' the layout state has been set. Its errors are shown as File > Open shows them.
+                Try
+                    Application.ApplicationProxy.GetInstance().LoadProject(arguments(0))
+                Catch ex As Exceptions.FileMissingException
+                    MsgBox(ar.GetValue("MissingFiles.Text", GetType(String)) & ": " & vbNewLine & ex.Message)
+                Catch
+                    MsgBox(ar.GetValue("LoadError.Text", GetType(String)))
+                End Try
             End If
 
             ' The progress window is closed here, so focus moves to this window with Me.Select

@@ -320,8 +320,9 @@ Partial Public Class MainWindow
 
 #Region "Project managment Procedures"
     Private Sub MainWindow_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Without a loaded video a new project is started; otherwise the window opens on step 2.
-        If Not ApplicationProxy.GetInstance.ApplicationState.GetProperty(ApplicationState.ItemType.VideoSettings, "VideoSettingsVideoEnabled") Then
+        ' Without a loaded video or project file a new project is started; otherwise the window
+        ' opens on step 2.
+        If Not ApplicationProxy.GetInstance.ApplicationState.GetProperty(ApplicationState.ItemType.VideoSettings, "VideoSettingsVideoEnabled") And IsNothing(ApplicationProxy.GetInstance.Filename) Then
             ApplicationProxy.GetInstance.NewProject()
         Else
             Me.SetPanelsAndPanelTabButtonsStates(tab2:=True)
