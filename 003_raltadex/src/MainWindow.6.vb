@@ -355,9 +355,10 @@ Partial Public Class MainWindow
         ShowHideBar_PersonalizedButton.Enabled = enabled
 
         ' Only the top-level menu items are switched. Their sub-items become unreachable while the
-        ' parent is disabled.
-        For i As Integer = 0 To Menu.MenuItems.Count - 1
-            Menu.MenuItems(i).Enabled = enabled
+        ' parent is disabled. MainMenu2 is the window's menu even while the bar is hidden (Menu is
+        ' then Nothing).
+        For i As Integer = 0 To MainMenu2.MenuItems.Count - 1
+            MainMenu2.MenuItems(i).Enabled = enabled
         Next
 
     End Sub
