@@ -140,6 +140,7 @@ Public Class ProjectTests
                          saved.Add(app.Events.GetEventByName("Hideurl"))
                          Assert.Equal(11, app.Events.Count)
                          app.CurrentEvent = pdf
+                         Dim videoRegion As Rectangle = Layer("Audio/Video").Region
                          FileOk(w.SaveFileDialog1, file)
                          w.Close()
 
@@ -153,6 +154,7 @@ Public Class ProjectTests
                          Assert.Equal(LayoutCollection.LayoutType._h2_1, app.DefaultLayout.current.Type)
                          Assert.Equal(Project.PresentationSizeType._1280x1024, app.PresentationSize)
                          Assert.Equal(New Size(1280, 1024), app.LayoutBuilder.Size)
+                         Assert.Equal(videoRegion, Layer("Audio/Video").Region)
                          Assert.Equal(Job.EncodingJobProxy.AudienceType._LAN150, app.TargetAudience)
                          Assert.Equal(Project.PublicationType.Online, app.PublicationTarget)
                          Assert.Equal("Keywords", app.GetClipInfo(Job.EncodingJob.ClipInfoType.Keywords))
