@@ -311,7 +311,7 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub QuitAsksToSaveAndCancelKeepsTheWindowOpen()
+    Public Sub QuitAsksToSaveTheProject()
         Dim file As String = Path.Combine(Program.NewFolder("project-quit"), "a.wtp")
         Program.OnUi(Sub()
                          Dim w As MainWindow = Program.StartWindow()
@@ -333,7 +333,6 @@ Public Class ProjectTests
                          w = Program.StartWindow(file)
                          Assert.Empty(Program.Messages)
                          Assert.Equal(file, ApplicationProxy.GetInstance().Filename)
-                         Program.Answer = DialogResult.No
                          w.Close()
                      End Sub)
     End Sub
