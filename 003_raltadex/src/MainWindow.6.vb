@@ -263,13 +263,14 @@ Partial Public Class MainWindow
                 PublishRadioButton2.Checked = (lApp.PublicationTarget = Application.Project.PublicationType.Online)
                 ' The destination folder is editable only for online publishing.
                 PublishDestinationFolderTextBox.ReadOnly = (lApp.PublicationTarget = Application.Project.PublicationType.Local)
-                ' Clip details are read back only while a project is open.
+                ' Clip details and the presentation name are read back only while a project is open.
                 If lApp.ApplicationState.GetProperty(Application.ApplicationState.ItemType.Menu1, "SettingsEnabled") Then
                     PublishTextBox1.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Title)
                     PublishTextBox2.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Author)
                     PublishTextBox3.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Copyright)
                     PublishTextBox4.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Keywords)
                     PublishTextBox5.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Description)
+                    PublishDestinationFolderTextBox.Text = lApp.ProjectName
                 End If
 
             Case Application.ApplicationState.ItemType.Events
