@@ -1309,7 +1309,7 @@ Public Class EncodingJobProxy
         ' comes back with the input, and the flag follows it so that publishing puts it last.
         mOutputWidth = CInt(manager.ReadProperty("mOutputWidth"))
         mOutputHeight = CInt(manager.ReadProperty("mOutputHeight"))
-        mIsResizePrefilterOn = Not IsNothing(mJob.Input.GetPrefilter(VideoResizePrefilter.defaultName))
+        mIsResizePrefilterOn = Not IsNothing(mJob.Input) AndAlso Not IsNothing(mJob.Input.GetPrefilter(VideoResizePrefilter.defaultName))
 
     End Sub
 End Class
