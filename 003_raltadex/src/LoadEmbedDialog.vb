@@ -72,8 +72,7 @@ Public Class LoadEmbedDialog
 
     ''' <summary>
     ''' A file larger than the descriptor's content size limit (in bytes, -1 for none) is refused and
-    ''' the file dialog stays open. The event gets a new LocalFile, because an edited copy shares
-    ''' its file with the original until OK.
+    ''' the file dialog stays open.
     ''' </summary>
     Private Sub OpenFileDialog1_FileOk(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles OpenFileDialog1.FileOk
         If mDialog.ContentSizeLimit <> -1 AndAlso New System.IO.FileInfo(OpenFileDialog1.FileName).Length > mDialog.ContentSizeLimit Then

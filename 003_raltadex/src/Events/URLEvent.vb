@@ -8,7 +8,10 @@ Namespace Events
         Protected mLayer As Layout.Layer
         Public Sub New(ByVal e As URLEvent)
             MyBase.New(CType(e, ComposedEvent))
-            mFile = e.File
+            ' The copy gets its own file, so an edit cancelled after changing it leaves e as it was.
+            mFile = New fileutil.LocalFile
+            mFile.Path = e.File.Path
+            mFile.URL = e.File.URL
             mLayer = e.Layer
         End Sub
         ''' <summary>
