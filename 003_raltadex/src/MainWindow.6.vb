@@ -167,7 +167,8 @@ Partial Public Class MainWindow
     Private Sub AddEvent()
 
         'We need to be sure that the event chooser is well configurated before showing it (default state to the first one for example)
-        ApplicationProxy.GetInstance.UpdateEventChooserState(ApplicationProxy.GetInstance.CurrentPosition)
+        ' The timeline cursor, which the arrow keys, playback and Edit move apart from CurrentPosition.
+        ApplicationProxy.GetInstance.UpdateEventChooserState(BrowserVideo1.value)
         'Begin the event addition, and show the event selector
 
         'check if this position is available for an event

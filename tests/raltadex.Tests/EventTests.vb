@@ -407,6 +407,27 @@ Public Class EventTests
     End Sub
 
     <Fact>
+    Public Sub AddButtonTakesTheCursorMovedByTheKeysOrLeftByAnEdit()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         MoveCursor(w, 1)
+                         AddJavascript(w, "js1")
+                         MoveCursor(w, 3)
+                         For i As Integer = 1 To 20
+                             Invoke(w, "keyPressed", w, New KeyEventArgs(Keys.Right))
+                         Next
+                         EditCurrent(Of CallJavascriptDialog)(w, Sub(d) Program.Click(d.CallJavascriptButton1))
+                         ' The Add button's steps up to its chooser, which is shown already, so its ShowDialog refuses.
+                         Chooser(w).Show()
+                         Assert.Throws(Of TargetInvocationException)(Sub() Program.Click(w.AddEvent_Button))
+                         Chooser(w).Hide()
+                         AddJavascript(w, "js2")
+                         Assert.Equal(4.0, Named("js2").Begin, 2)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub EditOpensTheEventInItsDialogAndOkReplacesItInPlace()
         Program.OnUi(Sub()
                          Dim w As MainWindow = StartOnStep3()
