@@ -73,8 +73,8 @@ Partial Public Class MainWindow
         Me.Next_Step3Button.Enabled = Me.Step3Button.Enabled
         'stop QF07
         If Me.Step2Panel.Visible = False Then
-            ' Playback of VideoVideoPlane stops whenever step 2 or step 3 is left, so it never
-            ' plays behind another step.
+            ' Playback of VideoVideoPlane stops whenever step 2 is left, so it never plays behind
+            ' another step.
             Me.VideoVideoPlane.DoStop()
         End If
         ' STEP 3
@@ -82,7 +82,8 @@ Partial Public Class MainWindow
         Me.Step3Button.Pushed = Me.Step3Panel.Visible
         Me.Next_Step4Button.Enabled = Me.Step4Button.Enabled
         If Me.Step3Panel.Visible = False Then
-            Me.VideoVideoPlane.DoStop()
+            ' The step 3 player is paused rather than stopped, so that it stays at the cursor.
+            Me.EventVideoPlane.DoPause()
         Else
             'QF 385: put data in audience_Combobox
             Me.Audience_ComboBox.SelectedIndex = ApplicationProxy.GetInstance.TargetAudience
@@ -147,6 +148,8 @@ Partial Public Class MainWindow
         ' The pos argument is not used; the current position is read from the player. This keeps
         ' the timeline cursor and the layout preview in step with playback.
         Me.BrowserVideo1.value = Me.EventVideoPlane.currentPosition
+        ' Events are added at the playhead, so the add position follows it too.
+        ApplicationProxy.GetInstance.CurrentPosition = Me.BrowserVideo1.value
         Me.LayoutDisplayer3.mCurrentPosition = Me.EventVideoPlane.currentPosition
         Me.LayoutDisplayer3.Redraw()
     End Sub
@@ -207,8 +210,10 @@ Partial Public Class MainWindow
             Case Keys.Right
                 If Me.Step3Panel.Visible Then
                     ' Cursor and time label are refreshed at once rather than on the next paint.
-                    ' Arrow moves apply only on step 3.
+                    ' Arrow moves apply only on step 3. The cursor's new value is then sought as
+                    ' a drag of the cursor is.
                     BrowserVideo1.value = BrowserVideo1.value + 0.05
+                    BrowserVideo1_valueChanged(BrowserVideo1.value)
                     BrowserVideo1.Cursor1.Refresh()
                     BrowserVideo1.CurrentTime_Label.Refresh()
                 End If
@@ -216,6 +221,7 @@ Partial Public Class MainWindow
             Case Keys.Left
                 If Me.Step3Panel.Visible Then
                     BrowserVideo1.value = BrowserVideo1.value - 0.05
+                    BrowserVideo1_valueChanged(BrowserVideo1.value)
                     BrowserVideo1.Cursor1.Refresh()
                     BrowserVideo1.CurrentTime_Label.Refresh()
 

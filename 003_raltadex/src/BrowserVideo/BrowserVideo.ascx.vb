@@ -147,14 +147,23 @@ Partial Public Class BrowserVideo
     End Sub
 
     ''' <summary>
-    ''' Values outside the visible range are silently ignored. That range is the full range when not
-    ''' zoomed and the zoom window when zoomed.
+    ''' Values outside the full range are silently ignored. While zoomed, the zoom window is first
+    ''' scrolled to take the value in.
     ''' </summary>
     Public Property value() As Double
         Get
             Return Cursor1.Value
         End Get
         Set(ByVal v As Double)
+
+            ' While zoomed, a value past the window scrolls it on, as the cursor at an edge does,
+            ' so that the cursor keeps following playback.
+            While isZoomedProp And v > ZoomMax And ZoomMax < endTimeProp
+                Cursor1_rightZone()
+            End While
+            While isZoomedProp And v < ZoomMin And ZoomMin > beginTimeProp
+                Cursor1_leftZone()
+            End While
 
             If isZoomedProp = False And TimeOk(beginTimeProp, endTimeProp, v) Then
 
