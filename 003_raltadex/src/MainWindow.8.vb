@@ -259,6 +259,18 @@ Partial Public Class MainWindow
                 Return
         End Select
     End Sub
+
+    ''' <summary>
+    ''' The arrow keys are dialog keys: they would move the focus to the next control and never
+    ''' raise KeyDown, so on step 3 Left and Right are sent to the shortcuts instead.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If Me.Step3Panel.Visible And (keyData = Keys.Left Or keyData = Keys.Right) Then
+            keyPressed(Me, New KeyEventArgs(keyData))
+            Return True
+        End If
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
 #End Region
 
 #Region "Hide URL events management"

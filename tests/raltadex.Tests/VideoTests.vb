@@ -45,8 +45,13 @@ Public Class VideoTests
         Handler(w, "BrowserVideo1_valueChanged", t)
     End Sub
 
+    ''' <summary>
+    ''' Presses a key on the main window as the message loop does: the form first processes it as
+    ''' a command or dialog key, and only an unprocessed key raises KeyDown.
+    ''' </summary>
     Private Shared Sub PressKey(ByVal w As MainWindow, ByVal k As Keys)
-        Raise(w, "OnKeyDown", New KeyEventArgs(k))
+        Dim m As Message = Message.Create(w.Handle, &H100, New IntPtr(CInt(k)), IntPtr.Zero)
+        If Not w.PreProcessMessage(m) Then Raise(w, "OnKeyDown", New KeyEventArgs(k))
     End Sub
 
     ''' <summary>The main window with a video chosen in step 2, on step 3.</summary>
