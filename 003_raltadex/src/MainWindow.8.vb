@@ -210,8 +210,8 @@ Partial Public Class MainWindow
             Case Keys.Right
                 If Me.Step3Panel.Visible Then
                     ' Cursor and time label are refreshed at once rather than on the next paint.
-                    ' Arrow moves apply only on step 3. The cursor's new value is then sought as
-                    ' a drag of the cursor is.
+                    ' Arrow moves apply only on step 3. The video and the add position then go to
+                    ' the cursor, as after a drag of the cursor.
                     BrowserVideo1.value = BrowserVideo1.value + 0.05
                     BrowserVideo1_valueChanged(BrowserVideo1.value)
                     BrowserVideo1.Cursor1.Refresh()
