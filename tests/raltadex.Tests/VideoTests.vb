@@ -40,7 +40,7 @@ Public Class VideoTests
         Raise(c, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 25 + dx, 85, 0))
     End Sub
 
-    ''' <summary>Seeks as the timeline does when its cursor is let go at time t.</summary>
+    ''' <summary>Seeks to time t as the timeline's valueChanged does while its cursor is dragged.</summary>
     Private Shared Sub Seek(ByVal w As MainWindow, ByVal t As Double)
         Handler(w, "BrowserVideo1_valueChanged", t)
     End Sub
