@@ -262,10 +262,10 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' The arrow keys are dialog keys: they would move the focus to the next control and never
-    ''' raise KeyDown, so on step 3 Left and Right are sent to the shortcuts instead.
+    ''' raise KeyDown, so on step 3 they are sent to the shortcuts instead.
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
-        If Me.Step3Panel.Visible And (keyData = Keys.Left Or keyData = Keys.Right) Then
+        If Me.Step3Panel.Visible And (keyData = Keys.Left Or keyData = Keys.Right Or keyData = Keys.Up Or keyData = Keys.Down) Then
             keyPressed(Me, New KeyEventArgs(keyData))
             Return True
         End If

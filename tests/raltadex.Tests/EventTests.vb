@@ -572,10 +572,10 @@ Public Class EventTests
                          w.EventListGrid1.DataGrid1.CurrentRowIndex = 2
                          Assert.Same(Named("js3"), App.Events.CurrentEvent)
                          ' Up goes to the previous event, Down to the next.
-                         Invoke(w, "keyPressed", w, New KeyEventArgs(Keys.Up))
+                         Program.PressKey(w, Keys.Up)
                          Assert.Same(Named("js2"), App.Events.CurrentEvent)
-                         Invoke(w, "keyPressed", w, New KeyEventArgs(Keys.Up))
-                         Invoke(w, "keyPressed", w, New KeyEventArgs(Keys.Down))
+                         Program.PressKey(w, Keys.Up)
+                         Program.PressKey(w, Keys.Down)
                          Assert.Same(Named("js2"), App.Events.CurrentEvent)
                          w.Close()
                      End Sub)

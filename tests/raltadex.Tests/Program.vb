@@ -82,6 +82,15 @@ Public Module Program
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Presses a key on a window as the message loop does: the form first processes it as a
+    ''' command or dialog key, and only an unprocessed key raises KeyDown.
+    ''' </summary>
+    Public Sub PressKey(ByVal w As Form, ByVal k As Keys)
+        Dim m As Message = Message.Create(w.Handle, &H100, New IntPtr(CInt(k)), IntPtr.Zero)
+        If Not w.PreProcessMessage(m) Then GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w, New Object() {New KeyEventArgs(k)})
+    End Sub
+
     ''' <summary>A short test clip made with ffmpeg: a video with sound, or sound only.</summary>
     Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)

@@ -45,15 +45,6 @@ Public Class VideoTests
         Handler(w, "BrowserVideo1_valueChanged", t)
     End Sub
 
-    ''' <summary>
-    ''' Presses a key on the main window as the message loop does: the form first processes it as
-    ''' a command or dialog key, and only an unprocessed key raises KeyDown.
-    ''' </summary>
-    Private Shared Sub PressKey(ByVal w As MainWindow, ByVal k As Keys)
-        Dim m As Message = Message.Create(w.Handle, &H100, New IntPtr(CInt(k)), IntPtr.Zero)
-        If Not w.PreProcessMessage(m) Then Raise(w, "OnKeyDown", New KeyEventArgs(k))
-    End Sub
-
     ''' <summary>The main window with a video chosen in step 2, on step 3.</summary>
     Private Shared Function OnStep3(ByVal video As String) As MainWindow
         Dim w As MainWindow = Program.StartWindow()
@@ -261,12 +252,12 @@ Public Class VideoTests
                          Assert.Equal(t, Proxy().CurrentPosition)
                          Assert.Equal(t, AddUrlEvent(w, "AtCursor", "ContentTopRight").Begin)
 
-                         PressKey(w, Keys.Right)
+                         Program.PressKey(w, Keys.Right)
                          Assert.Equal(t + 0.05, w.BrowserVideo1.value, 3)
                          Assert.Equal(t + 0.05, w.EventVideoPlane.currentPosition, 3)
                          Assert.Equal(t + 0.05, Proxy().CurrentPosition, 3)
-                         PressKey(w, Keys.Left)
-                         PressKey(w, Keys.Left)
+                         Program.PressKey(w, Keys.Left)
+                         Program.PressKey(w, Keys.Left)
                          Assert.Equal(t - 0.05, w.BrowserVideo1.value, 3)
                          Assert.Equal(t - 0.05, Proxy().CurrentPosition, 3)
 
@@ -289,7 +280,7 @@ Public Class VideoTests
                          Program.Click(w.ZoomIn_Button)
                          Assert.Equal(0, bv.ZoomMin)
                          Assert.Equal(length * 2 / 3, bv.ZoomMax, 3)
-                         PressKey(w, Keys.Oemplus)
+                         Program.PressKey(w, Keys.Oemplus)
                          Assert.Equal(0, bv.ZoomMin)
                          Assert.Equal(length * 4 / 9, bv.ZoomMax, 3)
                          Program.Click(w.ZoomOut_Button)
@@ -297,10 +288,10 @@ Public Class VideoTests
                          Assert.Equal(length, bv.ZoomMax)
 
                          Seek(w, length / 2)
-                         PressKey(w, Keys.Oemplus)
+                         Program.PressKey(w, Keys.Oemplus)
                          Assert.True(bv.ZoomMin > 0 And bv.ZoomMax < length)
                          Assert.InRange(bv.value, bv.ZoomMin, bv.ZoomMax)
-                         PressKey(w, Keys.OemMinus)
+                         Program.PressKey(w, Keys.OemMinus)
                          Assert.Equal(0, bv.ZoomMin)
                          Assert.Equal(length, bv.ZoomMax)
                          w.Close()
