@@ -246,7 +246,6 @@ Public Class ApplicationProxy
 
         'set mLayoutBuilder
         mLayoutBuilder = mProject.GetLayoutBuilder
-        mDefaultLayout.SetCurrent(mProject.Layout)
         ' The video layer takes the saved output size again, as SetVideoFile gave it.
         If VideoFileName <> "" Then ResizeVideoLayer()
 
