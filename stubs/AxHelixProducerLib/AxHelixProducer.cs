@@ -80,8 +80,13 @@ namespace AxHelixProducerLib {
             }
             // rv20 needs a width and a height that are multiples of 4.
             graph.AppendFormat("[{0}]scale=trunc(iw/4)*4:trunc(ih/4)*4,format=yuv420p[out]", cur);
+            // One probe of the input: its streams' types ("codec_type=video", ...) and its duration.
+            string probe = Run("ffprobe", "-v error -show_entries stream=codec_type:format=duration -of default=nw=1 " + Q(input)).StandardOutput.ReadToEnd();
+            double duration = 0;
+            foreach (string line in probe.Split('\n'))
+                if (line.StartsWith("duration=")) duration = Num(line.Substring(9).Trim(), 0);
             // A sound-only input has no picture for the prefilters: only its sound is encoded.
-            bool video = Run("ffprobe", "-v error -select_streams v -show_entries stream=index -of csv=p=0 " + Q(input)).StandardOutput.ReadToEnd().Trim() != "";
+            bool video = probe.Contains("codec_type=video");
             args.Append(video ? " -filter_complex " + Q(graph.ToString()) + " -map [out] -map 0:a?" : " -vn");
 
             string[] names = { "Title", "Author", "Copyright", "Description" }, keys = { "title", "author", "copyright", "comment" };
@@ -97,7 +102,6 @@ namespace AxHelixProducerLib {
 
             if (EnableRealMediaEvents) File.WriteAllLines(output + ".events.txt", events.ToArray());
             events.Clear();
-            double duration = Num(Run("ffprobe", "-v error -show_entries format=duration -of csv=p=0 " + Q(input)).StandardOutput.ReadToEnd().Trim(), 0);
 
             ui = SynchronizationContext.Current;
             cancelled = false;
