@@ -86,6 +86,9 @@ Partial Public Class PersonalizedButton
 
     Protected Sub Label1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
         Me.Image = mOverImage
+        ' The mouse is given back before the owner's Click handlers run (a publish pumps messages
+        ' for long), so that meanwhile clicks reach the control under the mouse, e.g. Cancel.
+        Me.Capture = False
     End Sub
 
     Protected Sub Label1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown

@@ -83,6 +83,19 @@ Public Module Program
     End Sub
 
     ''' <summary>
+    ''' Clicks a control with the mouse (xdotool on the X display): the button-down and button-up
+    ''' reach whichever control the mouse's position, or a control holding the capture, gives them.
+    ''' </summary>
+    Public Sub MouseClick(ByVal c As Control)
+        Dim p As Point = c.PointToScreen(New Point(c.Width \ 2, c.Height \ 2))
+        Process.Start(New ProcessStartInfo("xdotool", "mousemove --sync " & p.X & " " & p.Y & " click 1") With {.UseShellExecute = False}).WaitForExit()
+        Dim until As Date = Date.Now.AddMilliseconds(300)
+        Do While Date.Now < until
+            System.Windows.Forms.Application.DoEvents()
+        Loop
+    End Sub
+
+    ''' <summary>
     ''' Presses a key on a window as the message loop does: the form first processes it as a
     ''' command or dialog key, and only an unprocessed key raises KeyDown.
     ''' </summary>

@@ -189,6 +189,11 @@ Public Class PublishTests
                          Assert.Equal("http://127.0.0.1/pub/" & name & "/video/" & name & ".rm", Text.Encoding.ASCII.GetString(Download(remote & "video/" & name & ".ram")))
                          Assert.True(Download(remote & "video/" & name & ".rm").Length > 10000)
                          Assert.False(Directory.Exists(ApplicationProxy.GetInstance().GetPublishDirectory()))
+
+                         ' A preview encodes up to the last event: one near the end makes it long.
+                         AddEvent(New JavascriptDialog().getCorrespondingEventInstance(), "late", 290, Nothing)
+                         Program.Click(w.Step3Button)
+                         PublishAndCancel(w, w.PreviewEvent_Button)
                          Assert.Empty(Program.Messages)
 
                          Program.Click(w.Publish_PersonalizedButton)
@@ -264,43 +269,49 @@ Public Class PublishTests
     End Sub
 
     ''' <summary>
-    ''' Publishes the project, pressing the progress window's Cancel once the bar shows the encoding.
+    ''' Presses PUBLISH (or PREVIEW) with the mouse, then the progress bar's CANCEL once the bar shows
+    ''' the encoding: the pressed button starts one job only, and CANCEL ends it.
     ''' </summary>
-    Private Sub PublishAndCancel(ByVal w As MainWindow)
-        Dim seen As Boolean = False
+    Private Sub PublishAndCancel(ByVal w As MainWindow, ByVal button As PersonalizedButton)
+        Dim seen As Boolean = False, presses As Integer = 0
         Dim t As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                If w.mProgressBar.Visible AndAlso w.mProgressBar.ProgressBar1.Value > 0 AndAlso w.AxHelixProducer1.IsRunning Then
                                    t.Stop()
                                    seen = True
-                                   Program.Click(w.mProgressBar.PersonalizedButton1)
+                                   Program.MouseClick(w.mProgressBar.PersonalizedButton1)
                                End If
                            End Sub
+        Dim pressed As EventHandler = Sub() presses += 1
+        AddHandler button.Click, pressed
         t.Start()
-        Program.Click(w.Publish_PersonalizedButton)
+        Program.MouseClick(button)
         t.Stop()
+        RemoveHandler button.Click, pressed
         Assert.True(seen)
+        Assert.Equal(1, presses)
         Assert.False(w.AxHelixProducer1.IsRunning)
         Assert.False(w.mProgressBar.Visible)
         Assert.True(w.Step2Button.Enabled)
     End Sub
 
     <Fact>
-    Public Sub CancelEndsARunningPublish()
+    Public Sub CancelEndsARunningPublishOrPreview()
         Dim folder As String = Program.NewFolder("publish-cancel")
         Dim name As String = NewName("cancelled")
         Program.OnUi(Sub()
                          Dim w As MainWindow = StartProject(seconds:=300)
                          ApplicationProxy.GetInstance().LocalFolderName = folder
                          FillStep4(w, False, "cancelled")
-                         PublishAndCancel(w)
+                         Program.Click(w.Step4Button)
+                         PublishAndCancel(w, w.Publish_PersonalizedButton)
                          ' The whole clip encodes to about 16 MB.
                          Assert.InRange(New FileInfo(Path.Combine(folder, "cancelled", "video", "cancelled.rm")).Length, 1, 8000000)
 
                          ' Online, a cancelled build is not uploaded.
                          FillStep4(w, True, name)
                          SetDestination(w, "anonymous", "me@example.com")
-                         PublishAndCancel(w)
+                         PublishAndCancel(w, w.Publish_PersonalizedButton)
                          Assert.Throws(Of Net.WebException)(Function() Download("pub/" & name & "/index.html"))
                          Assert.False(Directory.Exists(ApplicationProxy.GetInstance().GetPublishDirectory()))
                          Assert.Empty(Program.Messages)
