@@ -91,13 +91,13 @@ Public Module Program
         If Not w.PreProcessMessage(m) Then GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w, New Object() {New KeyEventArgs(k)})
     End Sub
 
-    ''' <summary>A short test clip made with ffmpeg: a video with sound, or sound only.</summary>
-    Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True) As String
+    ''' <summary>A short test clip made with ffmpeg: a video with sound (320x240 unless size is given), or sound only.</summary>
+    Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True, Optional ByVal size As String = "320x240") As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)
         Directory.CreateDirectory(Path.GetDirectoryName(file))
         If Not IO.File.Exists(file) Then
             Dim args As String = "-y -loglevel error -f lavfi -i sine=duration=" & seconds & " "
-            If withVideo Then args &= "-f lavfi -i testsrc=size=320x240:rate=25:duration=" & seconds & " "
+            If withVideo Then args &= "-f lavfi -i testsrc=size=" & size & ":rate=25:duration=" & seconds & " "
             Dim p As Process = Process.Start(New ProcessStartInfo("ffmpeg", args & """" & file & """") With {.UseShellExecute = False})
             p.WaitForExit()
         End If

@@ -210,6 +210,20 @@ Public Class VideoTests
     End Sub
 
     <Fact>
+    Public Sub AWideVideoLargerThanTheVideoLayerIsFittedIntoItWithItsRatioKept()
+        Dim video As String = Program.MakeMedia("video640x360.avi", 1, True, "640x360")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Program.ChooseVideo(w, video)
+                         ' The default layout's video layer is 45% of 800x600: 360x270.
+                         Assert.Equal(360, Proxy().OutputVideoWidth)
+                         Assert.InRange(Proxy().OutputVideoHeight, 1, 270)
+                         Assert.Equal(16 / 9, Proxy().OutputVideoWidth / Proxy().OutputVideoHeight, 1)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Step3PlaysTheFileOnATimelineThatSpansItWithTheCursorFollowing()
         Dim video As String = Program.MakeMedia("video3.avi", 3)
         Program.OnUi(Sub()

@@ -401,9 +401,10 @@ Public Class ApplicationProxy
         End With
 
         ' Only shrinks. A video that already fits keeps its size, and one that is too large is
-        ' fitted with its aspect ratio kept, e.g. 640 / 480 = 1.333.
+        ' fitted with its aspect ratio kept, e.g. 640 / 480 = 1.333. A video of a wider ratio than
+        ' the region takes the region's width, any other its height.
         If CInt(width) > presW Or CInt(height) > presH Then
-            mProject.EncodingJobProxy.SetResizeMode(presW, presH, True, width / height, False)
+            mProject.EncodingJobProxy.SetResizeMode(presW, presH, True, width / height, width / height > presW / presH)
         End If
 
         ResizeVideoLayer()
