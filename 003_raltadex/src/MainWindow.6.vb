@@ -264,6 +264,7 @@ Partial Public Class MainWindow
                 PublishRadioButton2.Checked = (lApp.PublicationTarget = Application.Project.PublicationType.Online)
                 ' The destination folder is editable only for online publishing.
                 PublishDestinationFolderTextBox.ReadOnly = (lApp.PublicationTarget = Application.Project.PublicationType.Local)
+                TwoPassCheckBox.Checked = lApp.EncodingJobProxy.EnableTwoPasses
                 ' Clip details and the presentation name are read back only while a project is open.
                 If lApp.ApplicationState.GetProperty(Application.ApplicationState.ItemType.Menu1, "SettingsEnabled") Then
                     PublishTextBox1.Text = lApp.GetClipInfo(Job.EncodingJob.ClipInfoType.Title)

@@ -136,6 +136,28 @@ Public Class EncodingTests
     End Sub
 
     <Fact>
+    Public Sub TheTwoPassBoxShowsTheProjectsValueAfterNewAndOpenAndThePublishUsesIt()
+        Dim folder As String = Program.NewFolder("encoding-twopass-box")
+        Dim file As String = Path.Combine(folder, "show.wtp")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = PrepareProject(folder)
+                         ApplicationProxy.GetInstance().SaveProjectAs(file)
+                         w.TwoPassCheckBox.Checked = True
+                         Program.Click(w.NewProject_Button)
+                         Assert.False(w.TwoPassCheckBox.Checked)
+
+                         ' Open's file dialog on the project, saved without two-pass.
+                         w.TwoPassCheckBox.Checked = True
+                         w.OpenFileDialog1.FileName = file
+                         GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog1, New Object() {New System.ComponentModel.CancelEventArgs})
+                         Assert.False(w.TwoPassCheckBox.Checked)
+                         Publish(w)
+                         Assert.Equal(New String() {"False"}, Job(w, "/j:job/j:enableTwoPass"))
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AProjectSavedAndOpenedAgainPublishesTheSameJob()
         Dim folder As String = Program.NewFolder("encoding-reopen")
         Dim file As String = Path.Combine(folder, "show.wtp")
