@@ -190,7 +190,7 @@ Public Class EncodingTests
                          Dim cancel As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEventHandler = Nothing
                          cancel = Sub(s, e)
                                       RemoveHandler w.AxHelixProducer1.OnProgress, cancel
-                                      w.BeginInvoke(New Action(Sub() Program.Click(w.mProgressBar.PersonalizedButton1)))
+                                      w.BeginInvoke(New Action(Sub() Program.MouseClick(w.mProgressBar.PersonalizedButton1)))
                                   End Sub
                          AddHandler w.AxHelixProducer1.OnProgress, cancel
                          Publish(w)
