@@ -69,7 +69,7 @@ Partial Public Class About
         Me.Name = "About"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = CType(appreader.GetValue("AboutItem.Text", GetType(System.String)), String)
+        Me.Text = CType(appreader.GetValue("AboutItem.Text", GetType(System.String)), String).Replace("&", "")
         Me.ResumeLayout(False)
 
     End Sub

@@ -366,7 +366,7 @@ Partial Public Class MainWindow
             If result = DialogResult.Yes Then
                 Me.VideoVideoPlane.DoStop()
                 Me.EventVideoPlane.DoStop()
-                ProjectSave()
+                If Not ProjectSave() Then Exit Sub
             ElseIf result = DialogResult.Cancel Then
                 Exit Sub
             End If
@@ -388,7 +388,7 @@ Partial Public Class MainWindow
             If result = DialogResult.Yes Then
                 Me.VideoVideoPlane.DoStop()
                 Me.EventVideoPlane.DoStop()
-                ProjectSave()
+                If Not ProjectSave() Then Exit Sub
             ElseIf result = DialogResult.Cancel Then
                 Exit Sub
             End If
@@ -398,7 +398,9 @@ Partial Public Class MainWindow
         Me.OpenFileDialog1.InitialDirectory = New clsFolderBrowser().getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False)
         ' Filter format is "description|pattern", so only .wtp files are listed.
         Me.OpenFileDialog1.Filter = Me.mAppConfiguration.GetValue("LoadDialog.Text", Type.GetType("System.String")) & "| *.wtp"
-        Me.OpenFileDialog1.ShowDialog()
+        ' The project loads in FileOk while the dialog is modal, when the window's buttons read
+        ' disabled, so the step buttons' states are set again once it has closed.
+        If Me.OpenFileDialog1.ShowDialog() = DialogResult.OK Then Me.SetPanelsAndPanelTabButtonsStates()
     End Sub
 
 

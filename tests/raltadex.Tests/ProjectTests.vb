@@ -12,6 +12,23 @@ Public Class ProjectTests
         GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, New Object() {New System.ComponentModel.CancelEventArgs})
     End Sub
 
+    ''' <summary>
+    ''' Once ShowDialog shows the file dialog, types the file name and presses its Open/Save button
+    ''' (or Cancel, with no file), as the user does while the dialog is modal.
+    ''' </summary>
+    Private Shared Function WhenShown(ByVal d As System.Windows.Forms.FileDialog, ByVal file As String) As Timer
+        Dim t As New Timer With {.Interval = 100}
+        Dim f As Func(Of String, Object) = Function(n) If(n = "form", GetType(CommonDialog), GetType(System.Windows.Forms.FileDialog)).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)
+        AddHandler t.Tick, Sub()
+                               If Not CType(f("form"), Form).Visible Then Return
+                               t.Stop()
+                               If file IsNot Nothing Then CType(f("fileNameComboBox"), ComboBox).Text = file
+                               CType(f(If(file Is Nothing, "cancelButton", "openSaveButton")), Button).PerformClick()
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
     ''' <summary>Adds what a dialog built at a time on the timeline, as the window's AddEmbedEvent does.</summary>
     Private Shared Sub AddAt(ByVal w As MainWindow, ByVal e As BaseEvent, ByVal time As Double)
         ApplicationProxy.GetInstance().CurrentPosition = time
@@ -191,6 +208,55 @@ Public Class ProjectTests
                          Assert.Equal(video, w.VideoFileTextBox.Text)
                          Assert.NotNull(w.BrowserVideo1.getTimeLine("ContentBottom"))
                          Assert.True(w.Step3Button.Enabled)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewAndOpenKeepTheProjectWhenItsSaveAsIsCancelled()
+        Dim other As String = Path.Combine(Program.NewFolder("project-keep"), "other.wtp")
+        Dim video As String = Program.MakeMedia("project.avi", 14)
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         FileOk(w.SaveFileDialog1, other)
+                         w.Close()
+                         w = Program.StartWindow()
+                         Dim app As ApplicationProxy = ApplicationProxy.GetInstance()
+                         Program.ChooseVideo(w, video)
+                         Dim url As URLEvent = New URLDialog().getCorrespondingEventInstance()
+                         url.Layer = Layer("ContentTopRight")
+                         AddAt(w, url, 1)
+                         Program.Answer = DialogResult.Yes
+                         ' Yes, then Cancel in Save as: neither a new project nor the chosen one replaces it.
+                         For Each b As Control In New Control() {w.NewProject_Button, w.LoadProject_Button}
+                             Using s As Timer = WhenShown(w.SaveFileDialog1, Nothing), o As Timer = WhenShown(w.OpenFileDialog1, other)
+                                 Program.Click(b)
+                             End Using
+                             Assert.Equal(video, app.VideoFileName)
+                             Assert.Equal(1, app.Events.Count)
+                         Next
+                         Program.Answer = DialogResult.No
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OpenThroughTheDialogLeavesStep2ReadyForStep3()
+        Dim file As String = Path.Combine(Program.NewFolder("project-open"), "a.wtp")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Program.ChooseVideo(w, Program.MakeMedia("project.avi", 14))
+                         FileOk(w.SaveFileDialog1, file)
+                         w.Close()
+                         w = Program.StartWindow()
+                         WhenShown(w.OpenFileDialog1, file)
+                         Program.Click(w.LoadProject_Button)
+                         Assert.Equal(file, ApplicationProxy.GetInstance().Filename)
+                         Assert.True(w.Step2Panel.Visible)
+                         Assert.True(w.Step2Button.Pushed)
+                         Assert.True(w.Next_Step3Button.Enabled)
+                         Program.Click(w.Next_Step3Button)
+                         Assert.True(w.Step3Panel.Visible)
                          w.Close()
                      End Sub)
     End Sub
