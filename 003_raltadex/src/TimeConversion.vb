@@ -11,6 +11,7 @@ Public Module TimeConversion
 
         Dim milli As Integer = CInt(Math.Floor(t))
         Dim cent As Integer = CInt((t - milli) * 100)
+        If cent >= 100 Then cent = 99
 
         Dim hr As Integer = CInt(Math.Floor(milli / 3600))
         Dim min As Integer = CInt(Math.Floor((milli - 3600 * hr) / 60))

@@ -568,10 +568,21 @@ Public Class EventTests
                          Invoke(key, "Key_MouseDown", key, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
                          Invoke(key, "Key_MouseUp", key, New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
                          Assert.Same(Named("js1"), App.Events.CurrentEvent)
-                         ' A row of the list.
-                         w.EventListGrid1.DataGrid1.CurrentRowIndex = 2
+                         ' A click on a row of the list; in the list, Right keeps that row, Down and Up step from it.
+                         Dim grid As DataGrid = w.EventListGrid1.DataGrid1
+                         Dim cell As Rectangle = grid.GetCellBounds(1, 3)
+                         Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0))
+                         Assert.Same(Named("js2"), App.Events.CurrentEvent)
+                         Program.PressKey(grid, Keys.Right)
+                         Assert.Same(Named("js2"), App.Events.CurrentEvent)
+                         Program.PressKey(grid, Keys.Down)
                          Assert.Same(Named("js3"), App.Events.CurrentEvent)
-                         ' Up goes to the previous event, Down to the next.
+                         Program.PressKey(grid, Keys.Up)
+                         Assert.Same(Named("js2"), App.Events.CurrentEvent)
+                         Program.PressKey(grid, Keys.Down)
+                         System.Windows.Forms.Application.DoEvents()
+                         Assert.True(grid.IsSelected(2))
+                         ' Elsewhere, Up goes to the previous event, Down to the next.
                          Program.PressKey(w, Keys.Up)
                          Assert.Same(Named("js2"), App.Events.CurrentEvent)
                          Program.PressKey(w, Keys.Up)

@@ -83,10 +83,12 @@ Public Module Program
     End Sub
 
     ''' <summary>
-    ''' Presses a key on a window as the message loop does: the form first processes it as a
+    ''' Presses a key on a window, or on the control that has the focus, as the message loop does:
+    ''' the messages before it are handled first; the control and its form first process it as a
     ''' command or dialog key, and only an unprocessed key raises KeyDown.
     ''' </summary>
-    Public Sub PressKey(ByVal w As Form, ByVal k As Keys)
+    Public Sub PressKey(ByVal w As Control, ByVal k As Keys)
+        System.Windows.Forms.Application.DoEvents()
         Dim m As Message = Message.Create(w.Handle, &H100, New IntPtr(CInt(k)), IntPtr.Zero)
         If Not w.PreProcessMessage(m) Then GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w, New Object() {New KeyEventArgs(k)})
     End Sub

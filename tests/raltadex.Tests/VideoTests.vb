@@ -344,7 +344,7 @@ Public Class VideoTests
                          overlay.Name = "Overlay"
                          overlay.File = New raltadex.fileutil.LocalFile
                          overlay.File.Path = video
-                         overlay.Length = 1
+                         overlay.Length = 0.999
                          Handler(w, "AddEmbedEvent", overlay)
                          Pump(100)
 
@@ -365,6 +365,11 @@ Public Class VideoTests
 
                          Dim list As System.Data.DataView = CType(w.EventListGrid1.DataGrid1.DataSource, System.Data.DataView)
                          Assert.Equal(New String() {"Top", "Overlay", "Bottom"}, list.Cast(Of System.Data.DataRowView)().Select(Function(r) CType(r(0), BaseEvent).Name).ToArray())
+                         ' Each row has its type's icon; the overlay's 0.999 s is shown with 99 hundredths.
+                         For i As Integer = 0 To 2
+                             Assert.NotNull(w.EventListGrid1.MyGetImageStreamForRow(i))
+                         Next
+                         Assert.Equal("00:00:00:99", list(1)("EventLength"))
                          w.Close()
                      End Sub)
     End Sub

@@ -79,6 +79,9 @@ Public Class EventListGrid
         Me.DataGrid1.DataSource = CreateDataSource()
 
         If mSelectedIndex > -1 Then
+            ' The new rows put the grid's current row back to 0. The selected row is made current
+            ' once the grid's own cell change, during which it ignores a new current cell, is over.
+            If Me.DataGrid1.IsHandleCreated Then Me.DataGrid1.BeginInvoke(New MethodInvoker(AddressOf SelectCurrentRow))
             Me.DataGrid1.Select(mSelectedIndex)
 
         End If
@@ -86,6 +89,13 @@ Public Class EventListGrid
         Me.Invalidate()
     End Sub
 
+    Private Sub SelectCurrentRow()
+        ' The highlight is set again too, as a key in the grid clears it after the rebuild.
+        If mSelectedIndex > -1 Then
+            Me.DataGrid1.CurrentRowIndex = mSelectedIndex
+            Me.DataGrid1.Select(mSelectedIndex)
+        End If
+    End Sub
 
 #End Region
 
@@ -277,11 +287,11 @@ Public Class EventListGrid
 	End Function
 
 	''' <summary>
-	''' This fires on any cell change, including a move to another column of the same row, so
-	''' handlers can receive the same event more than once.
+	''' A change within the selected event's row (another column, or the row made current again
+	''' after a rebuild) raises nothing.
 	''' </summary>
 	Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
-		RaiseEvent topChanged(CType(CType(Me.DataGrid1.DataSource, DataView).Item(Me.DataGrid1.CurrentRowIndex).Item(0), raltadex.Events.BaseEvent))
+		If Me.DataGrid1.CurrentRowIndex <> mSelectedIndex Then RaiseEvent topChanged(CType(CType(Me.DataGrid1.DataSource, DataView).Item(Me.DataGrid1.CurrentRowIndex).Item(0), raltadex.Events.BaseEvent))
 	End Sub
 
 	Private Sub EventList_Load()
