@@ -148,8 +148,7 @@ Public Class EncodingTests
 
                          ' Open's file dialog on the project, saved without two-pass.
                          w.TwoPassCheckBox.Checked = True
-                         w.OpenFileDialog1.FileName = file
-                         GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog1, New Object() {New System.ComponentModel.CancelEventArgs})
+                         Program.ChooseFile(w.OpenFileDialog1, file)
                          Assert.False(w.TwoPassCheckBox.Checked)
                          Publish(w)
                          Assert.Equal(New String() {"False"}, Job(w, "/j:job/j:enableTwoPass"))

@@ -112,14 +112,6 @@ Public Class EventTests
         EndDialog(lc)
     End Sub
 
-    ''' <summary>A file dialog's OK on the given file; returns whether it was refused.</summary>
-    Private Function ChooseFile(ByVal dialog As OpenFileDialog, ByVal file As String) As Boolean
-        Dim args As New System.ComponentModel.CancelEventArgs
-        dialog.FileName = file
-        GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", Flags).Invoke(dialog, New Object() {args})
-        Return args.Cancel
-    End Function
-
     Private Function MakeFile(ByVal name As String, ByVal content As String) As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)
         Directory.CreateDirectory(Path.GetDirectoryName(file))

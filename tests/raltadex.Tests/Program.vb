@@ -72,9 +72,16 @@ Public Module Program
 
     ''' <summary>Chooses a video or audio file with step 2's file dialog, as its OK button does.</summary>
     Public Sub ChooseVideo(ByVal w As MainWindow, ByVal file As String)
-        w.OpenFileDialog2.FileName = file
-        GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w.OpenFileDialog2, New Object() {New System.ComponentModel.CancelEventArgs})
+        ChooseFile(w.OpenFileDialog2, file)
     End Sub
+
+    ''' <summary>A file dialog's OK on the given file: its FileOk handlers run, as after ShowDialog; returns whether it was refused.</summary>
+    Public Function ChooseFile(ByVal dialog As System.Windows.Forms.FileDialog, ByVal file As String) As Boolean
+        Dim args As New System.ComponentModel.CancelEventArgs
+        dialog.FileName = file
+        GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, New Object() {args})
+        Return args.Cancel
+    End Function
 
     ''' <summary>Clicks a control as the mouse would: its Click handlers run.</summary>
     Public Sub Click(ByVal c As Control)

@@ -6,12 +6,6 @@ Imports raltadex.Layout
 
 Public Class ProjectTests
 
-    ''' <summary>A file dialog's OK on a file name: its FileOk handlers run, as after ShowDialog.</summary>
-    Private Shared Sub FileOk(ByVal d As System.Windows.Forms.FileDialog, ByVal file As String)
-        d.FileName = file
-        GetType(System.Windows.Forms.FileDialog).GetMethod("OnFileOk", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, New Object() {New System.ComponentModel.CancelEventArgs})
-    End Sub
-
     ''' <summary>
     ''' Once ShowDialog shows the file dialog, types the file name and presses its Open/Save button
     ''' (or Cancel, with no file), as the user does while the dialog is modal.
@@ -58,7 +52,7 @@ Public Class ProjectTests
                          Choose(w.Videoblog_LayoutRadioButton3)
                          Choose(w.x1024x768_LayoutRadioButton)
                          Program.ChooseVideo(w, video)
-                         FileOk(w.SaveFileDialog1, file)
+                         ChooseFile(w.SaveFileDialog1, file)
                          IO.File.Delete(file)
 
                          Program.Answer = DialogResult.Cancel
@@ -158,11 +152,11 @@ Public Class ProjectTests
                          Assert.Equal(11, app.Events.Count)
                          app.CurrentEvent = pdf
                          Dim videoRegion As Rectangle = Layer("Audio/Video").Region
-                         FileOk(w.SaveFileDialog1, file)
+                         ChooseFile(w.SaveFileDialog1, file)
                          w.Close()
 
                          w = Program.StartWindow()
-                         FileOk(w.OpenFileDialog1, file)
+                         ChooseFile(w.OpenFileDialog1, file)
                          app = ApplicationProxy.GetInstance()
                          Assert.Empty(Program.Messages)
                          Assert.Equal(file, app.Filename)
@@ -218,7 +212,7 @@ Public Class ProjectTests
         Dim video As String = Program.MakeMedia("project.avi", 14)
         Program.OnUi(Sub()
                          Dim w As MainWindow = Program.StartWindow()
-                         FileOk(w.SaveFileDialog1, other)
+                         ChooseFile(w.SaveFileDialog1, other)
                          w.Close()
                          w = Program.StartWindow()
                          Dim app As ApplicationProxy = ApplicationProxy.GetInstance()
@@ -246,7 +240,7 @@ Public Class ProjectTests
         Program.OnUi(Sub()
                          Dim w As MainWindow = Program.StartWindow()
                          Program.ChooseVideo(w, Program.MakeMedia("project.avi", 14))
-                         FileOk(w.SaveFileDialog1, file)
+                         ChooseFile(w.SaveFileDialog1, file)
                          w.Close()
                          w = Program.StartWindow()
                          WhenShown(w.OpenFileDialog1, file)
@@ -276,12 +270,12 @@ Public Class ProjectTests
                          Dim online As URLEvent = New URLDialog().getCorrespondingEventInstance()
                          online.Name = "online" : online.File.URL = "http://example.org/" : online.Layer = Layer("ContentBottomLeft")
                          AddAt(w, online, 3)
-                         FileOk(w.SaveFileDialog1, file)
+                         ChooseFile(w.SaveFileDialog1, file)
                          w.Close()
                          IO.File.Delete(gone)
 
                          w = Program.StartWindow()
-                         FileOk(w.OpenFileDialog1, file)
+                         ChooseFile(w.OpenFileDialog1, file)
                          Dim app As ApplicationProxy = ApplicationProxy.GetInstance()
                          Assert.Single(Program.Messages)
                          Assert.StartsWith("Some files of the project are missing", Program.Messages(0))
@@ -381,7 +375,7 @@ Public Class ProjectTests
         Dim file As String = Path.Combine(Program.NewFolder("project-quit"), "a.wtp")
         Program.OnUi(Sub()
                          Dim w As MainWindow = Program.StartWindow()
-                         FileOk(w.SaveFileDialog1, file)
+                         ChooseFile(w.SaveFileDialog1, file)
                          IO.File.Delete(file)
 
                          Program.Answer = DialogResult.Cancel
