@@ -342,8 +342,10 @@ Public Class EventTests
                          AddText(w, "text1", 1)
                          MoveCursor(w, 2)
                          Add(Of TextHilightDialog)(w, HILIGHT, Sub(d)
-                                             ' The texts shown at the cursor are listed; choosing one shows it.
-                                             Invoke(d, "HilightTextEventListGrid_topChanged", Named("text1"))
+                                             ' The texts shown at the cursor are listed; a click on one, the only and current one here, shows it.
+                                             Dim grid As DataGrid = d.HilightTextEventListGrid.DataGrid1
+                                             Dim cell As Rectangle = grid.GetCellBounds(0, 3)
+                                             Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0))
                                              Assert.True(d.HilightTextButton2.Enabled)
                                              Dim view As TextBox = d.HilightTextWebBrowser.Controls(0)
                                              view.SelectionStart = view.Text.IndexOf("big")
@@ -405,8 +407,9 @@ Public Class EventTests
                          MoveCursor(w, 1)
                          AddJavascript(w, "js1")
                          MoveCursor(w, 3)
+                         ' Right, pressed where the focus is, moves the cursor by 0.05 s.
                          For i As Integer = 1 To 20
-                             Invoke(w, "keyPressed", w, New KeyEventArgs(Keys.Right))
+                             Program.PressKey(Program.FocusedControl(w), Keys.Right)
                          Next
                          EditCurrent(Of CallJavascriptDialog)(w, Sub(d) Program.Click(d.CallJavascriptButton1))
                          ' The Add button's steps up to its chooser, which is shown already, so its ShowDialog refuses.

@@ -113,6 +113,17 @@ Public Module Program
         If Not w.PreProcessMessage(m) Then GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(w, New Object() {New KeyEventArgs(k)})
     End Sub
 
+    ''' <summary>The control that the message loop hands a key to once the messages before it are handled: the one in w that has the focus, or w.</summary>
+    Public Function FocusedControl(ByVal w As Control) As Control
+        System.Windows.Forms.Application.DoEvents()
+        Dim c As Control = w
+        Do
+            Dim inner As Control = c.Controls.Cast(Of Control)().FirstOrDefault(Function(k) k.ContainsFocus)
+            If inner Is Nothing Then Return c
+            c = inner
+        Loop
+    End Function
+
     ''' <summary>A short test clip made with ffmpeg: a video with sound (320x240 unless size is given), or sound only.</summary>
     Public Function MakeMedia(ByVal name As String, ByVal seconds As Integer, Optional ByVal withVideo As Boolean = True, Optional ByVal size As String = "320x240") As String
         Dim file As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)

@@ -90,9 +90,13 @@ Public Class EventListGrid
     End Sub
 
     Private Sub SelectCurrentRow()
-        ' The highlight is set again too, as a key in the grid clears it after the rebuild.
-        If mSelectedIndex > -1 Then
+        ' Only while the list has the focus: a current cell takes the focus, and with it the
+        ' window's arrow keys. The row, already the selected event, raises no topChanged. The
+        ' highlight is set again too, as a key in the grid clears it after the rebuild.
+        If mSelectedIndex > -1 And Me.DataGrid1.ContainsFocus Then
+            RemoveHandler Me.DataGrid1.CurrentCellChanged, AddressOf DataGrid1_CurrentCellChanged
             Me.DataGrid1.CurrentRowIndex = mSelectedIndex
+            AddHandler Me.DataGrid1.CurrentCellChanged, AddressOf DataGrid1_CurrentCellChanged
             Me.DataGrid1.Select(mSelectedIndex)
         End If
     End Sub
@@ -287,11 +291,11 @@ Public Class EventListGrid
 	End Function
 
 	''' <summary>
-	''' A change within the selected event's row (another column, or the row made current again
-	''' after a rebuild) raises nothing.
+	''' This fires on any cell change, including a move to another column of the same row, so
+	''' handlers can receive the same event more than once.
 	''' </summary>
 	Private Sub DataGrid1_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGrid1.CurrentCellChanged
-		If Me.DataGrid1.CurrentRowIndex <> mSelectedIndex Then RaiseEvent topChanged(CType(CType(Me.DataGrid1.DataSource, DataView).Item(Me.DataGrid1.CurrentRowIndex).Item(0), raltadex.Events.BaseEvent))
+		RaiseEvent topChanged(CType(CType(Me.DataGrid1.DataSource, DataView).Item(Me.DataGrid1.CurrentRowIndex).Item(0), raltadex.Events.BaseEvent))
 	End Sub
 
 	Private Sub EventList_Load()
