@@ -238,7 +238,7 @@ Public Class EventChooser
             End If
 
 
-            Me.AdvancedEventButton1.Enabled = _
+            Me.HilightTextEventButton.Enabled = _
             A.ApplicationState.GetProperty(Application.ApplicationState.ItemType.EventChooser, "HilightTextEnabled")
 
         End If

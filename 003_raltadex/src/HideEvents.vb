@@ -1,13 +1,12 @@
 ''' <summary>
-''' The three hide classes add nothing to HideEvent; all of their copy constructors take a
-''' HideMultimediaEvent.
+''' The three hide classes add nothing to HideEvent; each copy constructor takes its own type.
 ''' </summary>
 Public Class HideTextEvent
     Inherits Events.HideEvent
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Sub New(ByVal he As HideMultimediaEvent)
+    Public Sub New(ByVal he As HideTextEvent)
         MyBase.New(he)
     End Sub
 End Class
@@ -16,7 +15,7 @@ Public Class HideUrlEvent
     Public Sub New()
         MyBase.New()
     End Sub
-    Public Sub New(ByVal he As HideMultimediaEvent)
+    Public Sub New(ByVal he As HideUrlEvent)
         MyBase.New(he)
     End Sub
 End Class

@@ -1,8 +1,7 @@
 Imports Microsoft.VisualBasic
 
 ''' <summary>
-''' The hide dialogs differ only in the event type they create. The URL and text variants cast
-''' the copy source to HideMultimediaEvent, so copying requires that type or a subclass of it.
+''' The hide dialogs differ only in the event type they create and copy.
 ''' </summary>
 Public Class HideUrlEventDialog
 
@@ -17,7 +16,7 @@ Public Class HideUrlEventDialog
     End Function
 
     Public Overrides Function getCorrespondingEventInstance(ByVal e As Events.BaseEvent) As Object
-        Return New HideUrlEvent(CType(e, HideMultimediaEvent))
+        Return New HideUrlEvent(CType(e, HideUrlEvent))
     End Function
 
 End Class
@@ -35,7 +34,7 @@ Public Class HideTextEventDialog
     End Function
 
     Public Overrides Function getCorrespondingEventInstance(ByVal e As Events.BaseEvent) As Object
-        Return New HideTextEvent(CType(e, HideMultimediaEvent))
+        Return New HideTextEvent(CType(e, HideTextEvent))
     End Function
 
 End Class

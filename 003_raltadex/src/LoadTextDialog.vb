@@ -45,7 +45,7 @@ Partial Public Class LoadTextDialog
             LoadTextTextBox4.Text = mEventNamePrefix + Application.ApplicationProxy.GetInstance().Events.Count.ToString("D4")
         End If
 
-        If Not LoadTextButton4.Enabled Then
+        If LoadTextTextBox2.Text = "" Then
             LoadTextButton4.Enabled = False
         End If
     End Sub

@@ -338,9 +338,14 @@ Public Class EventTests
     Public Sub HighlightMarksTheSelectionOfAShownText()
         Program.OnUi(Sub()
                          Dim w As MainWindow = StartOnStep3()
+                         ' The chooser offers a highlight only where a text is shown.
+                         App.UpdateEventChooserState(App.CurrentPosition)
+                         Assert.False(Chooser(w).HilightTextEventButton.Enabled)
                          MoveCursor(w, 1)
                          AddText(w, "text1", 1)
                          MoveCursor(w, 2)
+                         App.UpdateEventChooserState(App.CurrentPosition)
+                         Assert.True(Chooser(w).HilightTextEventButton.Enabled)
                          Add(Of TextHilightDialog)(w, HILIGHT, Sub(d)
                                              ' The texts shown at the cursor are listed; a click on one, the only and current one here, shows it.
                                              Dim grid As DataGrid = d.HilightTextEventListGrid.DataGrid1
@@ -362,6 +367,13 @@ Public Class EventTests
                          Assert.Equal("<html><head><title>t</title></head><body><p>Hello <b><span name='" & h.Name & "' id='" & h.Name & "'>big</span></b> world</p></body></html>", html)
                          w.Close()
                      End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EventDialogsCopyAnEventAsItsOwnType()
+        Assert.IsType(Of HilightTextEvent)(New FileDialog.HilightTextDialog().getCorrespondingEventInstance(New HilightTextEvent))
+        Assert.IsType(Of HideUrlEvent)(New HideUrlEventDialog().getCorrespondingEventInstance(New HideUrlEvent))
+        Assert.IsType(Of HideTextEvent)(New HideTextEventDialog().getCorrespondingEventInstance(New HideTextEvent))
     End Sub
 
     <Fact>

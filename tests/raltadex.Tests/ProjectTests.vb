@@ -256,6 +256,27 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub AFileOfANewerFormatIsNotOpenedNorTakenAsTheProjectFile()
+        Dim file As String = Path.Combine(Program.NewFolder("project-newer"), "a.wtp")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         ChooseFile(w.SaveFileDialog1, file)
+                         w.Close()
+                         IO.File.WriteAllText(file, IO.File.ReadAllText(file).Replace(">1.0<", ">2.0<"))
+                         ' Started with it or opened, the file is refused with the load error, and a save will not overwrite it.
+                         w = Program.StartWindow(file)
+                         Assert.Single(Program.Messages)
+                         Assert.NotEqual(file, ApplicationProxy.GetInstance().Filename)
+                         w.Close()
+                         w = Program.StartWindow()
+                         ChooseFile(w.OpenFileDialog1, file)
+                         Assert.Single(Program.Messages)
+                         Assert.NotEqual(file, ApplicationProxy.GetInstance().Filename)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OpenReportsAndDropsAnEventWhoseLocalFileIsMissing()
         Dim dir As String = Program.NewFolder("project-missing")
         Dim file As String = Path.Combine(dir, "a.wtp")

@@ -222,8 +222,7 @@ Public Class ApplicationProxy
         Dim f As FileIOReader = New WebTvProducerXmlFileIOReader(filename)
 
         ' Only files whose version is not above CURRENT_FILE_FORMAT_VERSION are read into a new
-        ' Project. Otherwise the current project stays in place while the filename, layout builder
-        ' and state below are still updated.
+        ' Project. Otherwise the load fails and the current project keeps its filename.
         If f.ReadProperty("FileFormatVersion") <= CURRENT_FILE_FORMAT_VERSION Then
 
 
@@ -238,6 +237,9 @@ Public Class ApplicationProxy
             f.SetReadParentElement()
             f.Close()
 
+        Else
+            f.Close()
+            Throw New NotSupportedException(filename)
         End If
 
 

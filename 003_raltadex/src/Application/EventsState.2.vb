@@ -13,7 +13,7 @@ Namespace Application
 
         Public Sub New(ByRef AppState As ApplicationState, ByRef Obs As Observer)
             MyBase.New(AppState, Obs)
-            Me.mState = New IncrustImageStateInitial
+            Me.mState = New EventsStateInitial
         End Sub
 
         ''' <summary>

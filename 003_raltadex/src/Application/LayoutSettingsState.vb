@@ -29,7 +29,7 @@ Public Class LayoutSettingsState
 
         Select Case S
             Case LayoutSettingsStateType.Initial
-                mState = New Menu1StateInitial
+                mState = New LayoutSettingsStateInitial
         End Select
 
         mObserver.UpdateItem(ApplicationState.ItemType.LayoutSettings)

@@ -33,7 +33,7 @@ Public Class PublicationServerSettingsState
 
     Public Sub New(ByRef AppState As ApplicationState, ByRef Obs As Observer)
         MyBase.New(AppState, Obs)
-        mState = New VideoSettingsStateInitial
+        mState = New PublicationServerSettingsStateWebServer
     End Sub
 
     ''' <summary>

@@ -30,7 +30,7 @@ Public Class PublicationSettingsState
 
         Select Case S
             Case PublicationSettingsStateType.Initial
-                mState = New VideoSettingsStateInitial
+                mState = New PublicationSettingsStateInitial
         End Select
 
         mObserver.UpdateItem(ApplicationState.ItemType.PublicationSettings)

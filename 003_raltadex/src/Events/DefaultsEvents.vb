@@ -322,5 +322,8 @@ Namespace Events
         Public Sub New()
             MyBase.New()
         End Sub
+        Public Sub New(ByVal e As HilightTextEvent)
+            MyBase.New(e)
+        End Sub
     End Class
 End Namespace

@@ -5,8 +5,7 @@ Namespace FileDialog
 
 
     ''' <summary>
-    ''' Only the parameterless factory is overridden. Copying uses JavascriptDialog's overload and
-    ''' therefore yields a JavascriptEvent.
+    ''' Keeps JavascriptDialog's properties but creates and copies HilightTextEvent.
     ''' </summary>
     <Serializable()> _
     Public Class HilightTextDialog
@@ -18,6 +17,9 @@ Namespace FileDialog
 
         Public Overrides Function getCorrespondingEventInstance() As Object
             Return New HilightTextEvent()
+        End Function
+        Public Overrides Function getCorrespondingEventInstance(ByVal e As BaseEvent) As Object
+            Return New HilightTextEvent(CType(e, HilightTextEvent))
         End Function
 
 
