@@ -231,6 +231,7 @@ Partial Public Class MainWindow
                         VideoVideoPlane.fileName = previousName
                     End If
                 Else
+                    VideoVideoPlane.fileName = previousName
                     Throw New Exception("")
                 End If
             End If

@@ -147,6 +147,7 @@ Public Class VideoTests
                          Program.ChooseVideo(w, unreadable)
                          Assert.Equal(2, Program.Messages.Count)
                          Assert.Equal(video, Proxy().VideoFileName)
+                         Assert.Equal(video, w.VideoVideoPlane.fileName)
                          w.Close()
                      End Sub)
     End Sub
