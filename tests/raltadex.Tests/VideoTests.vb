@@ -350,6 +350,7 @@ Public Class VideoTests
                          Seek(w, 0.5)
                          cursorX("Top") = bv.Cursor1.Left + bv.Cursor1.Width \ 2
                          AddUrlEvent(w, "Top", "ContentTopRight")
+                         Dim first As Key = bv.Controls.OfType(Of Key)().Single()
                          Seek(w, 2)
                          cursorX("Bottom") = bv.Cursor1.Left + bv.Cursor1.Width \ 2
                          AddUrlEvent(w, "Bottom", "ContentBottomLeft")
@@ -368,6 +369,8 @@ Public Class VideoTests
                          Dim rows As New Generic.Dictionary(Of String, Control) From {{"Top", bv.Timeline2}, {"Bottom", bv.Timeline4}, {"Overlay", bv.Timeline5}}
                          Dim keys As Generic.List(Of Key) = bv.Controls.OfType(Of Key)().ToList()
                          Assert.Equal(3, keys.Count)
+                         ' Each added event rebuilds the keys; the ones taken off are released.
+                         Assert.True(first.IsDisposed)
                          For Each k As Key In keys
                              Dim name As String = k.BaseEvent.Name
                              Dim row As Control = rows(name)

@@ -124,9 +124,13 @@ Public Class KeyFactory
 
     Public Sub DeleteKeys()
         Dim b As IEnumerator = _parentForm.Controls.GetEnumerator()
+        Dim k As Control
         While b.MoveNext()
             If TypeOf b.Current Is Key Then
-                _parentForm.Controls.Remove(CType(b.Current, Control))
+                ' Current reads the live collection, so after Remove it is the next control.
+                k = CType(b.Current, Control)
+                _parentForm.Controls.Remove(k)
+                k.Dispose()
             End If
         End While
         ' Cleared so a removed control is never taken as the selected key.
