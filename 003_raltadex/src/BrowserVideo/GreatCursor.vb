@@ -184,7 +184,7 @@ Public Class GreatCursor
             Me.Invalidate()
             Me.Refresh()
 
-            ' Outside 0..maxValue this stops in the debugger, and valueProp keeps its last value.
+            ' Outside minValue..maxValue valueProp keeps its last value.
             valueProp = getLessCheckedTimelineValue(Me.Left, Me.Width)
 
             RaiseEvent valueChanged(valueProp, 0, 0)
@@ -241,10 +241,8 @@ Public Class GreatCursor
         End If
         PositionValue = (xPosition - leftBound) / (rightBound - leftBound)
         Value = minValProp + (maxValProp - minValProp) * PositionValue
-        If (Value >= 0 And Value <= maxValProp) Then
+        If (Value >= minValProp And Value <= maxValProp) Then
             valueProp = Value
-        Else
-            Stop
         End If
         SetLRBounds(dummy, Me.Width)
         Return valueProp
@@ -310,10 +308,12 @@ Public Class GreatCursor
         Dim rotatedtext As String
         Dim x As Single
         rotatedtext = TimeConversion.formatTime(valueProp)
-        x = CType(Me.Left - e.Graphics.MeasureString(rotatedtext, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
+        x = CType(CursorIcon.Left - e.Graphics.MeasureString(rotatedtext, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
         e.Graphics.TranslateTransform(x, CursorIcon.Top + CursorIcon.Height)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-        e.Graphics.DrawString(rotatedtext, Me.Font, New SolidBrush(Me.ForeColor), 0, 0)
+        Using b As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(rotatedtext, Me.Font, b, 0, 0)
+        End Using
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
