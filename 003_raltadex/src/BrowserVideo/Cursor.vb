@@ -230,7 +230,9 @@ Public Class Cursor
         x = CType(CursorIcon.Left - e.Graphics.MeasureString(rotatedtext, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
         e.Graphics.TranslateTransform(x, CursorIcon.Top + CursorIcon.Height)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
-        e.Graphics.DrawString(rotatedtext, Me.Font, New SolidBrush(Me.ForeColor), 0, 0)
+        Using b As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(rotatedtext, Me.Font, b, 0, 0)
+        End Using
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick

@@ -246,8 +246,9 @@ Public Class RedCursor
         e.Graphics.TranslateTransform(xPosition, Me.CursorIcon.Top - e.Graphics.MeasureString(tempTime, Me.Font).Height)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         e.Graphics.TextContrast = 10
-        e.Graphics.DrawString(tempTime, Me.Font, New SolidBrush(Color.Red), 0, 0)
-        Dim b As New SolidBrush(Color.Red)
+        Using b As New SolidBrush(Color.Red)
+            e.Graphics.DrawString(tempTime, Me.Font, b, 0, 0)
+        End Using
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick

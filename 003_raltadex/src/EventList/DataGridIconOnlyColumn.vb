@@ -23,10 +23,14 @@ Namespace EventList
 
                 g.FillRectangle(backBrush, bounds)
 
-                g.FillRectangle(New SolidBrush(Color.White), bounds)
+                Using b As New SolidBrush(Color.White)
+                    g.FillRectangle(b, bounds)
+                End Using
 
 
-                g.DrawIconUnstretched(_getIconStream(rowNum), bounds)
+                Using rowIcon As Icon = _getIconStream(rowNum)
+                    g.DrawIconUnstretched(rowIcon, bounds)
+                End Using
 
 
             Catch ex As Exception
