@@ -120,8 +120,9 @@ Public Class Timeline
         '		Given Time In Double [hr].[min][sec]
         '		Returns Corresponding Coordinate On Panel
 
-        If time < beginTimeProp Or time > endTimeProp Then
-            ' -1 means outside the range; both ends count as inside.
+        If time < beginTimeProp Or time > endTimeProp Or beginTimeProp = endTimeProp Then
+            ' -1 means outside the range; both ends count as inside. An empty range has no
+            ' position.
             getPos = -1
             Exit Function
         End If
