@@ -231,6 +231,7 @@ Partial Public Class MainWindow
                         VideoVideoPlane.fileName = previousName
                     End If
                 Else
+                    VideoVideoPlane.fileName = previousName
                     Throw New Exception("")
                 End If
             End If
@@ -714,6 +715,7 @@ Partial Public Class MainWindow
 
         ' if the event is out of video, we are done
         If Math.Abs(currentTime + length) >= manager.VideoFileLength Then isMovingToTheRight = False
+        If currentTime < 0 Then isMovingToTheLeft = False
 
         ' Check if the event is moving over an url or an incrustation
 
