@@ -123,25 +123,25 @@ Public Class PointImageDialog
             imgwid = imgbmp.Width
             imghgt = imgbmp.Height
             ' Scales only when the image exceeds the layer region in either direction. Example:
-            ' region 400x300, image 800x400 (aspect 2): 400*2 > 300, so width 600, scale 400/600,
+            ' region 400x300, image 800x400 (aspect 2): 300*2 > 400, so width 600, scale 400/600,
             ' giving 400x200.
             If (imgwid > layer.Region.Width Or imghgt > layer.Region.Height) Then
                 If imgasp > 1 Then
-                    If layer.Region.Width * imgasp > layer.Region.Height Then
+                    If layer.Region.Height * imgasp > layer.Region.Width Then
                         imgwid = layer.Region.Height * imgasp
                         imgscale = layer.Region.Width / imgwid
                         imgwid = layer.Region.Width
                         imghgt = imgscale * layer.Region.Height
                     Else
-                        imgwid = layer.Region.Width
-                        imghgt = imgwid * imgasp
+                        imghgt = layer.Region.Height
+                        imgwid = imghgt * imgasp
                     End If
                 Else
                     If layer.Region.Height * imgasp > layer.Region.Width Then
-                        imghgt = layer.Region.Width * imgasp
-                        imgscale = layer.Region.Height / imghgt
-                        imghgt = layer.Region.Height
-                        imgwid = imgscale * layer.Region.Width
+                        imgwid = layer.Region.Height * imgasp
+                        imgscale = layer.Region.Width / imgwid
+                        imgwid = layer.Region.Width
+                        imghgt = imgscale * layer.Region.Height
                     Else
                         imghgt = layer.Region.Height
                         imgwid = imghgt * imgasp

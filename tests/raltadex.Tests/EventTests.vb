@@ -6,7 +6,7 @@ Public Class EventTests
 
     Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
     ' Chooser entries (EventChooser.InitializeDialogBox).
-    Private Const JS As Integer = 0, URL As Integer = 1, INCRUST As Integer = 2, FLASH As Integer = 3, IMAGE As Integer = 4, PDF As Integer = 5, TEXT As Integer = 6, INCRUSTTEXT As Integer = 7, HILIGHT As Integer = 9
+    Private Const JS As Integer = 0, URL As Integer = 1, INCRUST As Integer = 2, FLASH As Integer = 3, IMAGE As Integer = 4, PDF As Integer = 5, TEXT As Integer = 6, INCRUSTTEXT As Integer = 7, POINT As Integer = 8, HILIGHT As Integer = 9
 
 #Region "Helpers"
 
@@ -696,6 +696,44 @@ Public Class EventTests
                          Assert.Equal("page", CType(Named("Hidepage"), HideEvent).getHiddenEventName())
                          Assert.Equal(6.0, Named("Hidepage").Begin, 2)
                          Assert.Empty(Program.Messages)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PointDialogShowsAnImageFittedToItsLayerKeepingItsShape()
+        ' A wide image on a tall layer and a tall one on a narrow layer (layers in percent of the page).
+        Dim images() As Size = {New Size(400, 200), New Size(100, 400)}
+        Dim regions() As Rectangle = {New Rectangle(0, 0, 10, 50), New Rectangle(20, 0, 5, 50)}
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         For i As Integer = 0 To 1
+                             Dim img As ImageEvent = New FileDialog.ImageDialog().getCorrespondingEventInstance()
+                             img.Name = "image" & i
+                             img.File.Path = Path.Combine(Path.GetTempPath(), "raltadex-tests", "wide-or-tall" & i & ".png")
+                             Using b As New Bitmap(images(i).Width, images(i).Height)
+                                 b.Save(img.File.Path, Imaging.ImageFormat.Png)
+                             End Using
+                             img.Layer = App.DefaultLayout.current.GetLayerByName(LayerName(1))
+                             img.Begin = 1 + i
+                             App.AddEvent(img)
+                             ' Given its shape once added, as the timeline knows the layout's layers only.
+                             img.Layer = New Layout.Layer(img.Layer.Name, regions(i), 0, "")
+                         Next
+                         MoveCursor(w, 3)
+                         Add(Of PointImageDialog)(w, POINT, Sub(d)
+                                                  Dim grid As DataGrid = d.PointImageEventListGrid.DataGrid1
+                                                  For i As Integer = 0 To 1
+                                                      Dim cell As Rectangle = grid.GetCellBounds(i, 3)
+                                                      Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0))
+                                                      Dim r As Rectangle = Strategies.WebBrowserCompositor.ResizeLayer(CType(Named("image" & i), ImageEvent).Layer).Region
+                                                      Dim s As Size = d.PointImagePictureBox1.Image.Size
+                                                      Dim aspect As Double = images(i).Width / images(i).Height
+                                                      Dim said As String = images(i).ToString() & " in " & r.Size.ToString() & " gave " & s.ToString()
+                                                      Assert.True(s.Width <= r.Width AndAlso s.Height <= r.Height AndAlso (s.Width = r.Width OrElse s.Height = r.Height), said)
+                                                      Assert.True(Math.Abs(s.Width / s.Height - aspect) < 0.02 * aspect, said)
+                                                  Next
+                                              End Sub)
                          w.Close()
                      End Sub)
     End Sub

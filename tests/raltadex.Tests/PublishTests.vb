@@ -319,4 +319,76 @@ Public Class PublishTests
                      End Sub)
     End Sub
 
+    ''' <summary>The width and height that a page gives the img of an event.</summary>
+    Private Function ImageSize(ByVal page As String, ByVal name As String) As Size
+        Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(page, "name=""content_" & name & """[^>]*width=""(\d+)"" height=""(\d+)""")
+        Return New Size(CInt(m.Groups(1).Value), CInt(m.Groups(2).Value))
+    End Function
+
+    <Fact>
+    Public Sub BothPagesFitAnImageLargerThanItsLayerKeepingItsShape()
+        Dim dir As String = Program.NewFolder("publish-fit")
+        Dim page As String = Path.Combine(dir, "index.html")
+        Directory.CreateDirectory(Path.Combine(dir, "contents"))
+        ' A wide image on a tall layer, a tall one on a narrow layer, a 4:3 one on a wide layer
+        ' (layers in percent of the page).
+        Dim images() As Size = {New Size(400, 200), New Size(100, 400), New Size(800, 600)}
+        Dim regions() As Rectangle = {New Rectangle(0, 0, 10, 50), New Rectangle(20, 0, 5, 50), New Rectangle(0, 50, 75, 50)}
+        Program.OnUi(Sub()
+                         For Each realOne As Boolean In New Boolean() {False, True}
+                             Dim w As MainWindow = StartProject(realOne)
+                             Dim content As Layout.Layer = Nothing
+                             For Each l As Layout.Layer In ApplicationProxy.GetInstance().DefaultLayout.current
+                                 If l.Name <> "Audio/Video" Then content = l
+                             Next
+                             Dim layers As New Generic.List(Of Layout.Layer)
+                             For i As Integer = 0 To 2
+                                 Dim img As ImageEvent = CType(New ImageDialog().getCorrespondingEventInstance(), ImageEvent)
+                                 img.File = New fileutil.LocalFile
+                                 img.File.Path = Path.Combine(dir, "fit" & i & ".png")
+                                 Using b As New Bitmap(images(i).Width, images(i).Height)
+                                     b.Save(img.File.Path, Imaging.ImageFormat.Png)
+                                 End Using
+                                 AddEvent(img, "fit" & i, 0.2 + i * 0.1, content)
+                                 ' Given its shape once added, as the timeline knows the layout's layers only.
+                                 layers.Add(New Layout.Layer(content.Name, regions(i), 0, ""))
+                                 img.Layer = layers(i)
+                             Next
+                             ApplicationProxy.GetInstance().OutputVideoFile = Path.Combine(dir, "show.rm")
+                             Dim c As Strategies.Compositor
+                             If realOne Then c = New Strategies.RealOneCompositor(page, True) Else c = New Strategies.WebBrowserCompositor(page, True)
+                             c.Compose()
+
+                             For i As Integer = 0 To 2
+                                 Dim r As Rectangle = Strategies.WebBrowserCompositor.ResizeLayer(layers(i)).Region
+                                 Dim s As Size = ImageSize(Read(page), "fit" & i)
+                                 Dim aspect As Double = images(i).Width / images(i).Height
+                                 Dim said As String = If(realOne, "RealOne ", "WebTV ") & images(i).ToString() & " in " & r.Size.ToString() & " gave " & s.ToString()
+                                 Assert.True(s.Width <= r.Width AndAlso s.Height <= r.Height AndAlso (s.Width = r.Width OrElse s.Height = r.Height), said)
+                                 Assert.True(Math.Abs(s.Width / s.Height - aspect) < 0.02 * aspect, said)
+                             Next
+                             w.Close()
+                         Next
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RealOnePageClosesAnImageLeftAtItsOwnSize()
+        Dim page As String = Path.Combine(Program.NewFolder("publish-unsized"), "index.html")
+        Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(page), "contents"))
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartProject(realOne:=True)
+                         ApplicationProxy.GetInstance().ImageEventsDoResize = False
+                         ApplicationProxy.GetInstance().OutputVideoFile = Path.ChangeExtension(page, "rm")
+                         Dim c As Strategies.Compositor = New Strategies.RealOneCompositor(page, True)
+                         c.Compose()
+
+                         Dim doc As New Xml.XmlDocument
+                         doc.Load(page)
+                         ' The text that follows the image is a layer of its own.
+                         Assert.NotNull(doc.SelectSingleNode("/html/body/div[@id='words']"))
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class

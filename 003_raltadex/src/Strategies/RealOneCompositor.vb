@@ -287,7 +287,7 @@ Namespace Strategies
                 ' keep their own pixel size.
                 If width > l.Region.Width Or height > l.Region.Height Then
                     If aspect > 1 Then
-                        If l.Region.Width * aspect > l.Region.Height Then
+                        If l.Region.Height * aspect > l.Region.Width Then
                             ' E.g. an 800x400 image (aspect 2) in a 400x300 region gives width
                             ' 600, ratio 400/600, and a final size of 400x200.
                             width = l.Region.Height * aspect
@@ -295,15 +295,15 @@ Namespace Strategies
                             width = l.Region.Width
                             height = ratio * l.Region.Height
                         Else
-                            width = l.Region.Width
-                            height = width * aspect
+                            height = l.Region.Height
+                            width = height * aspect
                         End If
                     Else
                         If l.Region.Height * aspect > l.Region.Width Then
-                            height = l.Region.Width * aspect
-                            Dim ratio As Double = l.Region.Height / height
-                            height = l.Region.Height
-                            width = ratio * l.Region.Width
+                            width = l.Region.Height * aspect
+                            Dim ratio As Double = l.Region.Width / width
+                            width = l.Region.Width
+                            height = ratio * l.Region.Height
                         Else
                             height = l.Region.Height
                             width = height * aspect
@@ -316,10 +316,10 @@ Namespace Strategies
                 mWriter.WriteAttributeString("height", CInt(height))
 
                 b.Dispose()
-
-                mWriter.WriteEndElement()
-                mWriter.WriteEndElement()
             End If
+
+            mWriter.WriteEndElement()
+            mWriter.WriteEndElement()
 
             mWriter.WriteEndElement()
 

@@ -315,21 +315,21 @@ Namespace Strategies
           ' example, 800x600 in a 400x300 layer is resized, while 200x100 keeps its natural size.
           If newWidth > layer.Region.Width Or newHeight > layer.Region.Height Then
             If imgSrcRatio > 1 Then
-              If (layer.Region.Width * imgSrcRatio) > layer.Region.Height Then
+              If (layer.Region.Height * imgSrcRatio) > layer.Region.Width Then
                 newWidth = layer.Region.Height * imgSrcRatio
                 fitRatio = layer.Region.Width / newWidth
                 newWidth = layer.Region.Width
                 newHeight = fitRatio * layer.Region.Height
               Else
-                newWidth = layer.Region.Width
-                newHeight = newWidth * imgSrcRatio
+                newHeight = layer.Region.Height
+                newWidth = newHeight * imgSrcRatio
               End If
             Else
               If (layer.Region.Height * imgSrcRatio) > layer.Region.Width Then
-                newHeight = layer.Region.Width * imgSrcRatio
-                fitRatio = layer.Region.Height / newHeight
-                newHeight = layer.Region.Height
-                newWidth = fitRatio * layer.Region.Width
+                newWidth = layer.Region.Height * imgSrcRatio
+                fitRatio = layer.Region.Width / newWidth
+                newWidth = layer.Region.Width
+                newHeight = fitRatio * layer.Region.Height
               Else
                 newHeight = layer.Region.Height
                 newWidth = newHeight * imgSrcRatio
