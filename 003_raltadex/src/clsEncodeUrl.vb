@@ -55,10 +55,10 @@ Public Class clsEncodeUrl
             'Vérifier si on a trouvé le caractère accentué
             If Array.IndexOf(CarAAccent, Ch.Chars(i)) <> -1 Then
                 'oui, récupérer son numero html
-                xmlWriter.WriteCharEntity("&"c)
-                xmlWriter.WriteCharEntity("#"c)
+                xmlWriter.WriteRaw("&")
+                xmlWriter.WriteRaw("#")
                 xmlWriter.WriteString(Asc(Ch.Chars(i)))
-                xmlWriter.WriteCharEntity(";"c)
+                xmlWriter.WriteRaw(";")
             Else
                 'Non, garder le caractère actuel
                 xmlWriter.WriteString(Ch.Chars(i))

@@ -391,4 +391,22 @@ Public Class PublishTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AFramesetInCapitalsIsFound()
+        Dim file As String = Path.Combine(Program.NewFolder("html-text"), "frames.html")
+        IO.File.WriteAllText(file, "<HTML><FRAMESET cols=""50%,50%""><FRAME src=""a.html""></FRAMESET></HTML>")
+        Assert.True(New Strategies.TextHTMLChecker(file).checkFrameset())
+    End Sub
+
+    <Fact>
+    Public Sub AnAccentedLetterIsWrittenAsItsCharacterReference()
+        Dim text As New StringWriter
+        Dim writer As New Xml.XmlTextWriter(text)
+        writer.WriteStartElement("p")
+        clsEncodeUrl.WriteTextToHtml("Café", writer)
+        writer.WriteEndElement()
+        writer.Close()
+        Assert.Equal("<p>Caf&#233;</p>", text.ToString())
+    End Sub
+
 End Class

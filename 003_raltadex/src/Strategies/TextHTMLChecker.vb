@@ -15,9 +15,9 @@ Namespace Strategies
     End Sub
 
     Public Function checkFrameset() As Boolean
-      ' Case-sensitive substring match, so any occurrence of "frameset", even in plain text,
-      ' counts.
-      Return Not (contents.IndexOf("frameset") = -1)
+      ' Substring match in any case, as HTML tags are, so any occurrence of "frameset", even in
+      ' plain text, counts.
+      Return Not (contents.IndexOf("frameset", StringComparison.OrdinalIgnoreCase) = -1)
     End Function
 
     Public Function checkExternalURLs() As Boolean
