@@ -193,8 +193,9 @@ Namespace Events
             ' Color first, so the image has no transparent pixels.
             Dim bm As New Bitmap(app.VideoFileWidth, app.VideoFileHeight)
             Dim gr As Graphics = Graphics.FromImage(bm)
+            Dim backBrush As New SolidBrush(Color), bannerBrush As New SolidBrush(mBannerColor), fontBrush As New SolidBrush(mFontColor)
 
-            gr.FillRectangle(New SolidBrush(Color), New Rectangle(0, 0, app.VideoFileWidth, app.VideoFileHeight))
+            gr.FillRectangle(backBrush, New Rectangle(0, 0, app.VideoFileWidth, app.VideoFileHeight))
             gr.TextRenderingHint = mFontRendering
 
             ' Only the height is used; the banner always spans the full frame width.
@@ -203,12 +204,17 @@ Namespace Events
             ' Banner top is Y minus 5% of the font height, and its height is the font height plus
             ' twice that margin. Example: Y 100, font height 20 gives a band from y 99 that is 22
             ' px high.
-            If mBannerEnabled Then gr.FillRectangle(New SolidBrush(mBannerColor), New Rectangle(0, CInt(mFontPosition.Y - fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F), app.VideoFileWidth, CInt(fontSize.Height + fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F * 2.0F)))
-            gr.DrawString(FontText, FontName, New SolidBrush(mFontColor), FontPosition.X, FontPosition.Y)
+            If mBannerEnabled Then gr.FillRectangle(bannerBrush, New Rectangle(0, CInt(mFontPosition.Y - fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F), app.VideoFileWidth, CInt(fontSize.Height + fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F * 2.0F)))
+            gr.DrawString(FontText, FontName, fontBrush, FontPosition.X, FontPosition.Y)
 
             ' Overwrites filename. The event then points to this image, so a later Save records
             ' it.
             bm.Save(filename, System.Drawing.Imaging.ImageFormat.Bmp)
+            backBrush.Dispose()
+            bannerBrush.Dispose()
+            fontBrush.Dispose()
+            gr.Dispose()
+            bm.Dispose()
             Me.mFile.Path = filename
         End Sub
         Public Overloads Sub Save(ByVal manager As raltadex.WebTvProducerFileIOManager.FileIOWriter)

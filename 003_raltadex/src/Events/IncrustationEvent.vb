@@ -160,7 +160,7 @@ Namespace Events
         ''' <returns></returns>
         ''' <remarks>
         ''' Resize the image using the private variable mImageResizingDimension and return the path of a temp image (this info is used when saving at disk the project).
-        ''' In this function the Bitmap object doesn't appear to be disposed: if disposed it FromImage will raise a
+        ''' In this function the Bitmap objects are disposed only once the resized image is saved: if disposed before, FromImage will raise a
         ''' general exception error (which, under VS 2005, will not allow debug dialog).
         ''' We generate an exception at SaveProject time.
         ''' </remarks>
@@ -177,6 +177,9 @@ Namespace Events
             Dim bitmapOutput As New Bitmap(bm, Me.mImageResizingDimension.X, Me.mImageResizingDimension.Y)
             Dim gr As Graphics = Graphics.FromImage(bitmapOutput)
             bitmapOutput.Save(newName, System.Drawing.Imaging.ImageFormat.Bmp)
+            gr.Dispose()
+            bitmapOutput.Dispose()
+            bm.Dispose()
 
             Return newName
 
