@@ -220,4 +220,57 @@ Public Class EncodingTests
         Assert.Equal("audio", Probe(Path.Combine(folder, "show", "video", "show.rm"), "stream=codec_type", ""))
     End Sub
 
+    ''' <summary>Writes part of a job inside a root that declares the xsi prefix, as the job file does, and reads it back.</summary>
+    Private Function Written(ByVal write As Action(Of XmlWriter)) As XmlDocument
+        Dim text As New StringWriter
+        Dim w As New XmlTextWriter(text)
+        w.WriteStartElement("job")
+        w.WriteAttributeString("xmlns:xsi", "http://www.w3.org/2001/XMLSchema-instance")
+        write(w)
+        w.WriteEndElement()
+        w.Close()
+        Dim doc As New XmlDocument
+        doc.LoadXml(text.ToString())
+        Return doc
+    End Function
+
+    <Fact>
+    Public Sub APrefilterOrVideoStreamSettingSetAgainTakesTheNewValue()
+        Dim example As New raltadex.Job.ExamplePrefilter
+        example.SetProperty(raltadex.Job.ExamplePrefilter.BoolPropertyType.Enabled, True)
+        example.SetProperty(raltadex.Job.ExamplePrefilter.BoolPropertyType.Enabled, False)
+        Assert.Equal("False", Written(AddressOf example.ToXML).SelectSingleNode("/job/prefilter/enabled").InnerText)
+
+        Dim stream As New raltadex.Job.VideoStream
+        stream.SetIntProperty(raltadex.Job.VideoStream.IntPropertyType.Quality, 30)
+        stream.SetIntProperty(raltadex.Job.VideoStream.IntPropertyType.Quality, 70)
+        stream.SetStringProperty(raltadex.Job.VideoStream.StringPropertyType.EncodingType, "cbr")
+        stream.SetStringProperty(raltadex.Job.VideoStream.StringPropertyType.EncodingType, "vbrQuality")
+        Dim doc As XmlDocument = Written(AddressOf stream.ToXML)
+        Assert.Equal("70", doc.SelectSingleNode("/job/quality").InnerText)
+        Assert.Equal("vbrQuality", doc.SelectSingleNode("/job/encodingType").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub AContentRatingThatIsNoNumberIsLeftOutOfTheJobAndTheRestStaysInPlace()
+        Dim job As New raltadex.Job.EncodingJob
+        job.Input = New raltadex.Job.AvFileInput("talk.avi")
+        job.Output = New raltadex.Job.AvFileOutput
+        job.Profile = New raltadex.Job.MediaProfile
+        job.SetClipInfo(raltadex.Job.EncodingJob.ClipInfoType.ContentRating, "PG")
+        job.SetClipInfo(raltadex.Job.EncodingJob.ClipInfoType.Title, "Talk")
+        Dim text As New StringWriter
+        Dim w As New XmlTextWriter(text)
+        job.ToXML(w)
+        w.Close()
+        Dim doc As New XmlDocument
+        doc.LoadXml(text.ToString())
+        Dim ns As New XmlNamespaceManager(doc.NameTable)
+        ns.AddNamespace("j", doc.DocumentElement.NamespaceURI)
+        Assert.Equal(New String() {"Title"}, doc.SelectNodes("/j:job/j:clipInfo/j:entry/j:name", ns).Cast(Of XmlNode)().Select(Function(n) n.InnerText).ToArray())
+        Assert.Equal("Talk", doc.SelectSingleNode("/j:job/j:clipInfo/j:entry/j:value", ns).InnerText)
+        Assert.Equal("talk.avi", doc.SelectSingleNode("/j:job/j:inputs/j:input/j:filename", ns).InnerText)
+        Assert.NotNull(doc.SelectSingleNode("/j:job/j:audiences", ns))
+    End Sub
+
 End Class

@@ -18,9 +18,8 @@ Namespace Job
 
     Dim mProperties As New Hashtable
     Sub SetProperty(ByVal T As StringPropertyType, ByVal Value As String)
-        ' Uses Hashtable.Add, so each property can be set only once. Setting it again throws
-        ' ArgumentException.
-        mProperties.Add(T, Value)
+        ' Adds the property or replaces its value, so it can be set again.
+        mProperties(T) = Value
     End Sub
     ''' <summary>
     ''' A property that was never set returns Nothing.
@@ -86,8 +85,7 @@ Namespace Job
     End Sub
 
     ''' <summary>
-    ''' Reads all three names that Save uses. Because SetProperty adds, this must run on an instance
-    ''' with no properties set.
+    ''' Reads all three names that Save uses.
     ''' </summary>
     Overloads Sub Load(ByVal manager As FileIOReader) Implements ILoad.Load
         manager.SetReadElement("mProperties")

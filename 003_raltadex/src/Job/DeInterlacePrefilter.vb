@@ -16,11 +16,10 @@ Namespace Job
         InverTelecine
     End Enum
     ''' <summary>
-    ''' Uses Hashtable.Add, so each flag can be set only once per instance. A second call for the
-    ''' same type throws ArgumentException.
+    ''' Adds the flag or replaces its value, so a flag can be set again.
     ''' </summary>
     Sub SetProperty(ByVal T As BoolPropertyType, ByVal Value As Boolean)
-        mProperties.Add(T, Value)
+        mProperties(T) = Value
     End Sub
     ''' <summary>
     ''' A flag that was never set comes back as Nothing, which converts to False.
@@ -80,10 +79,9 @@ Namespace Job
         w.WriteEndElement()
     End Sub
     ''' <summary>
-    ''' Reads the base fields first, then the flags, mirroring Save. Because SetProperty adds,
-    ''' loading into an instance that already holds flags throws.
+    ''' Reads the base fields first, then the flags, mirroring Save.
     ''' </summary>
-    Public Overloads Sub Load(ByVal manager As FileIOReader)
+    Public Overrides Sub Load(ByVal manager As FileIOReader)
         MyBase.Load(manager)
         manager.SetReadElement("mProperties")
 
@@ -93,7 +91,7 @@ Namespace Job
         SetProperty(BoolPropertyType.InverTelecine, manager.ReadProperty("InverTelecine"))
         manager.SetReadParentElement()
     End Sub
-    Public Overloads Sub Save(ByVal manager As FileIOWriter)
+    Public Overrides Sub Save(ByVal manager As FileIOWriter)
         MyBase.Save(manager)
         ' The full type name is stored so the loader can recreate this exact subclass through
         ' Activator.

@@ -133,6 +133,9 @@ Namespace Job
                 If TypeOf e.Key Is ClipInfoType Then
                     Try
                         o = CStr(e.Value)
+                        ' A content rating that is no number throws here, before its entry is
+                        ' opened, and is left out.
+                        If e.Key = ClipInfoType.ContentRating And o <> "" Then o = CStr(CInt(o))
                         ' Empty or unset values produce no entry, because VB string comparison
                         ' treats Nothing as equal to "".
                         If o <> "" Then

@@ -15,9 +15,9 @@ Namespace Job
 
         Public Sub SetProperty(ByVal T As BoolPropertyType, ByVal Value As Boolean)
 
-            ' Uses Add, not assignment, so setting a key that is already present goes through the
-            ' dictionary's duplicate-key handling. Load adds Enabled on every call.
-            Me.mProperties.Add(T, Value)
+            ' Assignment adds the key or replaces its value, so Enabled can be set again, and Load
+            ' can run on a prefilter that already holds it.
+            Me.mProperties(T) = Value
 
         End Sub
 
@@ -70,7 +70,7 @@ Namespace Job
 
         End Sub
 
-        Public Overloads Sub Load(ByVal manager As FileIOReader)
+        Public Overrides Sub Load(ByVal manager As FileIOReader)
             ' The base part is read first, matching the order Save writes it.
             MyBase.Load(manager)
 
@@ -83,7 +83,7 @@ Namespace Job
 
         End Sub
 
-        Public Overloads Sub Save(ByVal manager As FileIOWriter)
+        Public Overrides Sub Save(ByVal manager As FileIOWriter)
             MyBase.Save(manager)
 
             ' Records the concrete type name so the reader can tell which subclass to create.

@@ -47,19 +47,19 @@ Namespace Job
 
 #Region "Set Properties"
         Sub SetBoolProperty(ByVal T As IncrustationPrefilter.BoolPropertyType, ByVal Value As Boolean)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetUintProperty(ByVal T As IncrustationPrefilter.UintPropertyType, ByVal Value As Integer)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetDoubleProperty(ByVal T As IncrustationPrefilter.DoublePropertyType, ByVal Value As Double)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetStringProperty(ByVal T As IncrustationPrefilter.StringPropertyType, ByVal Value As String)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 #End Region
 

@@ -25,13 +25,13 @@ Namespace Job
     Dim mAudienceRefs As New ArrayList
 
     Sub SetBoolProperty(ByVal T As BoolPropertyType, ByVal Value As Boolean)
-        mProperties.Add(T, Value)
+        mProperties(T) = Value
     End Sub
     Sub SetStringProperty(ByVal T As StringPropertyType, ByVal Value As String)
-        mProperties.Add(T, Value)
+        mProperties(T) = Value
     End Sub
     Sub SetIntProperty(ByVal T As IntPropertyType, ByVal Value As Integer)
-        mProperties.Add(T, Value)
+        mProperties(T) = Value
     End Sub
     Sub AddAudienceRef(ByVal Name As String)
         mAudienceRefs.Add(Name)

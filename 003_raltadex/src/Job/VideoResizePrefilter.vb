@@ -35,7 +35,7 @@ Namespace Job
 #Region "Public Access Functions"
 
         Public Sub SetProperty(ByVal T As VideoResizePrefilter.BoolPropertyType, ByVal Value As Boolean)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Public Function GetProperty(ByVal T As VideoResizePrefilter.BoolPropertyType) As Boolean
@@ -62,15 +62,15 @@ Namespace Job
 
 #Region "Set Properties"
         Sub SetBoolProperty(ByVal T As VideoResizePrefilter.BoolPropertyType, ByVal Value As Boolean)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetStringProperty(ByVal T As VideoResizePrefilter.StringPropertyType, ByVal Value As String)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetIntProperty(ByVal T As VideoResizePrefilter.IntPropertyType, ByVal Value As Integer)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
 #End Region

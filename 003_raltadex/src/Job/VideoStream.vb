@@ -58,18 +58,18 @@ Namespace Job
 
 #Region "Set Properties"
         Sub SetBoolProperty(ByVal T As BoolPropertyType, ByVal Value As Boolean)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetStringProperty(ByVal T As StringPropertyType, ByVal Value As String)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
         Sub SetIntProperty(ByVal T As IntPropertyType, ByVal Value As Integer)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
         Sub SetDoubleProperty(ByVal T As DoublePropertyType, ByVal Value As Double)
-            mProperties.Add(T, Value)
+            mProperties(T) = Value
         End Sub
 
 #End Region
