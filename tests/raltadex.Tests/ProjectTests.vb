@@ -418,4 +418,17 @@ Public Class ProjectTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AProjectFileWrittenInAnotherEncodingReadsBackInThatEncoding()
+        Dim file As String = Path.Combine(Program.NewFolder("project-encoding"), "a.wtp")
+        Dim latin As Text.Encoding = Text.Encoding.GetEncoding("iso-8859-1")
+        Dim w As New raltadex.WebTvProducerFileIOManager.WebTvProducerXmlFileIOWriter(file, latin)
+        w.WriteStart("Project_Café", "", "")
+        w.Write("mProjectName", "Présentation d'été")
+        w.WriteEnd()
+        w.Close()
+        Dim r As New raltadex.WebTvProducerFileIOManager.WebTvProducerXmlFileIOReader(file, latin)
+        Assert.Equal("Présentation d'été", r.ReadProperty("mProjectName"))
+    End Sub
+
 End Class

@@ -14,7 +14,7 @@ Namespace WebTvProducerFileIOManager
             mFilename = projectFileName
             mReader = New XmlDocument()
             mReader.XmlResolver = Nothing
-            Dim Sr As StreamReader = File.OpenText(projectFileName)
+            Dim Sr As StreamReader = New StreamReader(projectFileName, encodingType)
             Dim sFull As String = Sr.ReadToEnd
             Sr.Close()
             mReader.LoadXml(sFull)
@@ -59,10 +59,11 @@ Namespace WebTvProducerFileIOManager
             mCurrentNode = CType(mCurrentNode.ParentNode, xmlelement)
         End Sub
         ' <Summary>
-        'sets the current node to the next sibling of the current node.
+        'sets the current node to the next sibling element of the current node (comments and
+        'processing instructions between them are passed over).
         ' </Summary>
         Overrides Sub NextProperty()
-            mCurrentNode = CType(mCurrentNode.NextSibling, xmlelement)
+            mCurrentNode = CType(mCurrentNode.SelectSingleNode("following-sibling::*[1]"), xmlelement)
         End Sub
         ' <Summary>
         'returns the attribute with the value of the name specified from the current nodes
@@ -81,7 +82,7 @@ Namespace WebTvProducerFileIOManager
         End Function
 
         Overrides Function Close() As Boolean
-
+            Return True
         End Function
     End Class
 End Namespace

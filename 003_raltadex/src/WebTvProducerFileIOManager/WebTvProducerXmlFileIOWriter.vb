@@ -35,9 +35,11 @@ Namespace WebTvProducerFileIOManager
 
             '<propertyname>Value</propertyname>
             mWriter.WriteElementString(propertyName, value)
+            Return True
         End Function
         Overrides Function Close() As Boolean
             mWriter.Close()
+            Return True
         End Function
     End Class
 End Namespace
