@@ -112,14 +112,12 @@ Public Class PersonalizedMainMenu
             ' The sender must be one of the paired buttons, or IndexOf returns -1 and the array
             ' access throws.
             menus(Array.IndexOf(buttons, sender)).Show(CType(sender, PersonalizedButton), New Point(0, CType(sender, PersonalizedButton).Height))
-            menus(1).Show(buttons(1), New Point(5, 20))
         End If
     End Sub
 
     Private Sub Button_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If mClicked Then
             menus(Array.IndexOf(buttons, sender)).Show(CType(sender, PersonalizedButton), New Point(0, CType(sender, PersonalizedButton).Height))
-            menus(1).Show(buttons(1), New Point(5, 20))
         End If
     End Sub
 

@@ -431,4 +431,37 @@ Public Class ProjectTests
         Assert.Equal("Présentation d'été", r.ReadProperty("mProjectName"))
     End Sub
 
+    <Fact>
+    Public Sub OnceAMenuButtonIsClickedMovingOverTheFileButtonShowsTheFileMenuOnly()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Dim bar As raltadex.PersonalizedMainMenu = w.MainMenu1
+                         Dim shown As New Generic.List(Of String)
+                         AddHandler bar.FileMenu.Popup, Sub() shown.Add("File")
+                         AddHandler bar.HelpMenu.Popup, Sub() shown.Add("Help")
+                         ' A shown menu runs its own loop until it is hidden, which a call posted from another
+                         ' thread does, as a click elsewhere would.
+                         Dim hide As Action = Sub()
+                                                  For Each m As Menu In New Menu() {bar.FileMenu, bar.HelpMenu}
+                                                      Dim popup As Control = CType(GetType(Menu).GetField("Wnd", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m), Control)
+                                                      If popup IsNot Nothing AndAlso popup.Visible Then popup.Hide()
+                                                  Next
+                                              End Sub
+                         Dim closer As New Threading.Timer(Sub(state) w.BeginInvoke(hide), Nothing, 100, 100)
+                         Program.Click(bar.FileButton)
+                         Assert.Equal(New String() {"File"}, shown)
+                         shown.Clear()
+                         GetType(Control).GetMethod("OnMouseEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar.FileButton, New Object() {EventArgs.Empty})
+                         Assert.Equal(New String() {"File"}, shown)
+                         shown.Clear()
+                         GetType(Control).GetMethod("OnMouseMove", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar.FileButton, New Object() {New MouseEventArgs(MouseButtons.None, 0, 3, 3, 0)})
+                         Assert.Equal(New String() {"File"}, shown)
+                         Dim stopped As New Threading.ManualResetEvent(False)
+                         closer.Dispose(stopped)
+                         stopped.WaitOne()
+                         System.Windows.Forms.Application.DoEvents()
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class
