@@ -217,11 +217,10 @@ Partial Public Class MainWindow
     Private components As System.ComponentModel.IContainer
 
     ''' <summary>
-    ''' Only the Form constructor runs here; none of the fields declared above are assigned, so each
-    ''' stays Nothing until other code sets it.
+    ''' Builds the window as the program's start does, with no project to open.
     ''' </summary>
     Public Sub New()
-        MyBase.New()
+        Me.New(New FirstProgress, New String() {""})
     End Sub
 
 End Class

@@ -66,4 +66,40 @@ Public Class StartTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TheMainWindowBuiltWithoutArgumentsShowsItsFourSteps()
+        Program.OnUi(Sub()
+                         Program.ResetProxy()
+                         Dim failure As Exception = Nothing
+                         Dim checked As Boolean = False
+                         Dim closer As New System.Windows.Forms.Timer With {.Interval = 300}
+                         AddHandler closer.Tick, Sub()
+                                                     For Each f As Form In System.Windows.Forms.Application.OpenForms
+                                                         If TypeOf f Is MainWindow AndAlso f.Visible Then
+                                                             closer.Stop()
+                                                             Dim w As MainWindow = CType(f, MainWindow)
+                                                             Try
+                                                                 For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
+                                                                     Assert.True(b.Visible)
+                                                                 Next
+                                                                 Assert.True(w.Step1Panel.Visible)
+                                                                 w.Close()
+                                                             Catch ex As Exception
+                                                                 failure = ex
+                                                                 w.Dispose()
+                                                             End Try
+                                                             checked = True
+                                                             Exit For
+                                                         End If
+                                                     Next
+                                                 End Sub
+                         closer.Start()
+                         ' The display test of the program shows the window through it.
+                         raltadex.GuiUnitTest.DisplayGuiTest()
+                         closer.Stop()
+                         Assert.True(checked)
+                         If failure IsNot Nothing Then Throw failure
+                     End Sub)
+    End Sub
+
 End Class
