@@ -30,7 +30,7 @@ Module LayoutBuilderUnitTest
 
         d.AddLayout(l)
 
-        Dim stream As New IO.FileStream("d:\800x600Layout.bin", IO.FileMode.OpenOrCreate)
+        Dim stream As New IO.FileStream("d:\800x600Layout.bin", IO.FileMode.Create)
         Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter
         ' BinaryFormatter writes the whole DefaultLayout object graph, so every type in it must be
         ' serializable.
