@@ -825,7 +825,7 @@ Partial Public Class MainWindow
            Me.VideoGroupBox1.Controls.Add(Me.VideoButton_Play)
            Me.VideoGroupBox1.Controls.Add(Me.VideoButton_Pause)
            Me.VideoGroupBox1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-           Me.VideoGroupBox1.Location = New System.Drawing.Point(WINDOW_TO_MENU_TIME, 30)
+           Me.VideoGroupBox1.Location = New System.Drawing.Point(500, 30)
            Me.VideoGroupBox1.Name = "VideoGroupBox1"
            Me.VideoGroupBox1.Size = New System.Drawing.Size(252, 249)
            Me.VideoGroupBox1.TabIndex = 6
@@ -1383,7 +1383,7 @@ Partial Public Class MainWindow
            Me.Menu = Me.MainMenu2
            Me.Name = "MainWindow"
            Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-           Me.Text = WEBTVPRODUCER_DEFAULTPATH
+           Me.Text = System.Windows.Forms.Application.ProductName
            Me.Step1Panel.ResumeLayout(False)
            Me.Panel2.ResumeLayout(False)
            Me.Step2Panel.ResumeLayout(False)
