@@ -200,7 +200,8 @@ Partial Public Class MainWindow
     ''' </summary>
     Private Sub keyPressed(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, BrowserVideo1.KeyDown, Step3Panel.KeyDown
 
-        Select Case e.KeyCode
+        ' KeyCode holds no modifier, so Shift+Tab is told from Tab here.
+        Select Case If(e.Shift And e.KeyCode = Keys.Tab, Keys.Shift Or Keys.Tab, e.KeyCode)
             Case Keys.Down, Keys.Tab
                 ApplicationProxy.GetInstance.NextEvent()
                 Return
