@@ -38,6 +38,8 @@ Partial Public Class PersonalizedButton
                          Optional ByVal disabledImage As String = Nothing)
 
         'Load all possible images from hard drive to memory
+        ' The images of an earlier call are released once the new ones are in place.
+        Dim earlier() As Image = {mNormalImage, mClicImage, mOverImage, mDisabledImage}
 
         Try
             Me.Image = Image.FromFile(PersonalizedButton.mPath + genericFilename + MeImage + PersonalizedButton.mExtension)
@@ -46,8 +48,11 @@ Partial Public Class PersonalizedButton
             ' still have an image.
             Me.Image = New Bitmap(60, 15)
         End Try
+        ' The loaded image is copied and released, so its file is not kept open.
+        Dim loaded As Image = Me.Image
         mNormalImage = CType(Me.Image.Clone(), Image)
         Me.Image = mNormalImage
+        loaded.Dispose()
 
         If IsNothing(clicImage) Then
             mClicImage = mNormalImage
@@ -79,6 +84,9 @@ Partial Public Class PersonalizedButton
 
 
         Me.Image = mNormalImage
+        For Each i As Image In earlier
+            If Not IsNothing(i) Then i.Dispose()
+        Next
         ' Resizes the label to match the image.
         SetSize()
         Me.Refresh()
