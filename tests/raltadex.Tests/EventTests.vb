@@ -700,4 +700,12 @@ Public Class EventTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LayerFilterKeepsTheFilterItWraps()
+        Dim layer As New Layout.Layer("top", New Rectangle(0, 0, 50, 50), 1, "")
+        Dim p As New CollectionUtil.BelongToLayerPredicate(New CollectionUtil.BeginsAfterTimePredicate(New CollectionUtil.Predicate, 3), layer)
+        Assert.False(p.Predicate(New URLEvent("early", 1, Nothing, layer)))
+        Assert.True(p.Predicate(New URLEvent("late", 5, Nothing, layer)))
+    End Sub
+
 End Class

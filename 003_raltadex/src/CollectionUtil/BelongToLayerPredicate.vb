@@ -14,12 +14,12 @@ Namespace CollectionUtil
         End Sub
 
         ''' <summary>
-        ''' Compares layers by name only. A failed cast or a missing layer counts as no match
-        ''' instead of raising an error.
+        ''' The wrapped predicate must match too. Compares layers by name only. A failed cast or a
+        ''' missing layer counts as no match instead of raising an error.
         ''' </summary>
         Public Overrides Function Predicate(ByVal O As Object) As Boolean
             Try
-                Return CType(O, raltadex.Events.URLEvent).Layer.Name = mLayer.Name
+                Return mP.Predicate(O) AndAlso CType(O, raltadex.Events.URLEvent).Layer.Name = mLayer.Name
             Catch
                 Return False
             End Try
