@@ -708,4 +708,16 @@ Public Class EventTests
         Assert.True(p.Predicate(New URLEvent("late", 5, Nothing, layer)))
     End Sub
 
+    <Fact>
+    Public Sub GroupAverageStaysOnTheKeyThatGivesUpItsRole()
+        Dim key As New ComposedEvent("key", 10.0), a As New ComposedEvent("a", 10.6), b As New ComposedEvent("b", 10.9)
+        key.KeyCreate()
+        key.AddEvent(a)
+        key.AddEvent(b)
+        ' The average, 10.5, is nearer a than the key.
+        key.Refresh()
+        Assert.Same(a, key.Key)
+        Assert.Equal(10.5, key.KeyBegin, 6)
+    End Sub
+
 End Class

@@ -73,13 +73,17 @@ Public Class ComposedEvent
     End Sub
 
     ''' <summary>
-    ''' Averages first so CenterKey compares against current begins, then again because the key may
-    ''' have changed.
+    ''' Averages first so CenterKey compares against current begins, then again on the key, which
+    ''' may have changed.
     ''' </summary>
     Public Sub Refresh()
         SetKeyBeginValue()
         CenterKey()
-        SetKeyBeginValue()
+        If IsNothing(mKey) Then
+            SetKeyBeginValue()
+        Else
+            mKey.SetKeyBeginValue()
+        End If
     End Sub
 
     ''When the keyBegin is closer to another event of the key's group,
