@@ -720,4 +720,27 @@ Public Class EventTests
         Assert.Equal(10.5, key.KeyBegin, 6)
     End Sub
 
+    <Fact>
+    Public Sub RenameToAUsedNameLeavesTheEventAndItsHide()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         MoveCursor(w, 1)
+                         AddUrl(w, "page", "http://a.example/", 1)
+                         MoveCursor(w, 3)
+                         Program.Click(w.HideEvent_Button)
+                         MoveCursor(w, 5)
+                         AddJavascript(w, "js1")
+                         Dim page As BaseEvent = Named("page")
+                         App.CurrentEvent = page
+                         EditCurrent(Of LoadURLDialog)(w, Sub(d)
+                                            d.LoadURLTextBox4.Text = "js1"
+                                            Program.Click(d.LoadURLButton3)
+                                        End Sub)
+                         Assert.Equal(1, Program.Messages.Count)
+                         Assert.Same(page, Named("page"))
+                         Assert.Equal("page", CType(Named("Hidepage"), HideEvent).getHiddenEventName())
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class

@@ -204,6 +204,8 @@ Namespace Events
             Dim i As Integer
             ' Dependents are renamed first, while oldE is still keyed under its old name.
             If (oldE.Name = newE.Name) = False Then
+                ' A name already in use is refused before anything is changed.
+                If mDict.ContainsKey(newE.Name) Then Throw New EventNameExistsException(newE.Name)
                 ' Updates other events that are dependents of the selected event
                 UpdateDependencies(oldE.Name, newE.Name)
             End If
