@@ -743,4 +743,24 @@ Public Class EventTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub MovedEventLeavesItsGroupAndTheOthersAreRegrouped()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         Dim names() As String = {"n", "k", "p", "a", "m", "d", "e"}
+                         Dim times() As Double = {4.9, 5.0, 4.7, 5.6, 5.9, 6.3, 6.6}
+                         For i As Integer = 0 To 6
+                             App.AddEvent(New JavascriptEvent(names(i), times(i), "f()", "top"))
+                         Next
+                         ' n, k, p, a and m form one group, d and e another.
+                         Assert.Same(Named("k"), CType(Named("m"), ComposedEvent).Key)
+                         App.MoveEvent(Named("a"), 1)
+                         ' Without a, the last of the group, m, is placed again and joins d and e, whose time is the nearer.
+                         Assert.Null(CType(Named("a"), ComposedEvent).Key)
+                         Assert.Same(CType(Named("k"), ComposedEvent).Key, CType(Named("p"), ComposedEvent).Key)
+                         Assert.Same(CType(Named("d"), ComposedEvent).Key, CType(Named("m"), ComposedEvent).Key)
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class

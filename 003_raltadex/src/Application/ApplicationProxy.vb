@@ -928,7 +928,7 @@ Public Class ApplicationProxy
 
     ''' <summary>
     ''' e leaves its key and is placed again at its new time. The old key's other members are then
-    ''' revisited, and the loop stops once e is left without a key.
+    ''' revisited, and the loop stops once the old key is left without a key.
     ''' </summary>
     Private Sub MoveComposed(ByRef e As ComposedEvent)
 
@@ -942,16 +942,16 @@ Public Class ApplicationProxy
 
             Dim evTmp As ComposedEvent
             Dim i As Integer = 0
-            While i < backupKey.EventList.Count - 1
+            While i < backupKey.EventList.Count
 
                 Try
                     'liste les clefs potentielles
-                    evTmp = CType(e.Key.EventList(i), ComposedEvent)
+                    evTmp = CType(backupKey.EventList(i), ComposedEvent)
 
                     ' Members whose key is within 1 of their Begin (1 included) are detached from
                     ' the old key and placed again. Any exception in one step skips to the next
                     ' index.
-                    If Not System.Math.Abs(e.Key.EventList(i).Key.KeyBegin - e.Key.EventList(i).Begin) > 1 Then
+                    If Not System.Math.Abs(evTmp.Key.KeyBegin - evTmp.Begin) > 1 Then
                         'on dlie et discard une clef troa pas loin.
                         backupKey.DelEvent(evTmp)
                         backupKey.Refresh()
@@ -959,7 +959,7 @@ Public Class ApplicationProxy
                         AddComposedEvent(evTmp)
                     End If
 
-                    If IsNothing(e.Key) Then
+                    If IsNothing(backupKey.Key) Then
                         Exit While
                     End If
                 Catch
