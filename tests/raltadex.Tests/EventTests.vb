@@ -750,4 +750,67 @@ Public Class EventTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LayerFilterKeepsTheFilterItWraps()
+        Dim layer As New Layout.Layer("top", New Rectangle(0, 0, 50, 50), 1, "")
+        Dim p As New CollectionUtil.BelongToLayerPredicate(New CollectionUtil.BeginsAfterTimePredicate(New CollectionUtil.Predicate, 3), layer)
+        Assert.False(p.Predicate(New URLEvent("early", 1, Nothing, layer)))
+        Assert.True(p.Predicate(New URLEvent("late", 5, Nothing, layer)))
+    End Sub
+
+    <Fact>
+    Public Sub GroupAverageStaysOnTheKeyThatGivesUpItsRole()
+        Dim key As New ComposedEvent("key", 10.0), a As New ComposedEvent("a", 10.6), b As New ComposedEvent("b", 10.9)
+        key.KeyCreate()
+        key.AddEvent(a)
+        key.AddEvent(b)
+        ' The average, 10.5, is nearer a than the key.
+        key.Refresh()
+        Assert.Same(a, key.Key)
+        Assert.Equal(10.5, key.KeyBegin, 6)
+    End Sub
+
+    <Fact>
+    Public Sub RenameToAUsedNameLeavesTheEventAndItsHide()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         MoveCursor(w, 1)
+                         AddUrl(w, "page", "http://a.example/", 1)
+                         MoveCursor(w, 3)
+                         Program.Click(w.HideEvent_Button)
+                         MoveCursor(w, 5)
+                         AddJavascript(w, "js1")
+                         Dim page As BaseEvent = Named("page")
+                         App.CurrentEvent = page
+                         EditCurrent(Of LoadURLDialog)(w, Sub(d)
+                                            d.LoadURLTextBox4.Text = "js1"
+                                            Program.Click(d.LoadURLButton3)
+                                        End Sub)
+                         Assert.Equal(1, Program.Messages.Count)
+                         Assert.Same(page, Named("page"))
+                         Assert.Equal("page", CType(Named("Hidepage"), HideEvent).getHiddenEventName())
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MovedEventLeavesItsGroupAndTheOthersAreRegrouped()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         Dim names() As String = {"n", "k", "p", "a", "m", "d", "e"}
+                         Dim times() As Double = {4.9, 5.0, 4.7, 5.6, 5.9, 6.3, 6.6}
+                         For i As Integer = 0 To 6
+                             App.AddEvent(New JavascriptEvent(names(i), times(i), "f()", "top"))
+                         Next
+                         ' n, k, p, a and m form one group, d and e another.
+                         Assert.Same(Named("k"), CType(Named("m"), ComposedEvent).Key)
+                         App.MoveEvent(Named("a"), 1)
+                         ' Without a, the last of the group, m, is placed again and joins d and e, whose time is the nearer.
+                         Assert.Null(CType(Named("a"), ComposedEvent).Key)
+                         Assert.Same(CType(Named("k"), ComposedEvent).Key, CType(Named("p"), ComposedEvent).Key)
+                         Assert.Same(CType(Named("d"), ComposedEvent).Key, CType(Named("m"), ComposedEvent).Key)
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class
