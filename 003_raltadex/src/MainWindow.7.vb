@@ -715,7 +715,6 @@ Partial Public Class MainWindow
 
         ' if the event is out of video, we are done
         If Math.Abs(currentTime + length) >= manager.VideoFileLength Then isMovingToTheRight = False
-        If currentTime < 0 Then isMovingToTheLeft = False
 
         ' Check if the event is moving over an url or an incrustation
 

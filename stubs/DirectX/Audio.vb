@@ -7,6 +7,7 @@
 ''' Duration; Pause keeps it and Stop sets it back to 0.
 ''' </summary>
 Public Class Audio
+    Implements IDisposable
 
     Protected mDuration As Double
     ''' <summary>
@@ -96,6 +97,13 @@ Public Class Audio
     Public Sub [Stop]()
         mPosition = 0
         mPlaying = False
+    End Sub
+
+    ''' <summary>
+    ''' Stops the clock; the stand-in holds nothing else.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        [Stop]()
     End Sub
 
 End Class

@@ -70,13 +70,15 @@ Public Class VideoPlane
             Return fileNameProp
         End Get
         Set(ByVal value As String)
-            ' The setter first drops both players. It then tries the file as video, and on any
+            ' The setter first releases both players. It then tries the file as video, and on any
             ' exception rebuilds the surface and tries it as audio. A failure there is swallowed,
             ' so length stays 0 and DoPlay only starts the timer.
             If Not IsNothing(myVideo) Then
+                myVideo.Dispose()
                 myVideo = Nothing
             End If
             If Not IsNothing(myAudio) Then
+                myAudio.Dispose()
                 myAudio = Nothing
             End If
             fileNameProp = value
