@@ -4,9 +4,9 @@ Imports raltadex.Layout
 Public Class StartTests
 
     ''' <summary>
-    ''' Runs Test.main with the arguments; once its main window shows, runs check on it and closes it.
+    ''' Runs start (Test.main with its arguments, say); once its main window shows, runs check on it and closes it.
     ''' </summary>
-    Private Sub RunStart(ByVal args() As String, ByVal check As Action(Of MainWindow))
+    Private Sub RunStart(ByVal start As Action, ByVal check As Action(Of MainWindow))
         Dim failure As Exception = Nothing
         Dim checked As Boolean = False
         Dim closer As New System.Windows.Forms.Timer
@@ -28,7 +28,7 @@ Public Class StartTests
                                 End Sub
         closer.Start()
         Program.ResetProxy()
-        raltadex.Test.main(args)
+        start()
         Assert.True(checked)
         If failure IsNot Nothing Then Throw failure
     End Sub
@@ -36,13 +36,16 @@ Public Class StartTests
     <Fact>
     Public Sub StartShowsTheMainWindowOnItsFourSteps()
         Program.OnUi(Sub()
-                         RunStart(New String() {}, Sub(w)
-                                                       For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
-                                                           Assert.True(b.Visible)
-                                                       Next
-                                                       Assert.True(w.Step1Panel.Visible)
-                                                       Assert.Equal("MyPresentation", ApplicationProxy.GetInstance().ProjectName)
-                                                   End Sub)
+                         ' The program's start, and its display test, which builds the window with no arguments.
+                         For Each start As Action In New Action() {Sub() raltadex.Test.main(New String() {}), AddressOf raltadex.GuiUnitTest.DisplayGuiTest}
+                             RunStart(start, Sub(w)
+                                                 For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
+                                                     Assert.True(b.Visible)
+                                                 Next
+                                                 Assert.True(w.Step1Panel.Visible)
+                                                 Assert.Equal("MyPresentation", ApplicationProxy.GetInstance().ProjectName)
+                                             End Sub)
+                         Next
                      End Sub)
     End Sub
 
@@ -57,48 +60,12 @@ Public Class StartTests
                          ApplicationProxy.GetInstance().SaveProjectAs(file)
                          w.Close()
 
-                         RunStart(New String() {file}, Sub(started)
+                         RunStart(Sub() raltadex.Test.main(New String() {file}), Sub(started)
                                                            Assert.True(started.Step2Panel.Visible)
                                                            Assert.Equal(video, started.VideoFileTextBox.Text)
                                                            Assert.Equal(file, ApplicationProxy.GetInstance().Filename)
                                                            Assert.Equal(LayoutCollection.LayoutType._h2_1, ApplicationProxy.GetInstance().Layout)
                                                        End Sub)
-                     End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub TheMainWindowBuiltWithoutArgumentsShowsItsFourSteps()
-        Program.OnUi(Sub()
-                         Program.ResetProxy()
-                         Dim failure As Exception = Nothing
-                         Dim checked As Boolean = False
-                         Dim closer As New System.Windows.Forms.Timer With {.Interval = 300}
-                         AddHandler closer.Tick, Sub()
-                                                     For Each f As Form In System.Windows.Forms.Application.OpenForms
-                                                         If TypeOf f Is MainWindow AndAlso f.Visible Then
-                                                             closer.Stop()
-                                                             Dim w As MainWindow = CType(f, MainWindow)
-                                                             Try
-                                                                 For Each b As Control In New Control() {w.Step1Button, w.Step2Button, w.Step3Button, w.Step4Button}
-                                                                     Assert.True(b.Visible)
-                                                                 Next
-                                                                 Assert.True(w.Step1Panel.Visible)
-                                                                 w.Close()
-                                                             Catch ex As Exception
-                                                                 failure = ex
-                                                                 w.Dispose()
-                                                             End Try
-                                                             checked = True
-                                                             Exit For
-                                                         End If
-                                                     Next
-                                                 End Sub
-                         closer.Start()
-                         ' The display test of the program shows the window through it.
-                         raltadex.GuiUnitTest.DisplayGuiTest()
-                         closer.Stop()
-                         Assert.True(checked)
-                         If failure IsNot Nothing Then Throw failure
                      End Sub)
     End Sub
 
