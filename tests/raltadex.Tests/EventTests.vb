@@ -813,4 +813,29 @@ Public Class EventTests
                      End Sub)
     End Sub
 
+    <Fact>
+    Public Sub EditedEventsStayGroupedWithTheEventsInTheList()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartOnStep3()
+                         MoveCursor(w, 1)
+                         AddJavascript(w, "js1")
+                         MoveCursor(w, 1.5)
+                         AddJavascript(w, "js2")
+                         ' js2 is the key of the group and js1 its member; each is edited in turn.
+                         For Each name As String In New String() {"js2", "js1"}
+                             App.CurrentEvent = Named(name)
+                             EditCurrent(Of CallJavascriptDialog)(w, Sub(d)
+                                                d.CallJavascriptTextBox2.Text = "stop()"
+                                                Program.Click(d.CallJavascriptButton2)
+                                            End Sub)
+                             Dim key As ComposedEvent = CType(Named("js1"), ComposedEvent).Key
+                             Assert.Same(Named(key.Name), key)
+                             Assert.Same(key, CType(Named("js2"), ComposedEvent).Key)
+                             Dim other As BaseEvent = key.EventList(0)
+                             Assert.Same(Named(other.Name), other)
+                         Next
+                         w.Close()
+                     End Sub)
+    End Sub
+
 End Class

@@ -740,6 +740,16 @@ Public Class ApplicationProxy
 
             mProject.Events.UpdateEvent(oldE, newE)
 
+            ' The dialog's copy still holds oldE's key and members. Once the collection has taken
+            ' the copy, oldE leaves its group, the copy drops those links (KeyCreate empties its
+            ' members) and is grouped again, as AddEvent does.
+            If TypeOf oldE Is ComposedEvent AndAlso Not IsNothing(CType(oldE, ComposedEvent).Key) Then
+                DelComposed(oldE)
+                CType(newE, ComposedEvent).KeyCreate()
+                CType(newE, ComposedEvent).Key = Nothing
+                AddComposedEvent(newE)
+            End If
+
             SetEventState()
 
         Catch ex As EventNameExistsException
