@@ -118,6 +118,77 @@ Public Class PublishTests
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
     End Function
 
+    ''' <summary>
+    ''' A one-session FTP server on a free port that answers one download (TYPE, PASV, RETR): it
+    ''' sends the parts 0.5 s apart, ends the data connection and replies 226. Returns its port.
+    ''' </summary>
+    Private Function ServeSlowly(ByVal ParamArray parts() As String) As Integer
+        Dim control As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0), data As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        control.Start()
+        data.Start()
+        Dim port As Integer = CType(data.LocalEndpoint, Net.IPEndPoint).Port
+        Threading.Tasks.Task.Run(Sub()
+                                     Using c As Net.Sockets.TcpClient = control.AcceptTcpClient()
+                                         Dim r As New StreamReader(c.GetStream()), w As New StreamWriter(c.GetStream()) With {.AutoFlush = True}
+                                         For Each reply As String In New String() {"220 Ready", "200 Binary", "227 Passive (127,0,0,1," & port \ 256 & "," & port Mod 256 & ")", "150 Sending"}
+                                             If reply <> "220 Ready" Then r.ReadLine()
+                                             w.Write(reply & vbCrLf)
+                                         Next
+                                         Using d As Net.Sockets.TcpClient = data.AcceptTcpClient()
+                                             For Each part As String In parts
+                                                 d.GetStream().Write(Text.Encoding.ASCII.GetBytes(part), 0, part.Length)
+                                                 Threading.Thread.Sleep(500)
+                                             Next
+                                         End Using
+                                         w.Write("226 Done" & vbCrLf)
+                                     End Using
+                                     control.Stop()
+                                     data.Stop()
+                                 End Sub)
+        Return CType(control.LocalEndpoint, Net.IPEndPoint).Port
+    End Function
+
+    <Fact>
+    Public Sub ADownloadReadsAllTheDataTheServerSends()
+        ' Without a size, and with a size larger than what the server sends.
+        For Each size As Long In New Long() {0, 100}
+            Dim ftp As New raltadex.FTPConnection.FTP("127.0.0.1", ServeSlowly("first ", "second"))
+            Dim got As Threading.Tasks.Task(Of Byte()) = Threading.Tasks.Task.Run(Function() ftp.FtpGetFile("talk.rm", "", size).ToArray())
+            Assert.True(got.Wait(10000), "the download with size " & size & " did not end")
+            Assert.Equal("first second", Text.Encoding.ASCII.GetString(got.Result))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ARefusedDownloadOrUploadFailsWithoutWaiting()
+        Dim file As String = Path.Combine(Program.NewFolder("refused"), "notes.txt")
+        IO.File.WriteAllText(file, "notes")
+        ' A file the server does not have; a folder (the server's root) it does not let us write to.
+        For Each transfer As Func(Of raltadex.FTPConnection.FTP, MemoryStream) In New Func(Of raltadex.FTPConnection.FTP, MemoryStream)() {
+                Function(f) f.FtpGetFile("pub/none.rm", "", 0), Function(f) f.FtpPutFile(file, "notes.txt", 5)}
+            Dim ftp As New raltadex.FTPConnection.FTP("127.0.0.1", 2121)
+            Program.OnUi(Sub() ftp.IdVerify("anonymous", "me@example.com"))
+            Dim e As AggregateException = Assert.Throws(Of AggregateException)(Function() Threading.Tasks.Task.Run(Function() transfer(ftp)).Wait(10000))
+            Assert.IsType(Of raltadex.Exceptions.FTPError)(e.InnerException)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AFolderIsRemovedByNameAndASessionClosesOnce()
+        Dim name As String = NewName("gone")
+        Program.OnUi(Sub()
+                         Dim ftp As New raltadex.FTPConnection.FTP("127.0.0.1", 2121)
+                         ftp.IdVerify("anonymous", "me@example.com")
+                         ftp.MoveTo("pub")
+                         ftp.FolderOp(name, True)
+                         ftp.RemoveFolder(name)
+                         Assert.False(ftp.FolderExists(name))
+                         ftp.Close()
+                         Assert.False(ftp.Connected)
+                         ftp.Close()
+                     End Sub)
+    End Sub
+
     <Fact>
     Public Sub PublishLocallyWritesTheSite()
         Dim folder As String = Program.NewFolder("publish-local")

@@ -177,11 +177,12 @@ Public Sub Close()
       Try
          'closes ftpclient and send command to server to logout
          mBytes = Encoding.ASCII.GetBytes("QUIT" & vbCrLf)
-         ' QUIT is sent and its reply read before the socket is closed. If any step throws, the
-         ' object is marked disconnected.
+         ' QUIT is sent and its reply read before the socket is closed. Either way the object is
+         ' then marked disconnected.
          mNetStream.Write(mBytes, 0, mBytes.Length)
          GetResponse()
          mTCPClient.Close()
+         mConnected = False
 
       Catch e As Exception
          mConnected = False
@@ -431,8 +432,8 @@ Public Function cmdPasv2Port() As Integer
 End Function
 
 ''' <summary>
-''' BytesWillRec 0 reads until no more bytes are buffered. A positive value reads until that many
-''' bytes arrive. A negative value throws InvalidFileLength.
+''' BytesWillRec 0 reads until the server ends the data connection. A positive value reads until
+''' that many bytes arrive or the connection ends. A negative value throws InvalidFileLength.
 ''' </summary>
 Private Function OtherPortGet(ByVal intDataPort As Integer, Optional ByVal BytesWillRec As Long = 0) As MemoryStream
 
@@ -458,7 +459,7 @@ Private Function OtherPortGet(ByVal intDataPort As Integer, Optional ByVal Bytes
 
             With mDataStream
 
-               Do While .DataAvailable
+               Do While intBytesRec > 0
                   mBytes = New Byte(mTCPData.ReceiveBufferSize) {}
                   intBytesRec = mDataStream.Read(mBytes, 0, mTCPData.ReceiveBufferSize)
                   mmsData.Write(mBytes, 0, intBytesRec)
@@ -476,6 +477,7 @@ Private Function OtherPortGet(ByVal intDataPort As Integer, Optional ByVal Bytes
 
                mBytes = New Byte(mTCPData.ReceiveBufferSize) {}
                intBytesRec = mDataStream.Read(mBytes, 0, mTCPData.ReceiveBufferSize)
+               If intBytesRec = 0 Then Exit Do
                mmsData.Write(mBytes, 0, intBytesRec)
                intTotalRead = intTotalRead + intBytesRec
                RaiseEvent Transferring(intTotalRead, BytesWillRec)
@@ -628,7 +630,8 @@ Public Function FtpGetFile(ByVal strFile As String, ByVal strDest As String, ByV
             intDataPort = cmdPasv2Port()
 
             'Issue the RETR <FileName> command.
-            FtpCommand("RETR " & strFile)
+            ' A refusal (no 1xx reply) ends the download here; no data and no further reply follow.
+            If Not FtpCommand("RETR " & strFile).Substring(0, 1) = "1" Then Throw New Exceptions.FTPError(EC.DownUpLoadFailure)
             'we'll read all the data currently in the DataStream.
             'and return the Data as a Memory stream.
             mmsData = OtherPortGet(intDataPort, intSize)
@@ -664,6 +667,8 @@ Public Function FtpPutFile(ByVal strFile As String, ByVal strDest As String, ByV
             intDataPort = cmdPasv2Port()
 
             strResponse = FtpCommand("STOR " & strDest)
+            ' A refusal (no 1xx reply) ends the upload here; no data is sent.
+            If Not strResponse.Substring(0, 1) = "1" Then Throw New Exceptions.FTPError(EC.DownUpLoadFailure)
 
             intRP = mFTPResponse.LastIndexOf(")", mFTPResponse.Length - 1)
             intLP = mFTPResponse.LastIndexOf("(", intRP)
@@ -747,13 +752,13 @@ End Function
                 mmsData.Write(mBytes, 0, intBytesRec)
                 intTotalRead = intBytesRec
 
-                ' For a Long, Nothing is 0, so this is the same read-until-idle branch as in
+                ' For a Long, Nothing is 0, so this is the same read-until-closed branch as in
                 ' OtherPortGet, without progress events.
                 If BytesWillRec = Nothing Then
 
                     With mDataStream
 
-                        Do While .DataAvailable
+                        Do While intBytesRec > 0
 
                             mBytes = New Byte(mTCPData.ReceiveBufferSize) {}
                             intBytesRec = mDataStream.Read(mBytes, 0, mTCPData.ReceiveBufferSize)
@@ -817,7 +822,7 @@ End Function
         Dim isOK As Boolean
 
         ' The return value is always Nothing. Failure is reported only by the exception.
-        isOK = FtpCommand("RMD -rf ./" & cName).IndexOf("250") <> -1
+        isOK = FtpCommand("RMD ./" & cName).IndexOf("250") <> -1
 
         If Not isOK Then Throw New Exceptions.FTPError(EC.RMDFailure)
     End Function
