@@ -812,9 +812,9 @@ End Function
     Public Function FolderExists(ByVal cName As String) As Boolean
         Dim strList As String
         strList = DirList("")
-        ' Plain substring match, so a name contained in any other entry also counts. Without a
-        ' match the function returns False.
-        If strList.IndexOf(cName) <> -1 Then Return True
+        ' A listing line ends with its entry's name after a space, so only an entry of that very
+        ' name counts. Without a match the function returns False.
+        If strList.Replace(vbCr, "").IndexOf(" " & cName & vbLf) <> -1 Then Return True
 
     End Function
 
