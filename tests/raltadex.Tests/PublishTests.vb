@@ -190,6 +190,28 @@ Public Class PublishTests
     End Sub
 
     <Fact>
+    Public Sub TheSessionIsClosedWhenTheLoginFailsOrTheFolderExists()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Dim app As ApplicationProxy = ApplicationProxy.GetInstance()
+                         Dim session As PropertyInfo = GetType(raltadex.Strategies.FtpTransfer).GetProperty("mFTP", BindingFlags.NonPublic Or BindingFlags.Instance)
+                         app.SetWebServerSettings("127.0.0.1", 2121, "raltadex", "wrong", "", "")
+                         Dim check As New raltadex.Strategies.FtpTransfer
+                         Assert.Throws(Of raltadex.Exceptions.FTPError)(Sub() check.CheckWebParameters())
+                         Assert.False(CType(session.GetValue(check), raltadex.FTPConnection.FTP).Connected)
+
+                         ' The server's root holds the folder pub.
+                         app.ProjectName = "pub"
+                         app.SetWebServerSettings("127.0.0.1", 2121, "anonymous", "me@example.com", "", "")
+                         Dim transfer As New raltadex.Strategies.FtpTransfer
+                         transfer.Transfer(Program.NewFolder("unsent"))
+                         Assert.False(CType(session.GetValue(transfer), raltadex.FTPConnection.FTP).Connected)
+                         Assert.Equal(New String() {CStr(New Configuration.AppSettingsReader().GetValue("FTPDirExists.Text", GetType(String)))}, Program.Messages.ToArray())
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PublishLocallyWritesTheSite()
         Dim folder As String = Program.NewFolder("publish-local")
         Program.OnUi(Sub()

@@ -27,8 +27,8 @@ Public Class FtpTransfer
     ''' <summary>
     ''' dirName is the local output folder. Its top-level files and one level of subfolders are
     ''' copied under a remote folder named after the project. An FTPError thrown outside the
-    ''' per-file handlers skips the remaining steps and is reported, and the progress display is
-    ''' still hidden afterwards.
+    ''' per-file handlers skips the remaining steps, closes the open session and is reported, and
+    ''' the progress display is still hidden afterwards.
     ''' </summary>
     Public Sub Transfer(ByVal dirName As String)
 
@@ -73,6 +73,7 @@ Public Class FtpTransfer
             End If
         Catch e As FTPError
             SetErrorMessage(e.ErrorCode)
+            CloseAfterError()
         End Try
 
         ApplicationProxy.GetInstance().ProgressRatio = 1.0
@@ -89,18 +90,39 @@ Public Class FtpTransfer
 
     Public Sub CheckWebParameters()
         mFTP = New FTP(ApplicationProxy.GetInstance().WebServerHost, ApplicationProxy.GetInstance().WebServerPort)
-        LoginWeb()
-        MoveToBaseDir(ApplicationProxy.GetInstance().WebServerRemoteDirectory)
-        CheckParams()
+        Try
+            LoginWeb()
+            MoveToBaseDir(ApplicationProxy.GetInstance().WebServerRemoteDirectory)
+            CheckParams()
+        Catch e As FTPError
+            CloseAfterError()
+            Throw
+        End Try
         mFTP.Close()
     End Sub
 
     Public Sub CheckBroadcastParameters()
         mFTP = New FTP(ApplicationProxy.GetInstance().BroadcastHost, ApplicationProxy.GetInstance().BroadcastPort)
-        LoginBroadcast()
-        MoveToBaseDir(ApplicationProxy.GetInstance().BroadcastRemoteDirectory)
-        CheckParams()
+        Try
+            LoginBroadcast()
+            MoveToBaseDir(ApplicationProxy.GetInstance().BroadcastRemoteDirectory)
+            CheckParams()
+        Catch e As FTPError
+            CloseAfterError()
+            Throw
+        End Try
         mFTP.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Closes the session that an FTP error left open. A failure to close is not reported, so the
+    ''' error that came first is the one shown.
+    ''' </summary>
+    Private Sub CloseAfterError()
+        Try
+            If Not mFTP Is Nothing Then mFTP.Close()
+        Catch e As FTPError
+        End Try
     End Sub
 
     Private Sub LoginWeb()
