@@ -104,8 +104,12 @@ Public Class DestinationDialog
 	End Sub
 
 	Private Sub DestinationButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationButton2.Click
-      ' CInt raises an exception on an empty or non-numeric port, so nothing is stored and the
+      ' An empty or non-numeric port is refused with a message, so nothing is stored and the
       ' dialog stays open.
+      If Not IsNumeric(DestinationWebTextBox2.Text) Or (DestinationCheckBox1.Checked And Not IsNumeric(DestinationBroadcastTextBox2.Text)) Then
+        MsgBox(New System.Configuration.AppSettingsReader().GetValue("addEventFieldMissingError.Text", GetType(System.String)))
+        Exit Sub
+      End If
       Raltadex.Application.ApplicationProxy.GetInstance().SetWebServerSettings(Raltadex.Strategies.FtpTransfer.GetCorrectHost(DestinationWebTextBox1.Text), CInt(DestinationWebTextBox2.Text), DestinationWebTextBox3.Text, _
             DestinationWebTextBox4.Text, DestinationWebTextBox5.Text, DestinationWebTextBox6.Text)
       'Handles the set if broadcast is on.
@@ -125,8 +129,13 @@ Public Class DestinationDialog
 	''' </summary>
 	Private Sub DestinationCheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationCheckBox1.Click
 
-		' Web settings are stored before the broadcast flag, and a bad web port stops the flag
-		' from being set.
+		' Web settings are stored before the broadcast flag. An empty or non-numeric web port is
+		' refused with a message; the box then shows the stored flag again.
+		If Not IsNumeric(DestinationWebTextBox2.Text) Then
+			MsgBox(New System.Configuration.AppSettingsReader().GetValue("addEventFieldMissingError.Text", GetType(System.String)))
+			DestinationCheckBox1.Checked = Raltadex.Application.ApplicationProxy.GetInstance().BroadcastEnabled
+			Exit Sub
+		End If
 		raltadex.Application.ApplicationProxy.GetInstance().SetWebServerSettings(raltadex.Strategies.FtpTransfer.GetCorrectHost(DestinationWebTextBox1.Text), CInt(DestinationWebTextBox2.Text), DestinationWebTextBox3.Text, _
                     DestinationWebTextBox4.Text, DestinationWebTextBox5.Text, DestinationWebTextBox6.Text)
 		Raltadex.Application.ApplicationProxy.GetInstance().BroadcastEnabled = (DestinationCheckBox1.Checked)

@@ -212,6 +212,24 @@ Public Class PublishTests
     End Sub
 
     <Fact>
+    Public Sub TheDestinationDialogRefusesAPortThatIsNotANumber()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         Dim d As DestinationDialog = CType(GetType(MainWindow).GetField("mDestinationDialog", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(w), DestinationDialog)
+                         d.DestinationWebTextBox2.Text = ""
+                         GetType(DestinationDialog).GetMethod("DestinationButton2_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d, New Object() {d.DestinationButton2, EventArgs.Empty})
+                         d.DestinationWebTextBox2.Text = "2l21"
+                         Program.Click(d.DestinationCheckBox1)
+
+                         Assert.False(d.DestinationCheckBox1.Checked)
+                         Assert.False(ApplicationProxy.GetInstance().BroadcastEnabled)
+                         Dim missing As String = CStr(New Configuration.AppSettingsReader().GetValue("addEventFieldMissingError.Text", GetType(String)))
+                         Assert.Equal(New String() {missing, missing}, Program.Messages.ToArray())
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PublishLocallyWritesTheSite()
         Dim folder As String = Program.NewFolder("publish-local")
         Program.OnUi(Sub()
