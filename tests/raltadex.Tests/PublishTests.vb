@@ -230,6 +230,21 @@ Public Class PublishTests
     End Sub
 
     <Fact>
+    Public Sub TheRamFileTakesTheVideosNameWithItsExtensionReplaced()
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = Program.StartWindow()
+                         ' In a folder whose name holds the extension; with the extension in capitals.
+                         For Each video As String In New String() {Path.Combine(Program.NewFolder("clips.rm"), "talk.rm"), Path.Combine(Program.NewFolder("clips"), "talk.RM")}
+                             IO.File.WriteAllText(video, "video")
+                             Call New raltadex.Strategies.RamFileCompositor(video, True).Compose()
+                             Assert.Equal("video", Read(video))
+                             Assert.Equal("file://" & Path.GetFileName(video), Read(Path.ChangeExtension(video, ".ram")))
+                         Next
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PublishLocallyWritesTheSite()
         Dim folder As String = Program.NewFolder("publish-local")
         Program.OnUi(Sub()

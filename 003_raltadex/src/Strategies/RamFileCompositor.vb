@@ -25,8 +25,6 @@ Namespace Strategies
 
         Public Sub Compose() Implements Strategies.Compositor.Compose
             Dim ap As Application.ApplicationProxy = Application.ApplicationProxy.GetInstance
-            ' False overwrites any existing .ram file.
-            Dim mWriter As StreamWriter = New StreamWriter(GetRamFilename(mFile), False)
 
             Dim f As New FileInfo(mFile)
             Dim s As String
@@ -46,6 +44,9 @@ Namespace Strategies
 
             End If
 
+            ' Opened once the address is made, so a failure there leaves no file open. False
+            ' overwrites any existing .ram file.
+            Dim mWriter As StreamWriter = New StreamWriter(GetRamFilename(mFile), False)
             mWriter.Write(s)
             mWriter.Close()
 
@@ -76,9 +77,8 @@ Namespace Strategies
 
         Public Shared Function GetRamFilename(ByVal RaFilename As String) As String
 
-            ' Replaces every occurrence of the extension, not just the last. If the name lacks the
-            ' extension, it comes back unchanged.
-            Return RaFilename.Replace(Application.ApplicationProxy.GetInstance.EncodingJobProxy.FileExtension, ".ram")
+            ' Replaces the file's own extension, whatever its letter case; folder names are kept.
+            Return Path.ChangeExtension(RaFilename, ".ram")
 
         End Function
 
