@@ -245,6 +245,30 @@ Public Class PublishTests
     End Sub
 
     <Fact>
+    Public Sub TwoOverlaysOfTheSameLevelAreBothEncoded()
+        Dim folder As String = Program.NewFolder("publish-overlays")
+        Program.OnUi(Sub()
+                         Dim w As MainWindow = StartProject()
+                         Dim image As New fileutil.LocalFile
+                         image.Path = Path.Combine(folder, "logo.png")
+                         Using b As New Bitmap(20, 20)
+                             b.Save(image.Path, Imaging.ImageFormat.Png)
+                         End Using
+                         Dim first As New IncrustationEvent("first", 0.5, image, 1), second As New IncrustationEvent("second", 2, image, 1)
+                         second.PriorityLevel = first.PriorityLevel
+                         ApplicationProxy.GetInstance().AddEvent(first)
+                         ApplicationProxy.GetInstance().AddEvent(second)
+                         ApplicationProxy.GetInstance().LocalFolderName = folder
+                         FillStep4(w, False, "show")
+                         Program.Click(w.Publish_PersonalizedButton)
+
+                         Assert.Empty(Program.Messages)
+                         Assert.Equal(2, Text.RegularExpressions.Regex.Matches(w.AxHelixProducer1.JobXMLString, "sl-prefilter-incrustation").Count)
+                         w.Close()
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub PublishLocallyWritesTheSite()
         Dim folder As String = Program.NewFolder("publish-local")
         Program.OnUi(Sub()

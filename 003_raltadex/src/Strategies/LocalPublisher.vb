@@ -123,7 +123,7 @@ endtry:
 
         Public Sub LoadJobIntoProducer()
             ' The job is written to a temp file and read back as text. The writer is closed first
-            ' so that the whole document is on disk before it is read.
+            ' so that the whole document is on disk before it is read; the file is then deleted.
             Dim tempfile As String = System.IO.Path.GetTempFileName
             Dim jobstring As String = ""
             Dim xtw As New XmlTextWriter(tempfile, System.Text.Encoding.UTF8)
@@ -136,6 +136,7 @@ endtry:
             jobstring = sr.ReadToEnd
             mProducer.JobXMLString = jobstring
             sr.Close()
+            System.IO.File.Delete(tempfile)
         End Sub
 
         Public Sub LoadEventsIntoProducer()
@@ -159,7 +160,7 @@ endtry:
 
             'First, get all Incrustation events, sort them by priority, and put them in the Incrustation prefilter
             Dim eventpriority As New System.Collections.ArrayList
-            Dim eventprefilter As New Hashtable
+            Dim eventprefilter As New System.Collections.ArrayList
             While e.MoveNext
                 Dim nextevent As raltadex.Events.BaseEvent = CType(e.Current, raltadex.Events.BaseEvent)
                 bAddAnEvent = False
@@ -234,13 +235,13 @@ endtry:
 
                         eventpriority.Add(tie.PriorityLevel)
 
-                        ' Priority levels are Hashtable keys, so two incrustations with the same
-                        ' PriorityLevel make Add throw. Publish then reports the Helix error.
-                        eventprefilter.Add(tie.PriorityLevel, mAppProxy.EncodingJobProxy.AddIncrustationPrefilter(tie))
+                        ' Each prefilter is kept at the same index as its priority level, so two
+                        ' incrustations may share a level.
+                        eventprefilter.Add(mAppProxy.EncodingJobProxy.AddIncrustationPrefilter(tie))
                     ElseIf TypeOf nextevent Is raltadex.Events.IncrustationEvent Then
                         Dim ie As raltadex.Events.IncrustationEvent = CType(nextevent, raltadex.Events.IncrustationEvent)
                         eventpriority.Add(ie.PriorityLevel)
-                        eventprefilter.Add(ie.PriorityLevel, mAppProxy.EncodingJobProxy.AddIncrustationPrefilter(ie))
+                        eventprefilter.Add(mAppProxy.EncodingJobProxy.AddIncrustationPrefilter(ie))
                     ElseIf TypeOf nextevent Is raltadex.Events.HideEvent Then
                         Dim hevt As raltadex.Events.HideEvent = CType(nextevent, raltadex.Events.HideEvent)
                         Dim enum1 As System.Collections.IEnumerator = hevt.Dependencies.GetEnumerator
@@ -287,10 +288,11 @@ endtry:
             ' priority order.
             mAppProxy.EncodingJobProxy.ClearAllIncrustationPrefilters()
 
-            eventpriority.Sort()
+            Dim priorities() As Object = eventpriority.ToArray(), prefilters() As Object = eventprefilter.ToArray()
+            Array.Sort(priorities, prefilters)
 
             For i As Integer = 0 To eventpriority.Count - 1
-                mAppProxy.EncodingJobProxy.SetPrefilter(raltadex.Job.EncodingJobProxy.PrefilterType.IncrustationPrefilter, CType(eventprefilter(eventpriority(i)), raltadex.Job.Prefilter))
+                mAppProxy.EncodingJobProxy.SetPrefilter(raltadex.Job.EncodingJobProxy.PrefilterType.IncrustationPrefilter, CType(prefilters(i), raltadex.Job.Prefilter))
             Next
 
             ' The resize prefilter is moved to the current position, which comes after all the
