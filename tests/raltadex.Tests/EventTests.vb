@@ -181,6 +181,18 @@ Public Class EventTests
         Return CType(layers.Current, Layout.Layer).Name
     End Function
 
+    ''' <summary>A new window on step 3 with a URL event "page" at 1 s, its hide at 3 s and a JavaScript call "js1" at 5 s.</summary>
+    Private Function StartWithAPageItsHideAndAJavascript() As MainWindow
+        Dim w As MainWindow = StartOnStep3()
+        MoveCursor(w, 1)
+        AddUrl(w, "page", "http://a.example/", 1)
+        MoveCursor(w, 3)
+        Program.Click(w.HideEvent_Button)
+        MoveCursor(w, 5)
+        AddJavascript(w, "js1")
+        Return w
+    End Function
+
     Private Function Named(ByVal name As String) As BaseEvent
         Return App.Events.GetEventByName(name)
     End Function
@@ -509,13 +521,7 @@ Public Class EventTests
     <Fact>
     Public Sub DeleteRemovesTheSelectedEventWithItsDependents()
         Program.OnUi(Sub()
-                         Dim w As MainWindow = StartOnStep3()
-                         MoveCursor(w, 1)
-                         AddUrl(w, "page", "http://a.example/", 1)
-                         MoveCursor(w, 3)
-                         Program.Click(w.HideEvent_Button)
-                         MoveCursor(w, 5)
-                         AddJavascript(w, "js1")
+                         Dim w As MainWindow = StartWithAPageItsHideAndAJavascript()
                          Assert.Equal(3, App.Events.Count)
                          App.CurrentEvent = Named("page")
                          Program.Click(w.DeleteEvent_Button)
@@ -739,11 +745,7 @@ Public Class EventTests
                                                       Dim cell As Rectangle = grid.GetCellBounds(i, 3)
                                                       Invoke(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, cell.X + 2, cell.Y + 2, 0))
                                                       Dim r As Rectangle = Strategies.WebBrowserCompositor.ResizeLayer(CType(Named("image" & i), ImageEvent).Layer).Region
-                                                      Dim s As Size = d.PointImagePictureBox1.Image.Size
-                                                      Dim aspect As Double = images(i).Width / images(i).Height
-                                                      Dim said As String = images(i).ToString() & " in " & r.Size.ToString() & " gave " & s.ToString()
-                                                      Assert.True(s.Width <= r.Width AndAlso s.Height <= r.Height AndAlso (s.Width = r.Width OrElse s.Height = r.Height), said)
-                                                      Assert.True(Math.Abs(s.Width / s.Height - aspect) < 0.02 * aspect, said)
+                                                      Program.AssertFitted(images(i), r, d.PointImagePictureBox1.Image.Size, "")
                                                   Next
                                               End Sub)
                          w.Close()
@@ -773,13 +775,7 @@ Public Class EventTests
     <Fact>
     Public Sub RenameToAUsedNameLeavesTheEventAndItsHide()
         Program.OnUi(Sub()
-                         Dim w As MainWindow = StartOnStep3()
-                         MoveCursor(w, 1)
-                         AddUrl(w, "page", "http://a.example/", 1)
-                         MoveCursor(w, 3)
-                         Program.Click(w.HideEvent_Button)
-                         MoveCursor(w, 5)
-                         AddJavascript(w, "js1")
+                         Dim w As MainWindow = StartWithAPageItsHideAndAJavascript()
                          Dim page As BaseEvent = Named("page")
                          App.CurrentEvent = page
                          EditCurrent(Of LoadURLDialog)(w, Sub(d)

@@ -137,6 +137,14 @@ Public Module Program
         Return file
     End Function
 
+    ''' <summary>Asserts that an image of the given size, shown in region as got, fills one side of it and keeps its shape.</summary>
+    Public Sub AssertFitted(ByVal image As Size, ByVal region As Rectangle, ByVal got As Size, ByVal where As String)
+        Dim aspect As Double = image.Width / image.Height
+        Dim said As String = where & image.ToString() & " in " & region.Size.ToString() & " gave " & got.ToString()
+        Assert.True(got.Width <= region.Width AndAlso got.Height <= region.Height AndAlso (got.Width = region.Width OrElse got.Height = region.Height), said)
+        Assert.True(Math.Abs(got.Width / got.Height - aspect) < 0.02 * aspect, said)
+    End Sub
+
     ''' <summary>A new empty folder under the temp folder.</summary>
     Public Function NewFolder(ByVal name As String) As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "raltadex-tests", name)

@@ -511,11 +511,7 @@ Public Class PublishTests
 
                              For i As Integer = 0 To 2
                                  Dim r As Rectangle = Strategies.WebBrowserCompositor.ResizeLayer(layers(i)).Region
-                                 Dim s As Size = ImageSize(Read(page), "fit" & i)
-                                 Dim aspect As Double = images(i).Width / images(i).Height
-                                 Dim said As String = If(realOne, "RealOne ", "WebTV ") & images(i).ToString() & " in " & r.Size.ToString() & " gave " & s.ToString()
-                                 Assert.True(s.Width <= r.Width AndAlso s.Height <= r.Height AndAlso (s.Width = r.Width OrElse s.Height = r.Height), said)
-                                 Assert.True(Math.Abs(s.Width / s.Height - aspect) < 0.02 * aspect, said)
+                                 Program.AssertFitted(images(i), r, ImageSize(Read(page), "fit" & i), If(realOne, "RealOne ", "WebTV "))
                              Next
                              w.Close()
                          Next
