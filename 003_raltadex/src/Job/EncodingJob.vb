@@ -157,9 +157,9 @@ Namespace Job
                                     w.WriteEndElement()
                                     w.WriteStartElement("value")
                                     w.WriteAttributeString("type", "uint")
-                                    ' The stored string is converted to a number. For example, "3"
-                                    ' is written as 3.
-                                    w.WriteString(CInt(e.Value))
+                                    ' o holds the stored string converted to a number above. For
+                                    ' example, "3" is written as 3.
+                                    w.WriteString(o)
                                     w.WriteEndElement()
 
                                 Case ClipInfoType.Copyright
