@@ -90,7 +90,7 @@ namespace HelixProducerLib
     /// Runtime-callable wrapper for the duration coclass. The Guid must match the registered class,
     /// or creating the object fails with a COM error.
     /// </summary>
-    [Guid("80F6E410-210B-454C-B523-97D7C2541FF3"), ClassInterface(ClassInterfaceType.None), ComImport, TypeLibType((short) 2)]
+    [Guid("80F6E410-210B-454C-B523-97D7C2541FF3"), ClassInterface(ClassInterfaceType.None), ComImport, TypeLibType(TypeLibTypeFlags.FCanCreate)]
     public class HelixDurationClass : IDuration, HelixDuration
     {
         /// <summary>
@@ -119,7 +119,7 @@ namespace HelixProducerLib
     /// is added through _IProducerCtrlEvents_Event; the list is terminated by double null
     /// characters, so removing them breaks the lookup.
     /// </summary>
-    [Guid("66F8592D-33E8-11D7-8A24-00045A785B71"), ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType((short) 2), ComSourceInterfaces("HelixProducerLib._IProducerCtrlEvents\0\0")]
+    [Guid("66F8592D-33E8-11D7-8A24-00045A785B71"), ComImport, ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FCanCreate), ComSourceInterfaces("HelixProducerLib._IProducerCtrlEvents\0\0")]
     public class HelixProducerClass : IProducerCtrl, HelixProducer, _IProducerCtrlEvents_Event
     {
         public virtual extern event _IProducerCtrlEvents_OnProgressEventHandler OnProgress;
@@ -340,7 +340,7 @@ namespace HelixProducerLib
     /// <summary>
     /// The control's outgoing (event) interface, as the connection point sees it.
     /// </summary>
-    [ComImport, Guid("B9F6B2A1-3D0E-4C8A-9E55-6F1A2C7D8E01"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType((short) 0x1000)]
+    [ComImport, Guid("B9F6B2A1-3D0E-4C8A-9E55-6F1A2C7D8E01"), InterfaceType(ComInterfaceType.InterfaceIsIDispatch), TypeLibType(TypeLibTypeFlags.FDispatchable)]
     public interface _IProducerCtrlEvents
     {
         [DispId(1)]
@@ -364,7 +364,7 @@ namespace HelixProducerLib
     /// <summary>
     /// The .NET events of the coclass; adding a handler advises a _IProducerCtrlEvents_SinkHelper.
     /// </summary>
-    [ComVisible(false), ComEventInterface(typeof(_IProducerCtrlEvents), typeof(_IProducerCtrlEvents_SinkHelper)), TypeLibType((short) 0x10)]
+    [ComVisible(false), ComEventInterface(typeof(_IProducerCtrlEvents), typeof(_IProducerCtrlEvents_SinkHelper)), TypeLibType(TypeLibTypeFlags.FHidden)]
     public interface _IProducerCtrlEvents_Event
     {
         event _IProducerCtrlEvents_OnProgressEventHandler OnProgress;
