@@ -170,21 +170,21 @@ namespace HelixProducerLib
         /// MarshalAs Struct returns a VARIANT, so callers get a boxed value such as an array and
         /// must cast it themselves.
         /// </summary>
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x10)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(16)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetAudioDevices();
-        [DispId(0x11), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(17), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetVideoDevices();
         [return: MarshalAs(UnmanagedType.Struct)]
-        [DispId(0x12), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(18), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern object GetAudioDeviceDialogNames([In] int ulDeviceID);
-        [DispId(0x13), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(19), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetVideoDeviceDialogNames([In] int ulDeviceID);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(20)]
         public virtual extern void LoadAudioDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
-        [DispId(0x15), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(21), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void LoadVideoDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
         [DispId(22)]
         public virtual extern string LogFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -194,7 +194,7 @@ namespace HelixProducerLib
         public virtual extern string LogEventsCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(25)]
         public virtual extern bool DoLogEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
-        [DispId(0x1a), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(26), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void FlushLog();
         [DispId(27)]
         public virtual extern string TempDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -204,14 +204,14 @@ namespace HelixProducerLib
         public virtual extern string ServersDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(30)]
         public virtual extern string CodecMappingFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x1f)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(31)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetAudiences();
-        [DispId(0x20), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(32), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         public virtual extern object GetServers();
         [return: MarshalAs(UnmanagedType.Struct)]
-        [DispId(0x21), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(33), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern object GetSystemConfig([In] eEnumerationType eEnType);
         /// <summary>
         /// Start time and duration are in seconds as doubles, so events can be placed at sub-second
@@ -219,9 +219,9 @@ namespace HelixProducerLib
         /// </summary>
         [DispId(34)]
         public virtual extern bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
-        [DispId(0x23), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(35), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void AddCustomRealMediaEvent([MarshalAs(UnmanagedType.BStr), In] string bstrEventName, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x24)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(36)]
         public virtual extern void AddRealMediaEvent([In] eRMEventType RMEventType, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
     }
 
@@ -286,21 +286,21 @@ namespace HelixProducerLib
         void CancelJob();
         [DispId(15), MethodImpl(MethodImplOptions.InternalCall)]
         void ReleaseResources();
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x10)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(16)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetAudioDevices();
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x11)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(17)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetVideoDevices();
         [return: MarshalAs(UnmanagedType.Struct)]
-        [DispId(0x12), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(18), MethodImpl(MethodImplOptions.InternalCall)]
         object GetAudioDeviceDialogNames([In] int ulDeviceID);
-        [DispId(0x13), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(19), MethodImpl(MethodImplOptions.InternalCall)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetVideoDeviceDialogNames([In] int ulDeviceID);
         [DispId(20), MethodImpl(MethodImplOptions.InternalCall)]
         void LoadAudioDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x15)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(21)]
         void LoadVideoDeviceDialog([In] int ulDeviceID, [MarshalAs(UnmanagedType.BStr), In] string bstrDialogName);
         [DispId(22)]
         string LogFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -310,7 +310,7 @@ namespace HelixProducerLib
         string LogEventsCategory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(25)]
         bool DoLogEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
-        [DispId(0x1a), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(26), MethodImpl(MethodImplOptions.InternalCall)]
         void FlushLog();
         [DispId(27)]
         string TempDirectory { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
@@ -321,19 +321,19 @@ namespace HelixProducerLib
         [DispId(30)]
         string CodecMappingFilename { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [return: MarshalAs(UnmanagedType.Struct)]
-        [DispId(0x1f), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(31), MethodImpl(MethodImplOptions.InternalCall)]
         object GetAudiences();
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x20)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(32)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetServers();
-        [MethodImpl(MethodImplOptions.InternalCall), DispId(0x21)]
+        [MethodImpl(MethodImplOptions.InternalCall), DispId(33)]
         [return: MarshalAs(UnmanagedType.Struct)]
         object GetSystemConfig([In] eEnumerationType eEnType);
         [DispId(34)]
         bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
-        [DispId(0x23), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(35), MethodImpl(MethodImplOptions.InternalCall)]
         void AddCustomRealMediaEvent([MarshalAs(UnmanagedType.BStr), In] string bstrEventName, [MarshalAs(UnmanagedType.BStr), In] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
-        [DispId(0x24), MethodImpl(MethodImplOptions.InternalCall)]
+        [DispId(36), MethodImpl(MethodImplOptions.InternalCall)]
         void AddRealMediaEvent([In] eRMEventType RMEventType, [MarshalAs(UnmanagedType.BStr), In] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
     }
 
