@@ -213,12 +213,12 @@ namespace HelixProducerLib
         [return: MarshalAs(UnmanagedType.Struct)]
         [DispId(33), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern object GetSystemConfig([In] eEnumerationType eEnType);
+        [DispId(34)]
+        public virtual extern bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         /// <summary>
         /// Start time and duration are in seconds as doubles, so events can be placed at sub-second
         /// positions in the stream.
         /// </summary>
-        [DispId(34)]
-        public virtual extern bool EnableRealMediaEvents { [MethodImpl(MethodImplOptions.InternalCall)] get; [MethodImpl(MethodImplOptions.InternalCall)] set; }
         [DispId(35), MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void AddCustomRealMediaEvent([MarshalAs(UnmanagedType.BStr), In] string bstrEventName, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue, [In] double lfStartTimeInSecs, [In] double lfDurationInSecs);
         [MethodImpl(MethodImplOptions.InternalCall), DispId(36)]
