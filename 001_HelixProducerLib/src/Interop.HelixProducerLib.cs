@@ -41,31 +41,31 @@ namespace HelixProducerLib
         /// Called from the native component. A null delegate means nobody listens, so the call
         /// returns without doing anything rather than throwing back across the COM boundary.
         /// </summary>
-        public void OnProgress(eProducerCrtlEventType eEventType, int lEventCode, double lfPercentDone, string bstrUserMsg)
+        public void OnProgress(eProducerCrtlEventType eEventType, int lPercentProgress, double lfTimeInSeconds, string bstrProgressXMLInfo)
         {
             if (this.m_OnProgressDelegate != null)
             {
-                this.m_OnProgressDelegate(eEventType, lEventCode, lfPercentDone, bstrUserMsg);
+                this.m_OnProgressDelegate(eEventType, lPercentProgress, lfTimeInSeconds, bstrProgressXMLInfo);
             }
         }
 
         /// <summary>
-        /// The local time arrives as a DateTime even though the parameter is prefixed bstr;
-        /// marshalling converts the COM date before this method runs.
+        /// The time stamp arrives as a DateTime; marshalling converts the COM date before this
+        /// method runs.
         /// </summary>
-        public void OnLogMessage(int lMessageCode, string bstrMessage, DateTime bstrLocalTime, eLogCategory eLogCategory)
+        public void OnLogMessage(int lMessageNumber, string bstrMessageString, DateTime timeStamp, eLogCategory eLogCategory)
         {
             if (this.m_OnLogMessageDelegate != null)
             {
-                this.m_OnLogMessageDelegate(lMessageCode, bstrMessage, bstrLocalTime, eLogCategory);
+                this.m_OnLogMessageDelegate(lMessageNumber, bstrMessageString, timeStamp, eLogCategory);
             }
         }
 
-        public void OnEvent(eProducerCrtlEventType eEventType, string bstrEventName, string bstrEventValue)
+        public void OnEvent(eProducerCrtlEventType eEventType, string bstrEventXMLInfo, string bstrMoreInfo)
         {
             if (this.m_OnEventDelegate != null)
             {
-                this.m_OnEventDelegate(eEventType, bstrEventName, bstrEventValue);
+                this.m_OnEventDelegate(eEventType, bstrEventXMLInfo, bstrMoreInfo);
             }
         }
 
@@ -344,20 +344,20 @@ namespace HelixProducerLib
     public interface _IProducerCtrlEvents
     {
         [DispId(1)]
-        void OnProgress([In] eProducerCrtlEventType eEventType, [In] int lEventCode, [In] double lfPercentDone, [In, MarshalAs(UnmanagedType.BStr)] string bstrUserMsg);
+        void OnProgress([In] eProducerCrtlEventType eEventType, [In] int lPercentProgress, [In] double lfTimeInSeconds, [In, MarshalAs(UnmanagedType.BStr)] string bstrProgressXMLInfo);
         [DispId(2)]
-        void OnLogMessage([In] int lMessageCode, [In, MarshalAs(UnmanagedType.BStr)] string bstrMessage, [In] DateTime bstrLocalTime, [In] eLogCategory eLogCategory);
+        void OnLogMessage([In] int lMessageNumber, [In, MarshalAs(UnmanagedType.BStr)] string bstrMessageString, [In] DateTime timeStamp, [In] eLogCategory eLogCategory);
         [DispId(3)]
-        void OnEvent([In] eProducerCrtlEventType eEventType, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventName, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventValue);
+        void OnEvent([In] eProducerCrtlEventType eEventType, [In, MarshalAs(UnmanagedType.BStr)] string bstrEventXMLInfo, [In, MarshalAs(UnmanagedType.BStr)] string bstrMoreInfo);
         [DispId(4)]
         void OnJobDone();
         [DispId(5)]
         void OnJobStarted();
     }
 
-    public delegate void _IProducerCtrlEvents_OnProgressEventHandler(eProducerCrtlEventType eEventType, int lEventCode, double lfPercentDone, string bstrUserMsg);
-    public delegate void _IProducerCtrlEvents_OnLogMessageEventHandler(int lMessageCode, string bstrMessage, DateTime bstrLocalTime, eLogCategory eLogCategory);
-    public delegate void _IProducerCtrlEvents_OnEventEventHandler(eProducerCrtlEventType eEventType, string bstrEventName, string bstrEventValue);
+    public delegate void _IProducerCtrlEvents_OnProgressEventHandler(eProducerCrtlEventType eEventType, int lPercentProgress, double lfTimeInSeconds, string bstrProgressXMLInfo);
+    public delegate void _IProducerCtrlEvents_OnLogMessageEventHandler(int lMessageNumber, string bstrMessageString, DateTime timeStamp, eLogCategory eLogCategory);
+    public delegate void _IProducerCtrlEvents_OnEventEventHandler(eProducerCrtlEventType eEventType, string bstrEventXMLInfo, string bstrMoreInfo);
     public delegate void _IProducerCtrlEvents_OnJobDoneEventHandler();
     public delegate void _IProducerCtrlEvents_OnJobStartedEventHandler();
 
