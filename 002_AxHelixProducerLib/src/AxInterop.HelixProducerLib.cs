@@ -723,8 +723,7 @@ namespace AxHelixProducerLib {
         /// The percentage is not checked here, so any range limits come from the control.
         /// </summary>
         public virtual void OnProgress(HelixProducerLib.eProducerCrtlEventType eEventType, int lPercentProgress, double lfTimeInSeconds, string bstrProgressXMLInfo) {
-            _IProducerCtrlEvents_OnProgressEvent e = new _IProducerCtrlEvents_OnProgressEvent(eEventType, lPercentProgress, lfTimeInSeconds, bstrProgressXMLInfo);
-            this.parent.RaiseOnOnProgress(this.parent, e);
+            this.parent.RaiseOnOnProgress(this.parent, new _IProducerCtrlEvents_OnProgressEvent(eEventType, lPercentProgress, lfTimeInSeconds, bstrProgressXMLInfo));
         }
         
         /// <summary>
@@ -732,26 +731,22 @@ namespace AxHelixProducerLib {
         /// is.
         /// </summary>
         public virtual void OnLogMessage(int lMessageNumber, string bstrMessageString, System.DateTime timeStamp, HelixProducerLib.eLogCategory eLogCategory) {
-            _IProducerCtrlEvents_OnLogMessageEvent e = new _IProducerCtrlEvents_OnLogMessageEvent(lMessageNumber, bstrMessageString, timeStamp, eLogCategory);
-            this.parent.RaiseOnOnLogMessage(this.parent, e);
+            this.parent.RaiseOnOnLogMessage(this.parent, new _IProducerCtrlEvents_OnLogMessageEvent(lMessageNumber, bstrMessageString, timeStamp, eLogCategory));
         }
         
         public virtual void OnEvent(HelixProducerLib.eProducerCrtlEventType eEventType, string bstrEventXMLInfo, string bstrMoreInfo) {
-            _IProducerCtrlEvents_OnEventEvent e = new _IProducerCtrlEvents_OnEventEvent(eEventType, bstrEventXMLInfo, bstrMoreInfo);
-            this.parent.RaiseOnOnEvent(this.parent, e);
+            this.parent.RaiseOnOnEvent(this.parent, new _IProducerCtrlEvents_OnEventEvent(eEventType, bstrEventXMLInfo, bstrMoreInfo));
         }
         
         /// <summary>
         /// Job start and finish carry no data, so a fresh empty EventArgs is created for each call.
         /// </summary>
         public virtual void OnJobDone() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnOnJobDone(this.parent, e);
+            this.parent.RaiseOnOnJobDone(this.parent, new System.EventArgs());
         }
         
         public virtual void OnJobStarted() {
-            System.EventArgs e = new System.EventArgs();
-            this.parent.RaiseOnOnJobStarted(this.parent, e);
+            this.parent.RaiseOnOnJobStarted(this.parent, new System.EventArgs());
         }
     }
     
