@@ -1,76 +1,44 @@
+Imports raltadex.Application.IncrustImageState
+Imports Microsoft.VisualBasic
+
 Namespace Application
-''' <summary>
-''' Exactly one event: preview and delete are allowed, with no navigation.
-''' </summary>
-Public Class EventsStateLastOne
-    Inherits State
 
-    Public Sub New()
-        mProperties.Add("VideoControlsEnabled", True)
-        mProperties.Add("PreviewEnabled", True)
-        mProperties.Add("DeleteEnabled", True)
-        mProperties.Add("NextEnabled", False)
-        mProperties.Add("PreviousEnabled", False)
-    End Sub
-End Class
+    ''' <summary>
+    ''' Holds the enable state of the Events item. Each GotoState call creates a new state object
+    ''' and then notifies the observer.
+    ''' </summary>
+    Public Class EventsState
+        Inherits ItemState
 
-''' <summary>
-''' Last of several events: only Previous navigation is enabled.
-''' </summary>
-Public Class EventsStateLast
-    Inherits State
 
-    Public Sub New()
-        mProperties.Add("VideoControlsEnabled", True)
-        mProperties.Add("PreviewEnabled", True)
-        mProperties.Add("DeleteEnabled", True)
-        mProperties.Add("NextEnabled", False)
-        mProperties.Add("PreviousEnabled", True)
-    End Sub
-End Class
+        Public Sub New(ByRef AppState As ApplicationState, ByRef Obs As Observer)
+            MyBase.New(AppState, Obs)
+            Me.mState = New EventsStateInitial
+        End Sub
 
-''' <summary>
-''' No events: only the video controls are enabled.
-''' </summary>
-Public Class EventsStateInitial
-    Inherits State
+        ''' <summary>
+        ''' Values outside EventsStateType keep the current state, but the observer is still
+        ''' notified.
+        ''' </summary>
+        Public Overrides Sub GotoState(ByVal S As Integer)
+            Select Case S
+                Case EventsStateType.Any : mState = New EventsStateAny
+                Case EventsStateType.First : mState = New EventsStateFirst
+                Case EventsStateType.Initial : mState = New EventsStateInitial
+                Case EventsStateType.Last : mState = New EventsStateLast
+                Case EventsStateType.LastOne : mState = New EventsStateLastOne
+            End Select
+            mObserver.UpdateItem(ApplicationState.ItemType.Events)
+        End Sub
 
-    Public Sub New()
-        mProperties.Add("VideoControlsEnabled", True)
-        mProperties.Add("PreviewEnabled", False)
-        mProperties.Add("DeleteEnabled", False)
-        mProperties.Add("NextEnabled", False)
-        mProperties.Add("PreviousEnabled", False)
-    End Sub
-End Class
+        Public Enum EventsStateType
+            Initial
+            First
+            Last
+            LastOne
+            Any
+        End Enum
 
-''' <summary>
-''' First of several events: only Next navigation is enabled.
-''' </summary>
-Public Class EventsStateFirst
-    Inherits State
+    End Class
 
-    Public Sub New()
-        mProperties.Add("VideoControlsEnabled", True)
-        mProperties.Add("PreviewEnabled", True)
-        mProperties.Add("DeleteEnabled", True)
-        mProperties.Add("NextEnabled", True)
-        mProperties.Add("PreviousEnabled", False)
-    End Sub
-End Class
-
-''' <summary>
-''' An event with neighbours on both sides: everything is enabled.
-''' </summary>
-Public Class EventsStateAny
-    Inherits State
-
-    Public Sub New()
-        mProperties.Add("VideoControlsEnabled", True)
-        mProperties.Add("PreviewEnabled", True)
-        mProperties.Add("DeleteEnabled", True)
-        mProperties.Add("NextEnabled", True)
-        mProperties.Add("PreviousEnabled", True)
-    End Sub
-End Class
 End Namespace
