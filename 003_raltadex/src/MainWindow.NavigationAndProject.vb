@@ -438,8 +438,8 @@ Partial Public Class MainWindow
 
     Private Sub HideMainMenu()
         'Change the graphics if necessary
-        Dim buttonHBYheight As Double
-        Dim buttonHAYheight As Double
+        Dim displayHeightBefore As Double
+        Dim displayHeightAfter As Double
         Dim path As String
         Dim fileExt As String
 
@@ -451,22 +451,22 @@ Partial Public Class MainWindow
         PersonalizedButton.setImagesRessourcesInformations(path, fileExt)
         Me.ShowHideBar_PersonalizedButton.setImages("bouton_hide_bar", "", "", GRAPHICS_BUTTON_STATE_OFF, Nothing)
 
-        buttonHBYheight = Me.DisplayRectangle.Height
+        displayHeightBefore = Me.DisplayRectangle.Height
         Me.Menu = Nothing
         Me.FormBorderStyle = FormBorderStyle.None
-        buttonHAYheight = Me.DisplayRectangle.Height
+        displayHeightAfter = Me.DisplayRectangle.Height
         ' Removing the menu and border enlarges the client area, so the window shrinks by the same
         ' amount to keep the content size. For example, a display height of 600 before and 640
         ' after reduces Height by 40.
-        Me.Height = Me.Height - (buttonHAYheight - buttonHBYheight)
+        Me.Height = Me.Height - (displayHeightAfter - displayHeightBefore)
         Me.Refresh()
         Me.Refresh()
     End Sub
 
     Private Sub ShowMainMenu()
         'Change the graphics if necessary
-        Dim buttonHBYheight As Double
-        Dim buttonHAYheight As Double
+        Dim displayHeightBefore As Double
+        Dim displayHeightAfter As Double
         Dim path As String
         Dim fileExt As String
 
@@ -476,13 +476,13 @@ Partial Public Class MainWindow
         Me.ShowHideBar_PersonalizedButton.setImages("bouton_show_bar", "", "", GRAPHICS_BUTTON_STATE_OFF, Nothing)
 
 
-        buttonHBYheight = Me.DisplayRectangle.Height
+        displayHeightBefore = Me.DisplayRectangle.Height
         Me.Menu = Me.MainMenu2
         Me.FormBorderStyle = FormBorderStyle.Fixed3D
-        buttonHAYheight = Me.DisplayRectangle.Height
+        displayHeightAfter = Me.DisplayRectangle.Height
         ' Adding the menu and border shrinks the client area, so the window grows by the lost
         ' height.
-        Me.Height = Me.Height + (buttonHBYheight - buttonHAYheight)
+        Me.Height = Me.Height + (displayHeightBefore - displayHeightAfter)
         Me.Refresh()
         Me.Refresh()
     End Sub
