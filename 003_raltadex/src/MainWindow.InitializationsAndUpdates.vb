@@ -19,14 +19,14 @@ Partial Public Class MainWindow
 
         ' Builds names such as ".\Graphics\Screen01\Formulaire01" plus GRAPHICS_EXTENSION. The
         ' relative paths resolve against the current working directory.
-        Dim size As String = "Formulaire"
+        Dim panelImageName As String = "Formulaire"
         ' If one image fails to load, the assignments after it are skipped, those panels keep
         ' their current background, and no message is shown.
         Try
-            Step1Panel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen01\" & size & "01" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
-            Panel1.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen02\" & size & "02" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            Step1Panel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen01\" & panelImageName & "01" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            Panel1.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen02\" & panelImageName & "02" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
             BrowserVideo1.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen03\browser_video.png").Replace("\"c, System.IO.Path.DirectorySeparatorChar))
-            DestinationAndClipInfoPanel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen04\" & size & "04" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
+            DestinationAndClipInfoPanel.BackgroundImage = System.Drawing.Image.FromFile((".\Graphics\Screen04\" & panelImageName & "04" & GRAPHICS_EXTENSION).Replace("\"c, System.IO.Path.DirectorySeparatorChar))
         Catch
         End Try
     End Sub
