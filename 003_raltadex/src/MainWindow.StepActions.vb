@@ -448,10 +448,10 @@ Partial Public Class MainWindow
     End Sub 'Publish_CheckedChanged
 
     ''' -----------------------------------------------------------------------------
-    ''' Procedure	:	PublishTextBox1_TextChanged	(Sub)
+    ''' Procedure	:	ClipInformations_Validated	(Sub)
     ''' 
     ''' Description	:	The action that has to be done when the text in a text
-    '''                 box has been changed.
+    '''                 box has been validated.
     ''' 
     ''' Arguments	:	* sender (System.object)
     '''                 * e (System.EventArgs)
@@ -460,13 +460,13 @@ Partial Public Class MainWindow
     ''' 
     ''' History	    :	11/02/2005	Created
     ''' -----------------------------------------------------------------------------
-    Private Sub PublishTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishTextBox2.Validated, PublishTextBox3.Validated, PublishTextBox4.Validated, PublishTextBox5.Validated, PublishTextBox1.Validated
+    Private Sub ClipInformations_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishTextBox2.Validated, PublishTextBox3.Validated, PublishTextBox4.Validated, PublishTextBox5.Validated, PublishTextBox1.Validated
 
         ' Leaving any one of the five fields sends all five values together, so the clip info
         ' always matches the boxes as a set.
         ApplicationProxy.GetInstance().SetClipInfo(PublishTextBox1.Text, PublishTextBox2.Text, PublishTextBox3.Text, PublishTextBox4.Text, PublishTextBox5.Text)
 
-    End Sub 'PublishTextBox1_TextChanged
+    End Sub 'ClipInformations_Validated
 
     ''' -----------------------------------------------------------------------------
     ''' Procedure	:	EventDialogSelected	(Sub)
@@ -1089,11 +1089,11 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' The project name follows the box each time the box is validated.
     ''' </summary>
-    Private Sub PublishTextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishDestinationFolderTextBox.Validated
+    Private Sub PublishDestinationFolderTextBox_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishDestinationFolderTextBox.Validated
 
         ApplicationProxy.GetInstance().ProjectName = PublishDestinationFolderTextBox.Text
 
-    End Sub 'PublishTextBox6_TextChanged 
+    End Sub 'PublishDestinationFolderTextBox_Validated 
 
     ''' -----------------------------------------------------------------------------
     ''' Procedure	:	Publish_PersonalizedButton_Click	(Sub)
