@@ -293,8 +293,7 @@ Partial Public Class MainWindow
                 Me.HideEvent(selectedUrlEvent)
             End If
         Catch ex As EventBeginExistsException
-            Dim ex1 As EventBeginExistsException = CType(ex, EventBeginExistsException)
-            MsgBox(ex1.Message)
+            MsgBox(ex.Message)
         Catch ex As Exception
             MsgBox(Me.mAppConfiguration.GetValue("HideWarning.Text", Type.GetType("System.String")), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, Me.mAppConfiguration.GetValue("HideWarningTitle.Text", Type.GetType("System.String")))
         End Try

@@ -703,7 +703,7 @@ Partial Public Class MainWindow
             timeBeforeMove = e.Begin
         End If
 
-        ev = CType(e, raltadex.Events.BaseEvent)
+        ev = e
 
         ' if the event is a hide event, we've to do as if we are moving the 
         ' corresponding event.
