@@ -302,8 +302,6 @@ Partial Public Class MainWindow
 
     Public Function HideEvent(ByVal eventToHide As Events.URLEvent) As Boolean
         Dim newEvent As New Events.HideEvent("Hide" & eventToHide.Name, -1, -1)
-        Dim oldBegin As Double = eventToHide.Begin + 1
-        Dim movedEventNewBegin As Double = Me.BrowserVideo1.value
         Dim newBegin As Double
         Dim appProxy As raltadex.Application.ApplicationProxy = raltadex.Application.ApplicationProxy.GetInstance
 

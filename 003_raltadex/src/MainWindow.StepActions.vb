@@ -1117,13 +1117,10 @@ Partial Public Class MainWindow
     End Sub 'Publish_PersonalizedButton_Click
 
     Private Sub publish()
-        Dim result As String = ""
 
         ' if the application local directory is not yet set
         If ApplicationProxy.GetInstance().LocalFolderName = "" Then
-            Dim tmp As New clsFolderBrowser
-            Dim sTmp As String = tmp.getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False)
-            ApplicationProxy.GetInstance().LocalFolderName = sTmp & "\" & WEBTVPRODUCER_DEFAULTPATH
+            ApplicationProxy.GetInstance().LocalFolderName = (New clsFolderBrowser).getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False) & "\" & WEBTVPRODUCER_DEFAULTPATH
         End If
 
         ApplicationProxy.GetInstance().Publish()
