@@ -377,7 +377,7 @@ Partial Public Class MainWindow
         Loop While (AxHelixProducer1.IsRunning)
         ' Going back to Progress state 0 triggers the hidden-bar branch of UpdateItem, which
         ' re-enables the step and project buttons.
-        ApplicationProxy.GetInstance.ApplicationState.GotoState(Application.ApplicationState.ItemType.Progress, 0)
+        ApplicationProxy.GetInstance.ApplicationState.GotoState(Application.ApplicationState.ItemType.Progress, ProgressState.ProgressStateType.Hidden)
 
     End Sub
 
