@@ -774,7 +774,7 @@ Partial Public Class MainWindow
 
             End If 'If IsTypeOf(ev)
 
-        End While 'While proc.moveNext
+        End While 'While enumerator.MoveNext
 
         ' check for the left mouvement
         enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsBeforeTimePredicate(New raltadex.CollectionUtil.Predicate, e.Begin))
@@ -830,7 +830,7 @@ Partial Public Class MainWindow
 
             End If 'If IsTypeOf(ev)
 
-        End While 'while proc.movePrevious
+        End While 'While enumerator.MoveNext
 
         ' The move is applied only when neither direction was blocked. Otherwise the event stays
         ' at its last accepted position and this step of the drag has no effect.

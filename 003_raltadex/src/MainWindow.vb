@@ -72,7 +72,7 @@ Partial Public Class MainWindow
     ' extension
     Private Const GRAPHICS_EXTENSION As String = ".png"
 
-    ' global states for the user message box icons
+    ' global states for the button images
     Private Const GRAPHICS_BUTTON_STATE_OFF As String = "_OFF"
     ''' <summary>
     ''' Each suffix starts with an underscore, so it stays separated from the name it is appended
