@@ -7,8 +7,8 @@ Partial Public Class MainWindow
 
     'initializations
     Private Sub Initializations()
-        ' ResetGUI also calls InitializeAudienceComboBox, so the audience list is rebuilt whenever
-        ' the GUI is reset.
+        ' ResetGUI also calls InitializeAudienceComboBox, which fills the audience list only while
+        ' it holds fewer than two items.
         InitializeAudienceComboBox()
         InitializePersonalizedButtons()
         InitializePanelImages()
