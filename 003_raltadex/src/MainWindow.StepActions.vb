@@ -448,10 +448,10 @@ Partial Public Class MainWindow
     End Sub 'Publish_CheckedChanged
 
     ''' -----------------------------------------------------------------------------
-    ''' Procedure	:	PublishTextBox1_TextChanged	(Sub)
+    ''' Procedure	:	ClipInformations_Validated	(Sub)
     ''' 
     ''' Description	:	The action that has to be done when the text in a text
-    '''                 box has been changed.
+    '''                 box has been validated.
     ''' 
     ''' Arguments	:	* sender (System.object)
     '''                 * e (System.EventArgs)
@@ -460,13 +460,13 @@ Partial Public Class MainWindow
     ''' 
     ''' History	    :	11/02/2005	Created
     ''' -----------------------------------------------------------------------------
-    Private Sub PublishTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishTextBox2.Validated, PublishTextBox3.Validated, PublishTextBox4.Validated, PublishTextBox5.Validated, PublishTextBox1.Validated
+    Private Sub ClipInformations_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishTextBox2.Validated, PublishTextBox3.Validated, PublishTextBox4.Validated, PublishTextBox5.Validated, PublishTextBox1.Validated
 
         ' Leaving any one of the five fields sends all five values together, so the clip info
         ' always matches the boxes as a set.
         ApplicationProxy.GetInstance().SetClipInfo(PublishTextBox1.Text, PublishTextBox2.Text, PublishTextBox3.Text, PublishTextBox4.Text, PublishTextBox5.Text)
 
-    End Sub 'PublishTextBox1_TextChanged
+    End Sub 'ClipInformations_Validated
 
     ''' -----------------------------------------------------------------------------
     ''' Procedure	:	EventDialogSelected	(Sub)
@@ -703,7 +703,7 @@ Partial Public Class MainWindow
             timeBeforeMove = e.Begin
         End If
 
-        ev = CType(e, raltadex.Events.BaseEvent)
+        ev = e
 
         ' if the event is a hide event, we've to do as if we are moving the 
         ' corresponding event.
@@ -774,7 +774,7 @@ Partial Public Class MainWindow
 
             End If 'If IsTypeOf(ev)
 
-        End While 'While proc.moveNext
+        End While 'While enumerator.MoveNext
 
         ' check for the left mouvement
         enumerator = manager.Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.BeginsBeforeTimePredicate(New raltadex.CollectionUtil.Predicate, e.Begin))
@@ -830,7 +830,7 @@ Partial Public Class MainWindow
 
             End If 'If IsTypeOf(ev)
 
-        End While 'while proc.movePrevious
+        End While 'While enumerator.MoveNext
 
         ' The move is applied only when neither direction was blocked. Otherwise the event stays
         ' at its last accepted position and this step of the drag has no effect.
@@ -1089,11 +1089,11 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' The project name follows the box each time the box is validated.
     ''' </summary>
-    Private Sub PublishTextBox6_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishDestinationFolderTextBox.Validated
+    Private Sub PublishDestinationFolderTextBox_Validated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PublishDestinationFolderTextBox.Validated
 
         ApplicationProxy.GetInstance().ProjectName = PublishDestinationFolderTextBox.Text
 
-    End Sub 'PublishTextBox6_TextChanged 
+    End Sub 'PublishDestinationFolderTextBox_Validated 
 
     ''' -----------------------------------------------------------------------------
     ''' Procedure	:	Publish_PersonalizedButton_Click	(Sub)
@@ -1117,13 +1117,10 @@ Partial Public Class MainWindow
     End Sub 'Publish_PersonalizedButton_Click
 
     Private Sub publish()
-        Dim result As String = ""
 
         ' if the application local directory is not yet set
         If ApplicationProxy.GetInstance().LocalFolderName = "" Then
-            Dim tmp As New clsFolderBrowser
-            Dim sTmp As String = tmp.getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False)
-            ApplicationProxy.GetInstance().LocalFolderName = sTmp & "\" & WEBTVPRODUCER_DEFAULTPATH
+            ApplicationProxy.GetInstance().LocalFolderName = (New clsFolderBrowser).getSpecialFolder(Me.Handle, clsFolderBrowser.CSIDL.PERSONAL, False) & "\" & WEBTVPRODUCER_DEFAULTPATH
         End If
 
         ApplicationProxy.GetInstance().Publish()
