@@ -9,13 +9,13 @@ Public Module TimeConversion
             Return [String].Empty
         End If
 
-        Dim milli As Integer = CInt(Math.Floor(t))
-        Dim cent As Integer = CInt((t - milli) * 100)
+        Dim totalSec As Integer = CInt(Math.Floor(t))
+        Dim cent As Integer = CInt((t - totalSec) * 100)
         If cent >= 100 Then cent = 99
 
-        Dim hr As Integer = CInt(Math.Floor(milli / 3600))
-        Dim min As Integer = CInt(Math.Floor((milli - 3600 * hr) / 60))
-        Dim sec As Integer = milli - 3600 * hr - 60 * min
+        Dim hr As Integer = CInt(Math.Floor(totalSec / 3600))
+        Dim min As Integer = CInt(Math.Floor((totalSec - 3600 * hr) / 60))
+        Dim sec As Integer = totalSec - 3600 * hr - 60 * min
 
         Return [String].Format("{0:00}:{1:00}:{2:00}:{3:00}", hr, min, sec, cent)
     End Function
