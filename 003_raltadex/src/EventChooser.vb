@@ -62,7 +62,7 @@ Public Class EventChooser
         Dim Index As Integer
         Index = getCorrespondingIndex(e)
         If Index = (-1) Then Return Nothing
-        ' Only entries added with b = True get a fresh instance, built through the type's
+        ' Only entries added with recreate = True get a fresh instance, built through the type's
         ' parameterless constructor. All others return the one stored form, so its state carries
         ' over between uses.
         If DialogRecreateIsNeeded(Index) Then
@@ -123,7 +123,7 @@ Public Class EventChooser
     Private Sub addEvent(ByVal loadDialog As Windows.Forms.Form, _
     ByVal bedialog As FileDialog.BaseEventDialog, _
     Optional ByVal redimension As Boolean = True, _
-    Optional ByVal b As Boolean = False)
+    Optional ByVal recreate As Boolean = False)
         ' Passing False overwrites the last slot instead of appending. Only the first call may do
         ' this, or it replaces an existing entry.
         If redimension = True Then
@@ -133,7 +133,7 @@ Public Class EventChooser
         End If
         Dialog(Dialog.Length - 1) = loadDialog
         DialogEvent(Dialog.Length - 1) = bedialog
-        DialogRecreateIsNeeded(DialogRecreateIsNeeded.Length - 1) = b
+        DialogRecreateIsNeeded(DialogRecreateIsNeeded.Length - 1) = recreate
     End Sub
 
     ''' <summary>
