@@ -39,7 +39,7 @@ Public Class EventChooser
         mCancelRaised = False
     End Sub
 
-    'EventChooseDXr must be noted off when an event is cancelled or after
+    'EventChooser must be noted off when an event is cancelled or after
     'the event has been chosen
     'the two sub mustn't be called in other places.
     Private mCancelRaised As Boolean
