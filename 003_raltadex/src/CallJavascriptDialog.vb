@@ -105,7 +105,7 @@ Public Class CallJavascriptDialog
 
     Private Sub CallJavascriptButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CallJavascriptButton2.Click
         If Not clsEncodeUrl.CheckStringContainsNoStressedChar(CallJavascriptTextBox1.Text) Then
-            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), 64, _
+            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), MsgBoxStyle.Information, _
                    New System.Configuration.AppSettingsReader().GetValue("EventNameErrorTitle.Text", GetType(System.String)))
             Exit Sub
         End If

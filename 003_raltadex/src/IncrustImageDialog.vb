@@ -148,7 +148,7 @@ Public Class IncrustImageDialog
 
     Private Sub IncrustImageButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncrustImageButton3.Click
         If Not clsEncodeUrl.CheckStringContainsNoStressedChar(IncrustImageTextBox4.Text) Then
-            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), 64, _
+            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), MsgBoxStyle.Information, _
                    New System.Configuration.AppSettingsReader().GetValue("EventNameErrorTitle.Text", GetType(System.String)))
             Exit Sub
         End If

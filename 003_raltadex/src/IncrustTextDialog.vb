@@ -98,7 +98,7 @@ Public Class IncrustTextDialog
     ''' </summary>
     Private Sub IncrustTextButton3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles IncrustTextButton3.Click
         If Not clsEncodeUrl.CheckStringContainsNoStressedChar(IncrustTextTextBox4.Text) Then
-            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), 64, _
+            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), MsgBoxStyle.Information, _
                    New System.Configuration.AppSettingsReader().GetValue("EventNameErrorTitle.Text", GetType(System.String)))
             Exit Sub
         End If

@@ -138,7 +138,7 @@ Public Class LoadURLDialog
         ' The name is checked before any field is written, so a rejected name leaves the event
         ' unchanged.
         If Not clsEncodeUrl.CheckStringContainsNoStressedChar(LoadURLTextBox4.Text) Then
-            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), 64, _
+            MsgBox(New System.Configuration.AppSettingsReader().GetValue("EventNameError.Text", GetType(System.String)), MsgBoxStyle.Information, _
                    New System.Configuration.AppSettingsReader().GetValue("EventNameErrorTitle.Text", GetType(System.String)))
             Exit Sub
         End If
