@@ -96,9 +96,8 @@ Partial Public Class LoadTextDialog
     End Sub
 
     Private Sub LoadTextButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadTextButton1.Click
-        Dim myData As New AppSettingsReader()
         ' Relies on mDialog, which is set only by ShowTypedDialog.
-        mDialog.setDialogProperties(myData, Me.Handle)
+        mDialog.setDialogProperties(New AppSettingsReader(), Me.Handle)
         OpenFileDialog1.InitialDirectory = mDialog.FileDialogProperties.OpenFileDialogInitialDirectory
         OpenFileDialog1.Filter = mDialog.FileDialogProperties.OpenFileDialogFilter
         OpenFileDialog1.ShowDialog()

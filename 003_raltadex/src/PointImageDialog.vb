@@ -195,8 +195,7 @@ Public Class PointImageDialog
 
     Public Function RandomInteger() As Integer
         Dim generator As New Random()
-        Dim randomValue As Integer = generator.Next(0, 1000)
-        RandomInteger = randomValue
+        RandomInteger = generator.Next(0, 1000)
     End Function
 
     Private Function getCurrentImageCoord() As Point

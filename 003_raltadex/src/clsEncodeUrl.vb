@@ -30,8 +30,7 @@ Public Class clsEncodeUrl
 
         'Parcourir jusq'à la fin {Longeur de bas}
         Dim bas As Integer = Ch.Length
-        Dim sIDL As Integer = 0
-        For i As Integer = sIDL To bas - 1
+        For i As Integer = 0 To bas - 1
 
             'Vérifier si on a trouvé le caractère accentué
             If Array.IndexOf(CarAAccent, Ch.Chars(i)) <> -1 Then
