@@ -118,7 +118,7 @@ Public Class PointImageDialog
         Dim layer As Layout.Layer = WebBrowserCompositor.ResizeLayer(relImageEvent.Layer)
         Dim app As ApplicationProxy = ApplicationProxy.GetInstance
         If app.ImageEventsDoResize Then
-            Dim imgbmp As New Drawing.Bitmap(CType(relImageEvent.File.Path, String))
+            Dim imgbmp As New Drawing.Bitmap(relImageEvent.File.Path)
             imgasp = imgbmp.Width / imgbmp.Height
             imgwid = imgbmp.Width
             imghgt = imgbmp.Height

@@ -10,7 +10,7 @@ Partial Public Class TestForm
     Sub New()
         MyBase.new()
         InitializeComponent()
-        Application.ApplicationProxy.GetInstance.ApplicationState.AddItemState(Application.ApplicationState.ItemType.Menu1, CType(Me, Application.Observer))
+        Application.ApplicationProxy.GetInstance.ApplicationState.AddItemState(Application.ApplicationState.ItemType.Menu1, Me)
         UpdateItem(Application.ApplicationState.ItemType.Menu1)
     End Sub
 
