@@ -118,8 +118,6 @@ Partial Public Class TextHilightDialog
             ' fires.
             HilightTextWebBrowser.Navigate(t)
         Catch ex As Exception
-            Dim e2
-            e2 = ex.ToString
         End Try
     End Sub
 
