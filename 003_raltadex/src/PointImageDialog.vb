@@ -200,12 +200,12 @@ Public Class PointImageDialog
 
     Private Function getCurrentImageCoord() As Point
         With PointImagePictureBox1
-            Dim cln_topadj As New Point(.Left, .Top)
+            Dim boxTopLeft As New Point(.Left, .Top)
             Dim ret As New Point
             ' With CenterImage the image sits centred in the box, offset by half the spare room:
             ' box 448 wide, image 400, Left 16 gives X = 16 + 24 = 40.
-            ret.X = cln_topadj.X + ((.Width - .Image.Width) / 2.0F)
-            ret.Y = cln_topadj.Y + ((.Height - .Image.Height) / 2.0F)
+            ret.X = boxTopLeft.X + ((.Width - .Image.Width) / 2.0F)
+            ret.Y = boxTopLeft.Y + ((.Height - .Image.Height) / 2.0F)
             getCurrentImageCoord = ret
         End With
     End Function
