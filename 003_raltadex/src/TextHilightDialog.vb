@@ -75,11 +75,11 @@ Partial Public Class TextHilightDialog
     Private Function SetHilight(ByVal name As String) As Boolean
         If HilightTextWebBrowser.Document.selection.type = "Text" Then
             Dim Range As mshtml.IHTMLTxtRange = HilightTextWebBrowser.Document.selection.createRange
-            Dim TestText As String = Range.htmlText
+            Dim selectedHtml As String = Range.htmlText
             Try
                 ' The selection's own markup is kept inside the span. The name goes into both the
                 ' name and id attributes as given.
-                Range.pasteHTML("<span name='" & name & "' id='" & name & "'>" & TestText & "</span>")
+                Range.pasteHTML("<span name='" & name & "' id='" & name & "'>" & selectedHtml & "</span>")
             Catch e As Exception
                 MsgBox(CStr(New System.Configuration.AppSettingsReader().GetValue("HilightSpecification.Text", GetType(System.String))), MsgBoxStyle.Information, CStr(New System.Configuration.AppSettingsReader().GetValue("HilightSpecificationTitle.Text", GetType(System.String))))
                 Return False
