@@ -9,8 +9,8 @@ Public Class clsFolderBrowser
     End Enum
 
     ''' <summary>
-    ''' The folder's path, ending with a directory separator: callers append a name to it directly
-    ''' (MainWindow.7.vb:1067). With create, a missing folder is created. hwndOwner is not used.
+    ''' The folder's path, ending with a directory separator. With create, a missing folder is
+    ''' created. hwndOwner is not used.
     ''' </summary>
     Public Function getSpecialFolder(ByVal hwndOwner As IntPtr, ByVal folder As CSIDL, ByVal create As Boolean) As String
         Dim f As Environment.SpecialFolder = Environment.SpecialFolder.Personal
