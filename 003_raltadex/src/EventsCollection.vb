@@ -1,3 +1,0 @@
-Imports raltadex.Layout
-Imports raltadex.Strategies
-Imports raltadex.Events
