@@ -118,7 +118,7 @@ Public Class PointImageDialog
         Dim layer As Layout.Layer = WebBrowserCompositor.ResizeLayer(relImageEvent.Layer)
         Dim app As ApplicationProxy = ApplicationProxy.GetInstance
         If app.ImageEventsDoResize Then
-            Dim imgbmp As New Drawing.Bitmap(CType(relImageEvent.File.Path, String))
+            Dim imgbmp As New Drawing.Bitmap(relImageEvent.File.Path)
             imgasp = imgbmp.Width / imgbmp.Height
             imgwid = imgbmp.Width
             imghgt = imgbmp.Height
@@ -195,18 +195,17 @@ Public Class PointImageDialog
 
     Public Function RandomInteger() As Integer
         Dim generator As New Random()
-        Dim randomValue As Integer = generator.Next(0, 1000)
-        RandomInteger = randomValue
+        RandomInteger = generator.Next(0, 1000)
     End Function
 
     Private Function getCurrentImageCoord() As Point
         With PointImagePictureBox1
-            Dim cln_topadj As New Point(.Left, .Top)
+            Dim boxTopLeft As New Point(.Left, .Top)
             Dim ret As New Point
             ' With CenterImage the image sits centred in the box, offset by half the spare room:
             ' box 448 wide, image 400, Left 16 gives X = 16 + 24 = 40.
-            ret.X = cln_topadj.X + ((.Width - .Image.Width) / 2.0F)
-            ret.Y = cln_topadj.Y + ((.Height - .Image.Height) / 2.0F)
+            ret.X = boxTopLeft.X + ((.Width - .Image.Width) / 2.0F)
+            ret.Y = boxTopLeft.Y + ((.Height - .Image.Height) / 2.0F)
             getCurrentImageCoord = ret
         End With
     End Function
