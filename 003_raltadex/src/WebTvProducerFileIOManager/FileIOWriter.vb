@@ -1,6 +1,6 @@
 Namespace WebTvProducerFileIOManager
     Public MustInherit Class FileIOWriter : Implements IFileIOWriter
-        Protected d As Object
+        Protected mWriterObject As Object
         Protected mFilename As String
 
         'Writer functions
@@ -21,7 +21,7 @@ Namespace WebTvProducerFileIOManager
 
         ReadOnly Property Writer() As Object
             Get
-                Return d
+                Return mWriterObject
             End Get
 
         End Property
@@ -29,12 +29,12 @@ Namespace WebTvProducerFileIOManager
     End Class
 
     Public MustInherit Class FileIOReader : Implements IFileIOReader
-        Protected i As Object
+        Protected mReaderObject As Object
         Protected mFilename As String
 
         ReadOnly Property Reader() As Object
             Get
-                Return i
+                Return mReaderObject
             End Get
 
         End Property
