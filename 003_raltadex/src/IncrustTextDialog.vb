@@ -54,13 +54,13 @@ Public Class IncrustTextDialog
         Else
             mCurTextIncrustationEvent = mDialog.getCorrespondingEventInstance()
             mCurTextIncrustationEvent.Name = mEventNamePrefix & Application.ApplicationProxy.GetInstance().Events.Count.ToString("D4")
-            mCurTextIncrustationEvent.FontName = FontDialog1.Font
+            mCurTextIncrustationEvent.TextFont = FontDialog1.Font
             mCurTextIncrustationEvent.FontColor = FontDialog1.Color
         End If
         With mCurTextIncrustationEvent
             IncrustTextTextBox4.Text = .Name
             IncrustTextTextBox2.Text = .FontText
-            FontDialog1.Font = .FontName
+            FontDialog1.Font = .TextFont
             FontDialog1.Color = .FontColor
             ' A new event has no length yet (-1).
             IncrustTextNumericUpDown1.Value = Math.Max(0, .Length)
@@ -105,7 +105,7 @@ Public Class IncrustTextDialog
         With mCurTextIncrustationEvent
             .Name = IncrustTextTextBox4.Text
             .FontText = IncrustTextTextBox2.Text
-            .FontName = FontDialog1.Font
+            .TextFont = FontDialog1.Font
             .FontColor = FontDialog1.Color
             .Length = IncrustTextNumericUpDown1.Value
             .FontPosition = New Point(IncrustTextNumericUpDown2.Value, IncrustTextNumericUpDown3.Value)

@@ -138,7 +138,7 @@ Public Class ProjectTests
                          Dim incrust As IncrustationEvent = New IncrustationDialog().getCorrespondingEventInstance()
                          incrust.Name = "incrust" : incrust.File.Path = image : incrust.Length = 1 : incrust.ImagePosition = New Point(5, 6) : incrust.Alpha = 0.5
                          Dim incrustText As TextIncrustationEvent = New TextIncrustationDialog().getCorrespondingEventInstance()
-                         incrustText.Name = "incrusttext" : incrustText.FontText = "Hello" : incrustText.FontName = New Font("Arial", 12) : incrustText.Length = 1 : incrustText.Transparent = True
+                         incrustText.Name = "incrusttext" : incrustText.FontText = "Hello" : incrustText.TextFont = New Font("Arial", 12) : incrustText.Length = 1 : incrustText.Transparent = True
                          saved.AddRange(New BaseEvent() {url, img, pdf, flash, text, js, point, hilight, incrust, incrustText})
                          For i As Integer = 0 To saved.Count - 1
                              AddAt(w, saved(i), i + 1)

@@ -86,7 +86,7 @@ Namespace Events
         ''' Left Nothing by the parameterless constructor; it must be set before SaveToFile or Save,
         ''' which both read it.
         ''' </summary>
-        Private mFontName As Font
+        Private mTextFont As Font
         Private mFontText As String
         Private mFontPosition As Point = New Point(1, 1)
         Private mFontRendering As System.Drawing.Text.TextRenderingHint
@@ -101,7 +101,7 @@ Namespace Events
             ' than copied.
             MyBase.New(e.Name, e.Begin, e.File, e.Transparent, e.Color, e.Length, e.Alpha)
             mFontColor = e.FontColor
-            mFontName = e.FontName
+            mTextFont = e.TextFont
             mFontText = e.FontText
             mFontPosition = e.FontPosition
             mFontRendering = e.FontRendering
@@ -117,12 +117,12 @@ Namespace Events
                 mFontColor = Value
             End Set
         End Property
-        Public Property FontName() As Font
+        Public Property TextFont() As Font
             Get
-                Return mFontName
+                Return mTextFont
             End Get
             Set(ByVal Value As System.Drawing.Font)
-                mFontName = Value
+                mTextFont = Value
             End Set
         End Property
         Public Property FontText() As String
@@ -199,13 +199,13 @@ Namespace Events
             gr.TextRenderingHint = mFontRendering
 
             ' Only the height is used; the banner always spans the full frame width.
-            fontSize = New SizeF(app.VideoFileWidth, FontName.Height)
+            fontSize = New SizeF(app.VideoFileWidth, TextFont.Height)
 
             ' Banner top is Y minus 5% of the font height, and its height is the font height plus
             ' twice that margin. Example: Y 100, font height 20 gives a band from y 99 that is 22
             ' px high.
             If mBannerEnabled Then gr.FillRectangle(bannerBrush, New Rectangle(0, CInt(mFontPosition.Y - fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F), app.VideoFileWidth, CInt(fontSize.Height + fontSize.Height * TextIncrustationEvent.BANNER_BORDER_ON_FONT_SIZE_PERCENT / 100.0F * 2.0F)))
-            gr.DrawString(FontText, FontName, fontBrush, FontPosition.X, FontPosition.Y)
+            gr.DrawString(FontText, TextFont, fontBrush, FontPosition.X, FontPosition.Y)
 
             ' Overwrites filename. The event then points to this image, so a later Save records
             ' it.
@@ -222,9 +222,9 @@ Namespace Events
             ' Only name, style and size are stored, so Load rebuilds the font in the default point
             ' unit.
             manager.WriteStart("mFontName")
-            manager.Write("Name", mFontName.Name)
-            manager.Write("Style", CInt(mFontName.Style))
-            manager.Write("Size", mFontName.Size)
+            manager.Write("Name", mTextFont.Name)
+            manager.Write("Style", CInt(mTextFont.Style))
+            manager.Write("Size", mTextFont.Size)
             manager.WriteEnd()
             ' Only R, G and B are written. Load rebuilds the colour with alpha 255, and a named
             ' colour comes back as a plain ARGB value that does not compare equal to the named
@@ -254,7 +254,7 @@ Namespace Events
             MyBase.Load(manager)
             manager.SetReadElement("mFontName")
             Dim newFontStyle As System.Drawing.FontStyle = CInt(manager.ReadProperty("Style"))
-            mFontName = New Font(manager.ReadProperty("Name"), CSng(manager.ReadProperty("Size")), newFontStyle)
+            mTextFont = New Font(manager.ReadProperty("Name"), CSng(manager.ReadProperty("Size")), newFontStyle)
             manager.SetReadParentElement() 'to finish reading the font name
 
             manager.SetReadElement("mFontColor")
