@@ -769,7 +769,7 @@ Public Class ApplicationProxy
 
             mProject.Events.DelDependencies(e)
 
-            mProject.Events.SetCurrent(e)
+            mProject.Events.SetCurrentNextTo(e)
 
             If TypeOf e Is ComposedEvent Then
                 If Not IsNothing(CType(e, ComposedEvent).Key) Then

@@ -256,18 +256,18 @@ Namespace Events
 #End Region
 
         ''' <summary>
-        ''' Set a particular event as the Current events mCurEvent.
+        ''' Set the event next to e as the Current events mCurEvent, before e is deleted.
         ''' </summary>
-        ''' <param name="e">The event that needs to be set as mCurEvent</param>
+        ''' <param name="e">The event about to be deleted</param>
         ''' <remarks>
         ''' First get the events enumerator.
         ''' As using an enumerator to move along a collection the movenext has 
         ''' to be issued to progress to the next item in the collection as
         ''' the enumerator starts only from the first item of the collection.
-        ''' Check till the given items index is reached in the collection.
-        ''' Set the item with the given index as mCurEvent.
+        ''' Check till the given item is reached in the collection.
+        ''' Set the item after it as mCurEvent.
         ''' </remarks>
-        Public Sub SetCurrent(ByVal e As BaseEvent)
+        Public Sub SetCurrentNextTo(ByVal e As BaseEvent)
             ' The current event becomes the one after e. If e is the last event, it becomes the
             ' one before e, or Nothing when e is the only event. If e is not in the list, the last
             ' event becomes current. On an empty list it is Nothing.

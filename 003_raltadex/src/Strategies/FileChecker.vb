@@ -40,7 +40,7 @@ Public Class FileChecker
     Private Sub DelEvent(ByVal e As BaseEvent)
         Try
             ApplicationProxy.GetInstance().Events.DelDependencies(e)
-            ApplicationProxy.GetInstance().Events.SetCurrent(e)
+            ApplicationProxy.GetInstance().Events.SetCurrentNextTo(e)
             ApplicationProxy.GetInstance().Events.DelEvent(e)
         Catch e1 As NoSuchEventException
             MsgBox("No such event : " + e1.Message)
