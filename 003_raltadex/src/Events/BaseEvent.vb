@@ -106,7 +106,7 @@ Public Class BaseEvent
         Return isIt
     End Function
 
-    Public Function ReferenceEquals(ByVal o1 As Object, ByVal o2 As Object) As Boolean
+    Public Function BeginEquals(ByVal o1 As Object, ByVal o2 As Object) As Boolean
         ' Compares Begin only, not object identity.
         Return TypeOf o1 Is BaseEvent And TypeOf o2 Is BaseEvent AndAlso CType(o1, BaseEvent).mBegin = CType(o2, BaseEvent).mBegin
     End Function
