@@ -13,7 +13,7 @@ Namespace Events
             mTarget = ""
         End Sub
         Public Sub New(ByVal e As JavascriptEvent)
-            MyBase.New(CType(e, ComposedEvent))
+            MyBase.New(e)
             mJSCall = e.mJSCall
             mTarget = e.Target
         End Sub

@@ -448,7 +448,7 @@ Namespace Events
         ''' </summary>
         ''' <param name="manager">Provides the file interface.</param>
         Public Sub Save(ByVal manager As FileIOWriter) Implements ISave.Save
-            With CType(Me, EventsCollection)
+            With Me
                 If Not IsNothing(mCurEvent) Then
                     ' Only the type and name of the current event are written. Load finds it again
                     ' by name once the collection has been read.
@@ -491,7 +491,7 @@ Namespace Events
             Dim iCount As Integer
             Dim obj As Object
 
-            With CType(Me, EventsCollection)
+            With Me
                 manager.SetReadElement("Collection")
                 Dim iLength As Integer = CInt(manager.ReadAttribute("Length"))
                 For iCount = 0 To iLength - 1
@@ -520,7 +520,7 @@ Namespace Events
                 ' Setting CurrentEvent clears the modified flag, so whenever a current event was
                 ' saved, the flag read above ends up False. This runs after the loop because the
                 ' event is found by name among the events already loaded.
-                CurrentEvent = CType(GetEventByName(manager.ReadProperty("Name")), BaseEvent)
+                CurrentEvent = GetEventByName(manager.ReadProperty("Name"))
                 manager.SetReadParentElement()
             End If
 

@@ -7,7 +7,7 @@ Namespace Events
         Protected mFile As fileutil.LocalFile
         Protected mLayer As Layout.Layer
         Public Sub New(ByVal e As URLEvent)
-            MyBase.New(CType(e, ComposedEvent))
+            MyBase.New(e)
             ' The copy gets its own file, so an edit cancelled after changing it leaves e as it was.
             mFile = New fileutil.LocalFile
             mFile.Path = e.File.Path

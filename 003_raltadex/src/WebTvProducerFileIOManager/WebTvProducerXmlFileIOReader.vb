@@ -18,7 +18,7 @@ Namespace WebTvProducerFileIOManager
             Dim sFull As String = Sr.ReadToEnd
             Sr.Close()
             mReader.LoadXml(sFull)
-            mCurrentNode = CType(mReader.DocumentElement, xmlelement)
+            mCurrentNode = mReader.DocumentElement
         End Sub
         ' <Summary>
         'return the local name of the current node.
@@ -42,7 +42,7 @@ Namespace WebTvProducerFileIOManager
             Return mCurrentNode(propertyname).InnerText
         End Function
         Overrides Sub SetReadElement(ByVal propertyName As String)
-            mCurrentNode = CType(mCurrentNode(propertyname), xmlelement)
+            mCurrentNode = mCurrentNode(propertyname)
         End Sub
 
         ' <Summary>
