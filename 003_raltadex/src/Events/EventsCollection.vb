@@ -164,9 +164,8 @@ Namespace Events
             Dim curOriginalEvent As BaseEvent = GetEventByName(oldName)
             Dim hID As IEnumerator = curOriginalEvent.Dependencies.GetEnumerator
             While hID.MoveNext
-                Dim tmpName As String = hID.Current
                 ' Next dependent event is fetched 
-                Dim curDependantEvent As BaseEvent = GetEventByName(tmpName)
+                Dim curDependantEvent As BaseEvent = GetEventByName(hID.Current)
                 If curDependantEvent.Dependencies.Contains(oldName) Then
                     curDependantEvent.Dependencies.Remove(oldName)
                     curDependantEvent.Dependencies.Add(newName)
@@ -240,11 +239,10 @@ Namespace Events
 
         Public Sub UpdateEventByName(ByVal curE As BaseEvent)
             Try
-                Dim i As Integer = Me.IndexOf(curE)
                 ' mDict is left as it is, so curE must keep the name it is stored under. If curE
                 ' is not in the list, RemoveAt throws and the catch below ignores it, leaving the
                 ' list unchanged.
-                Me.RemoveAt(i)
+                Me.RemoveAt(Me.IndexOf(curE))
                 Me.Add(curE)
                 mCollectionModified = True
             Catch ex As Exception

@@ -202,10 +202,9 @@ Namespace Events
         Public Overloads Function CheckIt() As Boolean
             ' And evaluates all three operands, so mFile must be non-null. The default length of
             ' -1 fails this check.
-            Dim res As Boolean = Not (mName = "") _
+            Return Not (mName = "") _
                     And Not (mFile.Path = "") _
                     And (mLength > 0)
-            Return res
         End Function
 
 

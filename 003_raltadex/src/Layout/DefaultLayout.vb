@@ -31,14 +31,12 @@ Namespace Layout
     ''' is unchanged.
     ''' </summary>
     Sub SetCurrent(ByVal Type As LayoutCollection.LayoutType)
-        Dim o As Object
         Dim l As LayoutCollection
         Dim i As IEnumerator
 
         i = mLayouts.GetEnumerator
         Do While i.MoveNext
-            o = i.Current
-            l = CType(o, LayoutCollection)
+            l = CType(i.Current, LayoutCollection)
             If l.Type = Type Then
                 mCurrent = mLayouts.IndexOf(l)
             End If

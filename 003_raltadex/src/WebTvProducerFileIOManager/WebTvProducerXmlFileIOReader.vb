@@ -49,8 +49,7 @@ Namespace WebTvProducerFileIOManager
         'returns thhe inner text of the current node.
         ' </Summary>
         Overrides Function ReadValue() As String
-            Dim s As String = mCurrentNode.InnerText
-            Return s
+            Return mCurrentNode.InnerText
         End Function
         ' <Summary>
         'sets the current node to the parent of the current node.
