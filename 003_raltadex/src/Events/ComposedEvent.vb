@@ -42,7 +42,7 @@ Public Class ComposedEvent
         mTable = New ArrayList
     End Sub
 
-    Public Function AddEvent(ByVal e As ComposedEvent)
+    Public Sub AddEvent(ByVal e As ComposedEvent)
         ' Acts only on a key (Equals compares Begin and Name, not references) and never adds the
         ' event to itself.
         If (Not IsNothing(mKey)) AndAlso mKey.Equals(Me) And Not e Is Me Then
@@ -51,7 +51,7 @@ Public Class ComposedEvent
             e.mTable = New ArrayList
             SetKeyBeginValue()
         End If
-    End Function
+    End Sub
 
     Private Sub SetKeyBeginValue()
         If mTable.Count = 0 And Me.Key Is Me Then
@@ -123,7 +123,7 @@ Public Class ComposedEvent
 
     'Group property "DelEvent"
     'NOTE: If you want to delete an event from a GROUP, just set Obj.Key = nothing
-    Public Function DelEvent(ByRef e As ComposedEvent)
+    Public Sub DelEvent(ByRef e As ComposedEvent)
         ' Works on e, not on this event; deleting a key hands its group to the first member.
         If e.Key Is e Then
             e.KeyDelete()
@@ -132,7 +132,7 @@ Public Class ComposedEvent
             e.mKey.SetKeyBeginValue()
             e.mKey = Nothing
         End If
-    End Function
+    End Sub
 
     Public Sub KeyCreate()
         mTable = New ArrayList
