@@ -14,7 +14,7 @@ Namespace Events
         Protected mTolerance As Integer
         'images are resized when necessary and the flag is set to true
         'when an images is resized the new dimensions are saved in the mImageResizingDimension variable
-        Protected mIsImageResized
+        Protected mIsImageResized As Boolean
         Protected mImageResizingDimension As Point
         Protected mStretchImage As Boolean
         Protected mImagePosition As Point
