@@ -170,7 +170,7 @@ Namespace Events
         ''' <summary>
         ''' Checks the validity of the incrustation element prior to saving it
         ''' to the disk or integrating it within a time line. Usage is reserved for
-        ''' the CEventManagerForm.
+        ''' the incrustation dialogs.
         ''' </summary>
         ''' <returns>TRUE if the incrustation event is valid.</returns>
         ''' <remarks></remarks>

@@ -45,8 +45,8 @@ Namespace Events
         ''' Add event to collection.
         ''' </summary>
         ''' <param name="E">BaseEvent E.</param>
-        ''' <remarks>Check if name of event given exists, also check begin time of event doesnt exist. 
-        ''' if both checkes pass, add events name and begin as a key/value pair the mDict.</remarks>
+        ''' <remarks>Check if name of event given exists. 
+        ''' if not, add events name and the event as a key/value pair the mDict.</remarks>
         Public Sub AddEvent(ByVal E As BaseEvent)
             Try
                 ' Any failure here is reported as a clash of begin times. Nothing has been put in

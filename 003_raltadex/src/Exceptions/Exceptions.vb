@@ -52,7 +52,7 @@ Namespace Exceptions
         Inherits System.ApplicationException
         ''' <summary>
         ''' Creates a generic exception telling that an event already exists at the given time. Must be used
-        ''' by the implementation of the addEvent at subclasses in the CEventCollection class. 
+        ''' by EventsCollection.AddEvent.
         ''' </summary>
         ''' <remarks></remarks>
         Public Sub New()
