@@ -60,14 +60,14 @@ Public Class ComposedEvent
         Else
             Dim avgBegin As Double
             avgBegin = Me.Begin
-            Dim i, e As Integer
+            Dim i, j As Integer
             For i = 0 To mTable.Count - 1
                 avgBegin += CType(mTable(i), ComposedEvent).Begin
             Next
             ' E.g. key at 10 with members at 20 and 30 gives (10+20+30)/3 = 20.
             mKeyBegin = avgBegin / (mTable.Count + 1)
-            For e = 0 To mTable.Count - 1
-                CType(mTable(e), ComposedEvent).mKeyBegin = mKeyBegin
+            For j = 0 To mTable.Count - 1
+                CType(mTable(j), ComposedEvent).mKeyBegin = mKeyBegin
             Next
         End If
     End Sub
