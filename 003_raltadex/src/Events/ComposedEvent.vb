@@ -42,7 +42,7 @@ Public Class ComposedEvent
         mTable = New ArrayList
     End Sub
 
-    Public Function AddEvent(ByVal e As ComposedEvent)
+    Public Sub AddEvent(ByVal e As ComposedEvent)
         ' Acts only on a key (Equals compares Begin and Name, not references) and never adds the
         ' event to itself.
         If (Not IsNothing(mKey)) AndAlso mKey.Equals(Me) And Not e Is Me Then
@@ -51,7 +51,7 @@ Public Class ComposedEvent
             e.mTable = New ArrayList
             SetKeyBeginValue()
         End If
-    End Function
+    End Sub
 
     Private Sub SetKeyBeginValue()
         If mTable.Count = 0 And Me.Key Is Me Then
@@ -60,14 +60,14 @@ Public Class ComposedEvent
         Else
             Dim avgBegin As Double
             avgBegin = Me.Begin
-            Dim i, e As Integer
+            Dim i, j As Integer
             For i = 0 To mTable.Count - 1
                 avgBegin += CType(mTable(i), ComposedEvent).Begin
             Next
             ' E.g. key at 10 with members at 20 and 30 gives (10+20+30)/3 = 20.
             mKeyBegin = avgBegin / (mTable.Count + 1)
-            For e = 0 To mTable.Count - 1
-                CType(mTable(e), ComposedEvent).mKeyBegin = mKeyBegin
+            For j = 0 To mTable.Count - 1
+                CType(mTable(j), ComposedEvent).mKeyBegin = mKeyBegin
             Next
         End If
     End Sub
@@ -123,7 +123,7 @@ Public Class ComposedEvent
 
     'Group property "DelEvent"
     'NOTE: If you want to delete an event from a GROUP, just set Obj.Key = nothing
-    Public Function DelEvent(ByRef e As ComposedEvent)
+    Public Sub DelEvent(ByRef e As ComposedEvent)
         ' Works on e, not on this event; deleting a key hands its group to the first member.
         If e.Key Is e Then
             e.KeyDelete()
@@ -132,7 +132,7 @@ Public Class ComposedEvent
             e.mKey.SetKeyBeginValue()
             e.mKey = Nothing
         End If
-    End Function
+    End Sub
 
     Public Sub KeyCreate()
         mTable = New ArrayList

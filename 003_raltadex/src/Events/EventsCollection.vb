@@ -45,8 +45,8 @@ Namespace Events
         ''' Add event to collection.
         ''' </summary>
         ''' <param name="E">BaseEvent E.</param>
-        ''' <remarks>Check if name of event given exists, also check begin time of event doesnt exist. 
-        ''' if both checkes pass, add events name and begin as a key/value pair the mDict.</remarks>
+        ''' <remarks>Check if name of event given exists. 
+        ''' if not, add events name and the event as a key/value pair the mDict.</remarks>
         Public Sub AddEvent(ByVal E As BaseEvent)
             Try
                 ' Any failure here is reported as a clash of begin times. Nothing has been put in
@@ -164,9 +164,8 @@ Namespace Events
             Dim curOriginalEvent As BaseEvent = GetEventByName(oldName)
             Dim hID As IEnumerator = curOriginalEvent.Dependencies.GetEnumerator
             While hID.MoveNext
-                Dim tmpName As String = hID.Current
                 ' Next dependent event is fetched 
-                Dim curDependantEvent As BaseEvent = GetEventByName(tmpName)
+                Dim curDependantEvent As BaseEvent = GetEventByName(hID.Current)
                 If curDependantEvent.Dependencies.Contains(oldName) Then
                     curDependantEvent.Dependencies.Remove(oldName)
                     curDependantEvent.Dependencies.Add(newName)
@@ -240,11 +239,10 @@ Namespace Events
 
         Public Sub UpdateEventByName(ByVal curE As BaseEvent)
             Try
-                Dim i As Integer = Me.IndexOf(curE)
                 ' mDict is left as it is, so curE must keep the name it is stored under. If curE
                 ' is not in the list, RemoveAt throws and the catch below ignores it, leaving the
                 ' list unchanged.
-                Me.RemoveAt(i)
+                Me.RemoveAt(Me.IndexOf(curE))
                 Me.Add(curE)
                 mCollectionModified = True
             Catch ex As Exception
@@ -256,18 +254,18 @@ Namespace Events
 #End Region
 
         ''' <summary>
-        ''' Set a particular event as the Current events mCurEvent.
+        ''' Set the event next to e as the Current events mCurEvent, before e is deleted.
         ''' </summary>
-        ''' <param name="e">The event that needs to be set as mCurEvent</param>
+        ''' <param name="e">The event about to be deleted</param>
         ''' <remarks>
         ''' First get the events enumerator.
         ''' As using an enumerator to move along a collection the movenext has 
         ''' to be issued to progress to the next item in the collection as
         ''' the enumerator starts only from the first item of the collection.
-        ''' Check till the given items index is reached in the collection.
-        ''' Set the item with the given index as mCurEvent.
+        ''' Check till the given item is reached in the collection.
+        ''' Set the item after it as mCurEvent.
         ''' </remarks>
-        Public Sub SetCurrent(ByVal e As BaseEvent)
+        Public Sub SetCurrentNextTo(ByVal e As BaseEvent)
             ' The current event becomes the one after e. If e is the last event, it becomes the
             ' one before e, or Nothing when e is the only event. If e is not in the list, the last
             ' event becomes current. On an empty list it is Nothing.
@@ -448,7 +446,7 @@ Namespace Events
         ''' </summary>
         ''' <param name="manager">Provides the file interface.</param>
         Public Sub Save(ByVal manager As FileIOWriter) Implements ISave.Save
-            With CType(Me, EventsCollection)
+            With Me
                 If Not IsNothing(mCurEvent) Then
                     ' Only the type and name of the current event are written. Load finds it again
                     ' by name once the collection has been read.
@@ -491,7 +489,7 @@ Namespace Events
             Dim iCount As Integer
             Dim obj As Object
 
-            With CType(Me, EventsCollection)
+            With Me
                 manager.SetReadElement("Collection")
                 Dim iLength As Integer = CInt(manager.ReadAttribute("Length"))
                 For iCount = 0 To iLength - 1
@@ -520,7 +518,7 @@ Namespace Events
                 ' Setting CurrentEvent clears the modified flag, so whenever a current event was
                 ' saved, the flag read above ends up False. This runs after the loop because the
                 ' event is found by name among the events already loaded.
-                CurrentEvent = CType(GetEventByName(manager.ReadProperty("Name")), BaseEvent)
+                CurrentEvent = GetEventByName(manager.ReadProperty("Name"))
                 manager.SetReadParentElement()
             End If
 

@@ -14,7 +14,7 @@ Namespace Events
         Protected mTolerance As Integer
         'images are resized when necessary and the flag is set to true
         'when an images is resized the new dimensions are saved in the mImageResizingDimension variable
-        Protected mIsImageResized
+        Protected mIsImageResized As Boolean
         Protected mImageResizingDimension As Point
         Protected mStretchImage As Boolean
         Protected mImagePosition As Point
@@ -195,17 +195,16 @@ Namespace Events
         ''' <summary>
         ''' Checks the validity of the incrustation element prior to saving it
         ''' to the disk or integrating it within a time line. Usage is reserved for
-        ''' the CEventManagerForm.
+        ''' the incrustation dialogs.
         ''' </summary>
         ''' <returns>TRUE if the incrustation event is valid.</returns>
         ''' <remarks></remarks>
         Public Overloads Function CheckIt() As Boolean
             ' And evaluates all three operands, so mFile must be non-null. The default length of
             ' -1 fails this check.
-            Dim res As Boolean = Not (mName = "") _
+            Return Not (mName = "") _
                     And Not (mFile.Path = "") _
                     And (mLength > 0)
-            Return res
         End Function
 
 
