@@ -231,23 +231,23 @@ Public Class EncodingJobProxy
     Private Sub CheckVideoResizingParameters(ByRef width As Double, ByRef height As Double)
         ' Holds the step, 4. Because the variable is typed Object, every Mod and comparison below
         ' is late-bound.
-        Dim culture As Object = 4
+        Dim stepSize As Object = 4
         ' For finite input, one pass aligns both sides, so the loop runs at most once in practice.
-        While (((width Mod culture) <> 0) Or ((height Mod culture) <> 0))
-            If (width Mod culture > culture / 2) Then
-                width = width + culture - (width Mod culture)
-            ElseIf (width Mod culture > 0.0) Then
-                width = width - (width Mod culture)
+        While (((width Mod stepSize) <> 0) Or ((height Mod stepSize) <> 0))
+            If (width Mod stepSize > stepSize / 2) Then
+                width = width + stepSize - (width Mod stepSize)
+            ElseIf (width Mod stepSize > 0.0) Then
+                width = width - (width Mod stepSize)
             End If
 
             ' Leaves once both are aligned, so the height is not touched when only the width
             ' needed snapping.
-            If (Not (((width Mod culture) <> 0) Or ((height Mod culture) <> 0))) Then Exit While
+            If (Not (((width Mod stepSize) <> 0) Or ((height Mod stepSize) <> 0))) Then Exit While
 
-            If (height Mod culture > culture / 2) Then
-                height = height + culture - (height Mod culture)
-            ElseIf (height Mod culture > 0.0) Then
-                height = height - (height Mod culture)
+            If (height Mod stepSize > stepSize / 2) Then
+                height = height + stepSize - (height Mod stepSize)
+            ElseIf (height Mod stepSize > 0.0) Then
+                height = height - (height Mod stepSize)
             End If
         End While
 
