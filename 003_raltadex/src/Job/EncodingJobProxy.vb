@@ -138,7 +138,7 @@ Public Class EncodingJobProxy
             CheckVideoResizingParameters(Width, Height)
             '30-8-2005 on 1 pixel de trop sur Modem
             If keepWidth Then
-                mOutputWidth = CInt(Width)
+                mOutputWidth = Width
                 ' With keepWidth and AspectRatio = 0, Width / 0 is infinity and CInt throws
                 ' OverflowException. Example: Width 320, AspectRatio 4/3 gives 240.
                 mOutputHeight = CInt(Width / AspectRatio)
@@ -147,7 +147,7 @@ Public Class EncodingJobProxy
                 ' CInt rounds halves to even. Example: Height 240, AspectRatio 16/9 gives 426.67,
                 ' CInt gives 427, and the second snap below moves it to 428.
                 mOutputWidth = CInt(Height * AspectRatio)
-                mOutputHeight = CInt(Height)
+                mOutputHeight = Height
             End If
         Else
             ' Without the ratio, the size is stored as given. It is still snapped to multiples of
@@ -419,8 +419,8 @@ Public Class EncodingJobProxy
                         xi = New VideoResizePrefilter
                         xi = New VideoResizePrefilter
                         xi.SetBoolProperty(VideoResizePrefilter.BoolPropertyType.Enabled, True)
-                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, CInt(mOutputWidth))
-                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeHeight, CInt(mOutputHeight))
+                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, mOutputWidth)
+                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeHeight, mOutputHeight)
                         xi.SetStringProperty(VideoResizePrefilter.StringPropertyType.videoResizeQuality, "high")
                     End If
                     mJob.Input.AddPrefilter(xi)
