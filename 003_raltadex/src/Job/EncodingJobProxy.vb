@@ -417,7 +417,6 @@ Public Class EncodingJobProxy
                     ' moment. Changing OutputWidth or OutputHeight later does not update it.
                     If (IsNothing(mprefilter)) Then
                         xi = New VideoResizePrefilter
-                        xi = New VideoResizePrefilter
                         xi.SetBoolProperty(VideoResizePrefilter.BoolPropertyType.Enabled, True)
                         xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, mOutputWidth)
                         xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeHeight, mOutputHeight)
