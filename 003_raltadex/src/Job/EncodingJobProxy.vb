@@ -337,13 +337,7 @@ Public Class EncodingJobProxy
         p.SetDoubleProperty(IncrustationPrefilter.DoublePropertyType.incrustationEndTime, ie.Length + ie.Begin)
         p.SetDoubleProperty(IncrustationPrefilter.DoublePropertyType.incrustationAlphaBlendingValue, ie.Alpha)
 
-        Dim x, y As Object
-        x = 0.5
-        y = 0.5
-        Dim c As Boolean = False
-        Dim size As System.Drawing.Point
-        size = New System.Drawing.Point(-1, -1)
-        Dim s As System.Drawing.Point = size
+        Dim s As System.Drawing.Point = New System.Drawing.Point(-1, -1)
 
 
         Dim IMAGE_FILENAME As String
