@@ -340,16 +340,16 @@ Public Class EncodingJobProxy
         Dim s As System.Drawing.Point = New System.Drawing.Point(-1, -1)
 
 
-        Dim IMAGE_FILENAME As String
+        Dim imageFilename As String
         ' A resized image is read from its temporary copy. Otherwise the event's original file is
         ' used.
         If ie.IsImageResized Then
-            IMAGE_FILENAME = ie.GetTmpImageResizedPath()
+            imageFilename = ie.GetTmpImageResizedPath()
         Else
-            IMAGE_FILENAME = ie.File.Path
+            imageFilename = ie.File.Path
         End If
 
-        p.SetStringProperty(IncrustationPrefilter.StringPropertyType.incrustationFilename, IMAGE_FILENAME)
+        p.SetStringProperty(IncrustationPrefilter.StringPropertyType.incrustationFilename, imageFilename)
 
         If ((s.X <> -1) And (s.Y <> -1)) Then
             If (ie.IsImageResized) Then
