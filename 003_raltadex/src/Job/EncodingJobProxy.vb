@@ -374,7 +374,7 @@ Public Class EncodingJobProxy
     ''' most once; if one with that name exists, the call returns, and a prefilter passed in is
     ''' ignored. A prefilter of the wrong type for P makes CType throw InvalidCastException.
     ''' </summary>
-    Public Sub SetPrefilter(ByVal P As PrefilterType, Optional ByVal mprefilter As Prefilter = Nothing)
+    Public Sub SetPrefilter(ByVal P As PrefilterType, Optional ByVal prefilterToAdd As Prefilter = Nothing)
         ' Raised before the Input check and before the duplicate check. It reads True even when
         ' nothing was added.
         If (P = PrefilterType.VideoResizePrefilter) Then mIsResizePrefilterOn = True
@@ -383,17 +383,17 @@ Public Class EncodingJobProxy
                 Case PrefilterType.IncrustationPrefilter
                     ' CType of Nothing yields Nothing, and the next line supplies a fresh, default
                     ' overlay in that case.
-                    Dim xi As IncrustationPrefilter = CType(mprefilter, IncrustationPrefilter)
-                    If (IsNothing(mprefilter)) Then xi = New IncrustationPrefilter
+                    Dim xi As IncrustationPrefilter = CType(prefilterToAdd, IncrustationPrefilter)
+                    If (IsNothing(prefilterToAdd)) Then xi = New IncrustationPrefilter
                     mJob.Input.AddPrefilter(xi)
                 Case PrefilterType.DeInterlacePrefilter
                     If (Not IsNothing(mJob.Input.GetPrefilter("rn-prefilter-deinterlace"))) Then
                         Exit Sub
                     Else
-                        Dim xi As DeInterlacePrefilter = CType(mprefilter, DeInterlacePrefilter)
+                        Dim xi As DeInterlacePrefilter = CType(prefilterToAdd, DeInterlacePrefilter)
                         ' Defaults for a deinterlace created here: enabled, deinterlacing and
                         ' inverse telecine on, manual mode off.
-                        If (IsNothing(mprefilter)) Then
+                        If (IsNothing(prefilterToAdd)) Then
                             xi = New DeInterlacePrefilter
                             xi.SetProperty(DeInterlacePrefilter.BoolPropertyType.DeInterlace, True)
                             xi.SetProperty(DeInterlacePrefilter.BoolPropertyType.Enabled, True)
@@ -406,10 +406,10 @@ Public Class EncodingJobProxy
                     If (Not IsNothing(mJob.Input.GetPrefilter("rn-prefilter-videoresize"))) Then
                         Exit Sub
                     End If
-                    Dim xi As VideoResizePrefilter = CType(mprefilter, VideoResizePrefilter)
+                    Dim xi As VideoResizePrefilter = CType(prefilterToAdd, VideoResizePrefilter)
                     ' A resize prefilter created here takes mOutputWidth and mOutputHeight at this
                     ' moment. Changing OutputWidth or OutputHeight later does not update it.
-                    If (IsNothing(mprefilter)) Then
+                    If (IsNothing(prefilterToAdd)) Then
                         xi = New VideoResizePrefilter
                         xi.SetBoolProperty(VideoResizePrefilter.BoolPropertyType.Enabled, True)
                         xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, mOutputWidth)
