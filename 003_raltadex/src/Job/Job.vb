@@ -180,10 +180,10 @@ Namespace Job
 
                 ' Hashtable enumeration does not follow insertion order, so the order of
                 ' prefilters in the XML is not fixed.
-                Dim enum0 As IDictionaryEnumerator = mPrefilters.GetEnumerator
+                Dim en As IDictionaryEnumerator = mPrefilters.GetEnumerator
                 Dim d As DictionaryEntry
-                While enum0.MoveNext
-                    d = CType(enum0.Current, DictionaryEntry)
+                While en.MoveNext
+                    d = CType(en.Current, DictionaryEntry)
                     CType(d.Value, Prefilter).ToXML(w)
                 End While
 
