@@ -498,7 +498,7 @@ Private Function OtherPortGet(ByVal intDataPort As Integer, Optional ByVal Bytes
    End If
 End Function
 '------------------------------------------------------------------------------------
-Private Function OtherPortPut1(ByVal intDataPort As Integer, ByVal strFN As String, Optional ByVal BytesWillRec As Long = 0) As MemoryStream
+Private Function OtherPortPutWithProgress(ByVal intDataPort As Integer, ByVal strFN As String, Optional ByVal BytesWillRec As Long = 0) As MemoryStream
 
    'You will, of course, need to analyze for errors, check buffer
    'size to see if correct, check to see that file size is valid,
@@ -528,7 +528,7 @@ Private Function OtherPortPut1(ByVal intDataPort As Integer, ByVal strFN As Stri
 
 
             mDataStream.Close()
-            OtherPortPut1 = mmsData
+            OtherPortPutWithProgress = mmsData
             mTCPData.Close()
 
         Catch e As Exception
