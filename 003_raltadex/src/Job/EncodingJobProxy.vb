@@ -1246,15 +1246,15 @@ Public Class EncodingJobProxy
     ''' </summary>
     Protected Friend Function getAudienceType(ByVal value As String) As AudienceType
         Select Case value
-            Case TypeTextValue(0)
+            Case TypeTextValue(AudienceType._MODEM56)
                 Return AudienceType._MODEM56
-            Case TypeTextValue(1)
+            Case TypeTextValue(AudienceType._CABLE128)
                 Return (AudienceType._CABLE128)
-            Case TypeTextValue(2)
+            Case TypeTextValue(AudienceType._LAN150)
                 Return (AudienceType._LAN150)
-            Case TypeTextValue(3)
+            Case TypeTextValue(AudienceType._ADSL1024)
                 Return (AudienceType._ADSL1024)
-            Case TypeTextValue(4)
+            Case TypeTextValue(AudienceType._WEBSERVER350)
                 Return (AudienceType._WEBSERVER350)
             Case Else
                 Return CType((-1), AudienceType)
