@@ -61,7 +61,7 @@ Private mTCPClient As New TcpClient
 Private mNetStream As NetworkStream
 Private mBytes() As Byte
 Private intBytesRec As Long
-'file directory.
+'data connection.
 Private mDataStream As NetworkStream
 Private mTCPData As New TcpClient
 'Local storage
@@ -310,8 +310,7 @@ Public Function DirList(Optional ByVal cDirectory As String = "..") As String
 
       Try
 
-         'First, the client will request the server to change to
-         'the specified directory, if one is specified. It then sends
+         'First, the client asks the server for a passive data port. It then sends
          'a LIST command to the server along with the directory
          'name, if the default directory is not used.
 
