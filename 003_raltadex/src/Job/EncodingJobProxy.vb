@@ -159,7 +159,7 @@ Public Class EncodingJobProxy
         ' Stored before the prefilter is rebuilt. MaintainAspectRatio then reports the mode the
         ' current size was produced with.
         mMaintainAspectRatio = MaintainAspectRatio
-        'Check video parameters (width/height ratio)
+        'Check video parameters (multiples of four)
         Dim w As Double
         Dim h As Double
         w = mOutputWidth
