@@ -61,7 +61,7 @@ Private mTCPClient As New TcpClient
 Private mNetStream As NetworkStream
 Private mBytes() As Byte
 Private intBytesRec As Long
-'file directory.
+'data connection.
 Private mDataStream As NetworkStream
 Private mTCPData As New TcpClient
 'Local storage
@@ -310,8 +310,7 @@ Public Function DirList(Optional ByVal cDirectory As String = "..") As String
 
       Try
 
-         'First, the client will request the server to change to
-         'the specified directory, if one is specified. It then sends
+         'First, the client asks the server for a passive data port. It then sends
          'a LIST command to the server along with the directory
          'name, if the default directory is not used.
 
@@ -498,7 +497,7 @@ Private Function OtherPortGet(ByVal intDataPort As Integer, Optional ByVal Bytes
    End If
 End Function
 '------------------------------------------------------------------------------------
-Private Function OtherPortPut1(ByVal intDataPort As Integer, ByVal strFN As String, Optional ByVal BytesWillRec As Long = 0) As MemoryStream
+Private Function OtherPortPutWithProgress(ByVal intDataPort As Integer, ByVal strFN As String, Optional ByVal BytesWillRec As Long = 0) As MemoryStream
 
    'You will, of course, need to analyze for errors, check buffer
    'size to see if correct, check to see that file size is valid,
@@ -528,7 +527,7 @@ Private Function OtherPortPut1(ByVal intDataPort As Integer, ByVal strFN As Stri
 
 
             mDataStream.Close()
-            OtherPortPut1 = mmsData
+            OtherPortPutWithProgress = mmsData
             mTCPData.Close()
 
         Catch e As Exception

@@ -138,7 +138,7 @@ Public Class EncodingJobProxy
             CheckVideoResizingParameters(Width, Height)
             '30-8-2005 on 1 pixel de trop sur Modem
             If keepWidth Then
-                mOutputWidth = CInt(Width)
+                mOutputWidth = Width
                 ' With keepWidth and AspectRatio = 0, Width / 0 is infinity and CInt throws
                 ' OverflowException. Example: Width 320, AspectRatio 4/3 gives 240.
                 mOutputHeight = CInt(Width / AspectRatio)
@@ -147,7 +147,7 @@ Public Class EncodingJobProxy
                 ' CInt rounds halves to even. Example: Height 240, AspectRatio 16/9 gives 426.67,
                 ' CInt gives 427, and the second snap below moves it to 428.
                 mOutputWidth = CInt(Height * AspectRatio)
-                mOutputHeight = CInt(Height)
+                mOutputHeight = Height
             End If
         Else
             ' Without the ratio, the size is stored as given. It is still snapped to multiples of
@@ -159,7 +159,7 @@ Public Class EncodingJobProxy
         ' Stored before the prefilter is rebuilt. MaintainAspectRatio then reports the mode the
         ' current size was produced with.
         mMaintainAspectRatio = MaintainAspectRatio
-        'Check video parameters (width/height ratio)
+        'Check video parameters (multiples of four)
         Dim w As Double
         Dim h As Double
         w = mOutputWidth
@@ -231,23 +231,23 @@ Public Class EncodingJobProxy
     Private Sub CheckVideoResizingParameters(ByRef width As Double, ByRef height As Double)
         ' Holds the step, 4. Because the variable is typed Object, every Mod and comparison below
         ' is late-bound.
-        Dim culture As Object = 4
+        Dim stepSize As Object = 4
         ' For finite input, one pass aligns both sides, so the loop runs at most once in practice.
-        While (((width Mod culture) <> 0) Or ((height Mod culture) <> 0))
-            If (width Mod culture > culture / 2) Then
-                width = width + culture - (width Mod culture)
-            ElseIf (width Mod culture > 0.0) Then
-                width = width - (width Mod culture)
+        While (((width Mod stepSize) <> 0) Or ((height Mod stepSize) <> 0))
+            If (width Mod stepSize > stepSize / 2) Then
+                width = width + stepSize - (width Mod stepSize)
+            ElseIf (width Mod stepSize > 0.0) Then
+                width = width - (width Mod stepSize)
             End If
 
             ' Leaves once both are aligned, so the height is not touched when only the width
             ' needed snapping.
-            If (Not (((width Mod culture) <> 0) Or ((height Mod culture) <> 0))) Then Exit While
+            If (Not (((width Mod stepSize) <> 0) Or ((height Mod stepSize) <> 0))) Then Exit While
 
-            If (height Mod culture > culture / 2) Then
-                height = height + culture - (height Mod culture)
-            ElseIf (height Mod culture > 0.0) Then
-                height = height - (height Mod culture)
+            If (height Mod stepSize > stepSize / 2) Then
+                height = height + stepSize - (height Mod stepSize)
+            ElseIf (height Mod stepSize > 0.0) Then
+                height = height - (height Mod stepSize)
             End If
         End While
 
@@ -337,25 +337,19 @@ Public Class EncodingJobProxy
         p.SetDoubleProperty(IncrustationPrefilter.DoublePropertyType.incrustationEndTime, ie.Length + ie.Begin)
         p.SetDoubleProperty(IncrustationPrefilter.DoublePropertyType.incrustationAlphaBlendingValue, ie.Alpha)
 
-        Dim x, y As Object
-        x = 0.5
-        y = 0.5
-        Dim c As Boolean = False
-        Dim size As System.Drawing.Point
-        size = New System.Drawing.Point(-1, -1)
-        Dim s As System.Drawing.Point = size
+        Dim s As System.Drawing.Point = New System.Drawing.Point(-1, -1)
 
 
-        Dim IMAGE_FILENAME As String
+        Dim imageFilename As String
         ' A resized image is read from its temporary copy. Otherwise the event's original file is
         ' used.
         If ie.IsImageResized Then
-            IMAGE_FILENAME = ie.GetTmpImageResizedPath()
+            imageFilename = ie.GetTmpImageResizedPath()
         Else
-            IMAGE_FILENAME = ie.File.Path
+            imageFilename = ie.File.Path
         End If
 
-        p.SetStringProperty(IncrustationPrefilter.StringPropertyType.incrustationFilename, IMAGE_FILENAME)
+        p.SetStringProperty(IncrustationPrefilter.StringPropertyType.incrustationFilename, imageFilename)
 
         If ((s.X <> -1) And (s.Y <> -1)) Then
             If (ie.IsImageResized) Then
@@ -380,7 +374,7 @@ Public Class EncodingJobProxy
     ''' most once; if one with that name exists, the call returns, and a prefilter passed in is
     ''' ignored. A prefilter of the wrong type for P makes CType throw InvalidCastException.
     ''' </summary>
-    Public Sub SetPrefilter(ByVal P As PrefilterType, Optional ByVal mprefilter As Prefilter = Nothing)
+    Public Sub SetPrefilter(ByVal P As PrefilterType, Optional ByVal prefilterToAdd As Prefilter = Nothing)
         ' Raised before the Input check and before the duplicate check. It reads True even when
         ' nothing was added.
         If (P = PrefilterType.VideoResizePrefilter) Then mIsResizePrefilterOn = True
@@ -389,17 +383,17 @@ Public Class EncodingJobProxy
                 Case PrefilterType.IncrustationPrefilter
                     ' CType of Nothing yields Nothing, and the next line supplies a fresh, default
                     ' overlay in that case.
-                    Dim xi As IncrustationPrefilter = CType(mprefilter, IncrustationPrefilter)
-                    If (IsNothing(mprefilter)) Then xi = New IncrustationPrefilter
+                    Dim xi As IncrustationPrefilter = CType(prefilterToAdd, IncrustationPrefilter)
+                    If (IsNothing(prefilterToAdd)) Then xi = New IncrustationPrefilter
                     mJob.Input.AddPrefilter(xi)
                 Case PrefilterType.DeInterlacePrefilter
                     If (Not IsNothing(mJob.Input.GetPrefilter("rn-prefilter-deinterlace"))) Then
                         Exit Sub
                     Else
-                        Dim xi As DeInterlacePrefilter = CType(mprefilter, DeInterlacePrefilter)
+                        Dim xi As DeInterlacePrefilter = CType(prefilterToAdd, DeInterlacePrefilter)
                         ' Defaults for a deinterlace created here: enabled, deinterlacing and
                         ' inverse telecine on, manual mode off.
-                        If (IsNothing(mprefilter)) Then
+                        If (IsNothing(prefilterToAdd)) Then
                             xi = New DeInterlacePrefilter
                             xi.SetProperty(DeInterlacePrefilter.BoolPropertyType.DeInterlace, True)
                             xi.SetProperty(DeInterlacePrefilter.BoolPropertyType.Enabled, True)
@@ -412,15 +406,14 @@ Public Class EncodingJobProxy
                     If (Not IsNothing(mJob.Input.GetPrefilter("rn-prefilter-videoresize"))) Then
                         Exit Sub
                     End If
-                    Dim xi As VideoResizePrefilter = CType(mprefilter, VideoResizePrefilter)
+                    Dim xi As VideoResizePrefilter = CType(prefilterToAdd, VideoResizePrefilter)
                     ' A resize prefilter created here takes mOutputWidth and mOutputHeight at this
                     ' moment. Changing OutputWidth or OutputHeight later does not update it.
-                    If (IsNothing(mprefilter)) Then
-                        xi = New VideoResizePrefilter
+                    If (IsNothing(prefilterToAdd)) Then
                         xi = New VideoResizePrefilter
                         xi.SetBoolProperty(VideoResizePrefilter.BoolPropertyType.Enabled, True)
-                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, CInt(mOutputWidth))
-                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeHeight, CInt(mOutputHeight))
+                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeWidth, mOutputWidth)
+                        xi.SetIntProperty(VideoResizePrefilter.IntPropertyType.videoResizeHeight, mOutputHeight)
                         xi.SetStringProperty(VideoResizePrefilter.StringPropertyType.videoResizeQuality, "high")
                     End If
                     mJob.Input.AddPrefilter(xi)
@@ -1253,15 +1246,15 @@ Public Class EncodingJobProxy
     ''' </summary>
     Protected Friend Function getAudienceType(ByVal value As String) As AudienceType
         Select Case value
-            Case TypeTextValue(0)
+            Case TypeTextValue(AudienceType._MODEM56)
                 Return AudienceType._MODEM56
-            Case TypeTextValue(1)
+            Case TypeTextValue(AudienceType._CABLE128)
                 Return (AudienceType._CABLE128)
-            Case TypeTextValue(2)
+            Case TypeTextValue(AudienceType._LAN150)
                 Return (AudienceType._LAN150)
-            Case TypeTextValue(3)
+            Case TypeTextValue(AudienceType._ADSL1024)
                 Return (AudienceType._ADSL1024)
-            Case TypeTextValue(4)
+            Case TypeTextValue(AudienceType._WEBSERVER350)
                 Return (AudienceType._WEBSERVER350)
             Case Else
                 Return CType((-1), AudienceType)
