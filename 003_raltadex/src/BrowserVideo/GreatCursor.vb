@@ -163,24 +163,24 @@ Public Class GreatCursor
 
     Private Sub CursorIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Dim newVal As Integer
-        Dim lressage As Integer
+        Dim overshoot As Integer
         newVal = Me.Left + (e.X - lastXCoord)
-        lressage = 0
+        overshoot = 0
         If activated Then
             If (newVal <= rightBound And newVal >= leftBound) Then
                 Me.Left = newVal
             ElseIf (newVal > rightBound) Then
                 ' This is the overshoot past the bound, zero or negative. Left is clamped to the
                 ' bound instead.
-                lressage = rightBound - newVal
+                overshoot = rightBound - newVal
                 Me.Left = rightBound
             ElseIf (newVal < leftBound) Then
-                lressage = newVal - leftBound
+                overshoot = newVal - leftBound
                 Me.Left = leftBound
             End If
             ' UpdateValue already raises valueChanged, so each drag step raises it twice, the
             ' second time with the value recomputed below.
-            UpdateValue(lressage)
+            UpdateValue(overshoot)
             Me.Invalidate()
             Me.Refresh()
 
