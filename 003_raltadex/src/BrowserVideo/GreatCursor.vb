@@ -10,8 +10,8 @@ Public Class GreatCursor
     Dim zoneRatio As Double
 
     ''' <summary>
-    ''' SetLRBounds uses a literal 73, and the helpers below rebuild the zone width as rightBound +
-    ''' BORDER + Width / 2, so the two numbers must stay equal.
+    ''' SetLRBounds keeps the bounds BORDER inside each end, so the helpers below rebuild the zone
+    ''' width as rightBound + BORDER + Width / 2.
     ''' </summary>
     Const BORDER As Integer = 73
 
@@ -134,8 +134,8 @@ Public Class GreatCursor
         If objectWidth = -1 Then
             objectWidth = Me.Width
         End If
-        leftBound = 73 - objectWidth / 2
-        rightBound = zoneWidth - 73 - objectWidth / 2
+        leftBound = BORDER - objectWidth / 2
+        rightBound = zoneWidth - BORDER - objectWidth / 2
     End Sub
 
     Private Sub CursorIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
