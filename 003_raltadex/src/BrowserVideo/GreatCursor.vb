@@ -214,12 +214,12 @@ Public Class GreatCursor
     Public Function getTimelineValue(ByVal position As System.Drawing.Point, Optional ByVal _width As Double = -1) As Object
         Dim PositionValue As Double
         Dim Value As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         ' This is the inverse of SetLRBounds: rightBound 703 with width 48 gives back 800. On
         ' return the bounds are always left computed for Me.Width, even when _width was given.
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         PositionValue = (position.X - leftBound) / (rightBound - leftBound)
         Value = minValProp + (maxValProp - minValProp) * PositionValue
@@ -227,31 +227,31 @@ Public Class GreatCursor
             ' A position in range also becomes the current value, though the control is not moved.
             valueProp = Value
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return valueProp
     End Function
 
     Private Function getLessCheckedTimelineValue(ByVal xPosition As Integer, Optional ByVal _width As Double = -1) As Object
         Dim PositionValue As Double
         Dim Value As Double
-        Dim dummy As Object
-        dummy = rightBound + BORDER + Me.Width / 2
+        Dim zoneWidth As Object
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         PositionValue = (xPosition - leftBound) / (rightBound - leftBound)
         Value = minValProp + (maxValProp - minValProp) * PositionValue
         If (Value >= minValProp And Value <= maxValProp) Then
             valueProp = Value
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return valueProp
 
     End Function
 
     Public Function getXPositionFromTimelineValue(ByVal value As Double, Optional ByVal _width As Double = -1, Optional ByVal min As Double = -1, Optional ByVal max As Double = -1) As Double
         Dim xCoord As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         ' -1 means use the property, so -1 cannot be passed as a real limit.
         If max = -1 Then
             max = maxValProp
@@ -259,37 +259,37 @@ Public Class GreatCursor
         If min = -1 Then
             min = minValProp
         End If
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         xCoord = 0
         ' Values outside min..max return 0, not a clamped position.
         If value >= min And value <= max Then
             xCoord = (value - min) * (rightBound - leftBound) / (max - min) + leftBound
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return xCoord
     End Function
     Public Function getXPositionFromTimelineValueWithoutMaxCheck(ByVal value As Double, Optional ByVal _width As Double = -1, Optional ByVal min As Double = -1, Optional ByVal max As Double = -1) As Double
         Dim xCoord As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         If max = -1 Then
             max = maxValProp
         End If
         If min = -1 Then
             min = minValProp
         End If
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         xCoord = 0
         ' There is no upper check, so values above max extrapolate past rightBound.
         If value >= min Then
             xCoord = (value - min) * (rightBound - leftBound) / (max - min) + leftBound
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return xCoord
     End Function
     Private Sub UpdateClickStep()
