@@ -37,30 +37,30 @@ Public Class KeyFactory
     ''' A modified collection rebuilds every key. Otherwise only selection colours change.
     ''' </summary>
     Public Sub UpdateKeys(ByRef c As EventsCollection)
-        Dim b, e As IEnumerator
+        Dim eventEnum, controlEnum As IEnumerator
         If c.CollectionModified Then
-            b = c.GetEnumerator()
+            eventEnum = c.GetEnumerator()
             While hasKeys()
                 DeleteKeys()
             End While
-            While b.MoveNext()
+            While eventEnum.MoveNext()
                 ' Tested before the BaseEvent case so incrustations get a range bar. Items that
                 ' are neither get no key.
-                If TypeOf b.Current Is IncrustationEvent Then
-                    Me.addRange(CType(b.Current, BaseEvent), CType(b.Current, BaseEvent).Equals(c.CurrentEvent))
-                ElseIf TypeOf b.Current Is BaseEvent Then
-                    Me.addKey(CType(b.Current, BaseEvent), CType(b.Current, BaseEvent).Equals(c.CurrentEvent))
+                If TypeOf eventEnum.Current Is IncrustationEvent Then
+                    Me.addRange(CType(eventEnum.Current, BaseEvent), CType(eventEnum.Current, BaseEvent).Equals(c.CurrentEvent))
+                ElseIf TypeOf eventEnum.Current Is BaseEvent Then
+                    Me.addKey(CType(eventEnum.Current, BaseEvent), CType(eventEnum.Current, BaseEvent).Equals(c.CurrentEvent))
                 End If
             End While
         Else
-            e = _parentForm.Controls.GetEnumerator()
-            While e.MoveNext()
-                If TypeOf e.Current Is Key Then
-                    If CType(e.Current, Key).BaseEvent.Equals(c.CurrentEvent) Then
-                        CType(e.Current, Key).setSelectedColor()
-                        CType(e.Current, Key).BringToFront()
+            controlEnum = _parentForm.Controls.GetEnumerator()
+            While controlEnum.MoveNext()
+                If TypeOf controlEnum.Current Is Key Then
+                    If CType(controlEnum.Current, Key).BaseEvent.Equals(c.CurrentEvent) Then
+                        CType(controlEnum.Current, Key).setSelectedColor()
+                        CType(controlEnum.Current, Key).BringToFront()
                     Else
-                        CType(e.Current, Key).setNormalColor()
+                        CType(controlEnum.Current, Key).setNormalColor()
                     End If
                 End If
             End While
@@ -70,7 +70,7 @@ Public Class KeyFactory
     Public Sub addKey(ByRef e As BaseEvent, ByVal selected As Boolean)
         Dim b As New Key(e, selected)
         _parentForm.Controls.Add(b)
-        Dim c, f As IEnumerator
+        Dim dependencyEnum, urlEventEnum As IEnumerator
         With _parentForm.Controls(_parentForm.Controls.IndexOf(b))
             .BringToFront()
             .Visible = True
@@ -82,13 +82,13 @@ Public Class KeyFactory
             ElseIf TypeOf e Is HideEvent Or TypeOf e Is HilightTextEvent Then
                 ' Goes on the row of the URL event named in the dependencies. With several matches
                 ' the last wins; with none, Top keeps its default.
-                c = e.Dependencies.GetEnumerator()
-                While c.MoveNext()
+                dependencyEnum = e.Dependencies.GetEnumerator()
+                While dependencyEnum.MoveNext()
                     ' Re-created per dependency because an enumerator is spent after one pass.
-                    f = raltadex.Application.ApplicationProxy.GetInstance().Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.URLPredicate())
-                    While f.MoveNext()
-                        If CStr(c.Current) = CType(f.Current, URLEvent).Name Then
-                            .Top = CInt(_parentForm.getTimeLine(CType(f.Current, URLEvent).Layer.Name).Top + _parentForm.getTimeLine(CType(f.Current, URLEvent).Layer.Name).Height / 2 - .Height)
+                    urlEventEnum = raltadex.Application.ApplicationProxy.GetInstance().Events.GetEnumeratorWithPredicate(New raltadex.CollectionUtil.URLPredicate())
+                    While urlEventEnum.MoveNext()
+                        If CStr(dependencyEnum.Current) = CType(urlEventEnum.Current, URLEvent).Name Then
+                            .Top = CInt(_parentForm.getTimeLine(CType(urlEventEnum.Current, URLEvent).Layer.Name).Top + _parentForm.getTimeLine(CType(urlEventEnum.Current, URLEvent).Layer.Name).Height / 2 - .Height)
                         End If
                     End While
                 End While
@@ -148,45 +148,45 @@ Public Class KeyFactory
     End Function
 
     Public Sub DrawKeys()
-        Dim b As Integer
-        Dim c As Key
-        Dim e As Integer
-        Dim f As BaseEvent
-        For b = 0 To _parentForm.Controls.Count - 1
+        Dim i As Integer
+        Dim k As Key
+        Dim x As Integer
+        Dim ev As BaseEvent
+        For i = 0 To _parentForm.Controls.Count - 1
             ' RangeKey derives from Key, so it must be tested first.
-            If TypeOf _parentForm.Controls(b) Is RangeKey Then
-                c = CType(_parentForm.Controls(b), Key)
-                e = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(c.timeValue, 1, _parentForm.ZoomMin, _parentForm.ZoomMax))
-                c.Visible = True
-                If e < _parentForm.Timeline2.Left + BORDER Then
-                    c.Left = _parentForm.Timeline2.Left + BORDER
+            If TypeOf _parentForm.Controls(i) Is RangeKey Then
+                k = CType(_parentForm.Controls(i), Key)
+                x = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(k.timeValue, 1, _parentForm.ZoomMin, _parentForm.ZoomMax))
+                k.Visible = True
+                If x < _parentForm.Timeline2.Left + BORDER Then
+                    k.Left = _parentForm.Timeline2.Left + BORDER
                 Else
-                    c.Left = e
+                    k.Left = x
                 End If
-                f = CType(_parentForm.Controls(b), RangeKey).BaseEvent
+                ev = CType(_parentForm.Controls(i), RangeKey).BaseEvent
                 ' The end skips the max check so a bar may run past the zoom window, and the
                 ' overshoot is clipped below. setWidth and Size must stay equal.
-                CType(_parentForm.Controls(b), RangeKey).setWidth(CInt(_parentForm.Cursor1.getXPositionFromTimelineValueWithoutMaxCheck(f.Begin + f.Length, -1, -1, -1) - _parentForm.Cursor1.getXPositionFromTimelineValue(f.Begin, -1, -1, -1)))
-                _parentForm.Controls(b).Size = New Size(CInt(_parentForm.Cursor1.getXPositionFromTimelineValueWithoutMaxCheck(f.Begin + f.Length, -1, -1, -1) - _parentForm.Cursor1.getXPositionFromTimelineValue(f.Begin, -1, -1, -1)), KEYHEIGHT)
-                If c.Left + c.Width > _parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER Then
-                    CType(_parentForm.Controls(b), RangeKey).setWidth(_parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER - c.Left)
-                    _parentForm.Controls(b).Size = New Size(_parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER - c.Left, KEYHEIGHT)
+                CType(_parentForm.Controls(i), RangeKey).setWidth(CInt(_parentForm.Cursor1.getXPositionFromTimelineValueWithoutMaxCheck(ev.Begin + ev.Length, -1, -1, -1) - _parentForm.Cursor1.getXPositionFromTimelineValue(ev.Begin, -1, -1, -1)))
+                _parentForm.Controls(i).Size = New Size(CInt(_parentForm.Cursor1.getXPositionFromTimelineValueWithoutMaxCheck(ev.Begin + ev.Length, -1, -1, -1) - _parentForm.Cursor1.getXPositionFromTimelineValue(ev.Begin, -1, -1, -1)), KEYHEIGHT)
+                If k.Left + k.Width > _parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER Then
+                    CType(_parentForm.Controls(i), RangeKey).setWidth(_parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER - k.Left)
+                    _parentForm.Controls(i).Size = New Size(_parentForm.Timeline2.Left + _parentForm.Timeline2.Width - BORDER - k.Left, KEYHEIGHT)
                 End If
-                _parentForm.Controls(b).Invalidate()
-            ElseIf TypeOf _parentForm.Controls(b) Is Key Then
-                c = CType(_parentForm.Controls(b), Key)
-                e = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(c.timeValue, 1, _parentForm.ZoomMin, _parentForm.ZoomMax))
-                If TypeOf _parentForm.Controls(b) Is RangeKey Then
-                    CType(_parentForm.Controls(b), RangeKey).Left = _parentForm.Timeline2.Left + e
+                _parentForm.Controls(i).Invalidate()
+            ElseIf TypeOf _parentForm.Controls(i) Is Key Then
+                k = CType(_parentForm.Controls(i), Key)
+                x = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(k.timeValue, 1, _parentForm.ZoomMin, _parentForm.ZoomMax))
+                If TypeOf _parentForm.Controls(i) Is RangeKey Then
+                    CType(_parentForm.Controls(i), RangeKey).Left = _parentForm.Timeline2.Left + x
                 Else
                     ' Minus 2 centres the 5-pixel key on its time.
-                    c.Left = _parentForm.Timeline2.Left + e - 2
+                    k.Left = _parentForm.Timeline2.Left + x - 2
                 End If
                 ' Point keys show only inside ZoomMin..ZoomMax, with both ends included.
-                If c.timeValue <= _parentForm.ZoomMax And c.timeValue >= _parentForm.ZoomMin Then
-                    c.Visible = True
-                ElseIf Not TypeOf _parentForm.Controls(b) Is RangeKey Then
-                    c.Visible = False
+                If k.timeValue <= _parentForm.ZoomMax And k.timeValue >= _parentForm.ZoomMin Then
+                    k.Visible = True
+                ElseIf Not TypeOf _parentForm.Controls(i) Is RangeKey Then
+                    k.Visible = False
                 End If
             End If
         Next
@@ -256,20 +256,20 @@ Public Class KeyFactory
     Private Sub Key_MouseMove(ByRef keyTarget As Key, ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
         If keyTarget Is mSelectedKey Then
             ' The grabbed pixel follows the pointer. With Left 200, a grab at x 2 and the pointer
-            ' now at x 6, b is 204.
-            Dim b As Integer = keyTarget.Left + (e.X - keyTarget.lastXCoord)
+            ' now at x 6, newLeft is 204.
+            Dim newLeft As Integer = keyTarget.Left + (e.X - keyTarget.lastXCoord)
             ' A position outside leftBound..rightBound is ignored and the key stays put.
-            If keyTarget.mDragging And Math.Abs(Math.Abs(clickPoint.X) - Math.Abs(e.X)) > moveTolerance And b <= rightBound And b >= leftBound And Not IsNothing(clickPoint) Then
+            If keyTarget.mDragging And Math.Abs(Math.Abs(clickPoint.X) - Math.Abs(e.X)) > moveTolerance And newLeft <= rightBound And newLeft >= leftBound And Not IsNothing(clickPoint) Then
                 moveTolerance = 1
                 If TypeOf keyTarget Is RangeKey Then
                     ' The key is placed from mBaseEvent.Begin afterwards, so it moves only if a
                     ' KeyMoving handler updates Begin.
-                    RaiseEvent KeyMoving(keyTarget.mBaseEvent, CDbl(_parentForm.Cursor1.getTimelineValue(New Point(b, 0), 1)))
+                    RaiseEvent KeyMoving(keyTarget.mBaseEvent, CDbl(_parentForm.Cursor1.getTimelineValue(New Point(newLeft, 0), 1)))
                     keyTarget.Left = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(keyTarget.mBaseEvent.Begin, 1, -1, -1))
                     CType(keyTarget, RangeKey).setWidth(CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(keyTarget.mBaseEvent.Begin + keyTarget.mBaseEvent.Length, 1, -1, -1) - _parentForm.Cursor1.getXPositionFromTimelineValue(keyTarget.mBaseEvent.Begin, 1, -1, -1)))
                     keyTarget.Refresh()
                 Else
-                    RaiseEvent KeyMoving(keyTarget.mBaseEvent, CDbl(_parentForm.Cursor1.getTimelineValue(New Point(b, 0), keyTarget.Width)))
+                    RaiseEvent KeyMoving(keyTarget.mBaseEvent, CDbl(_parentForm.Cursor1.getTimelineValue(New Point(newLeft, 0), keyTarget.Width)))
                     keyTarget.Left = CInt(_parentForm.Cursor1.getXPositionFromTimelineValue(keyTarget.mBaseEvent.Begin, keyTarget.Width, -1, -1))
                 End If
             End If
