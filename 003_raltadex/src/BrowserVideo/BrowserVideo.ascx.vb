@@ -112,7 +112,7 @@ Partial Public Class BrowserVideo
     ''' </summary>
     Public Function resetTimeLine()
 
-        mTimeLineTable(0) = Timeline5
+        mTimeLineTable(defaultTimeLineIndex) = Timeline5
         mTimeLineTable(1) = Timeline2
         Timeline2.Visible = False
         mTimeLineTable(2) = Timeline4
@@ -131,7 +131,7 @@ Partial Public Class BrowserVideo
         Try
             Return mHashTable(correspondingLayoutName)
         Catch
-            Return mTimeLineTable(0)
+            Return mTimeLineTable(defaultTimeLineIndex)
         End Try
     End Function
 
