@@ -249,9 +249,9 @@ Partial Public Class BrowserVideo
         RaiseEvent eventMoved(k.mBaseEvent)
     End Sub
 
-    Public Sub _keyFactory_keyMoving(ByRef k As BaseEvent, ByVal currentTime As Double) Handles _keyFactory.KeyMoving
+    Public Sub _keyFactory_keyMoving(ByRef e As BaseEvent, ByVal currentTime As Double) Handles _keyFactory.KeyMoving
 
-        RaiseEvent eventMoving(k, currentTime)
+        RaiseEvent eventMoving(e, currentTime)
 
     End Sub
 
