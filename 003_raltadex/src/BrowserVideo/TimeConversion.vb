@@ -7,14 +7,14 @@ Public Module TimeConversion
 		'		Given Time In Double [min].[sec] 
 		'		Returns User View of Format h:m:s
 
-		Dim h, s, ms, min As Integer
+		Dim h, s, cent, min As Integer
 		Dim sTime As Integer
 
 		'		Get Seconds
 		sTime = Math.Floor(t)
 
-		'		Get Millisec
-		ms = (t - sTime) * 100
+		'		Get Hundredths
+		cent = (t - sTime) * 100
 
 		'		Get hours
 		h = Math.Floor(sTime / 3600)
@@ -25,12 +25,12 @@ Public Module TimeConversion
 
 		' Converting to Integer rounds, so .996 gives 100; it is capped at 99 instead of carrying
 		' into seconds.
-		If (ms >= 100) Then
-			ms = 99
+		If (cent >= 100) Then
+			cent = 99
 		End If
 
 		' E.g. 3725.5 gives 01:02:05:50.
-		Return (String.Format("{0:00}:{1:00}:{2:00}:{3:00}", h, min, s, ms))
+		Return (String.Format("{0:00}:{1:00}:{2:00}:{3:00}", h, min, s, cent))
 	End Function
 
 #End Region
