@@ -4,7 +4,7 @@ Public Module TimeConversion
 #Region "Time Format Conversion"
 	'	===== Converts Time For User View =====
 	Public Function formatTime(ByVal t As Double) As String
-		'		Given Time In Double [min].[sec] 
+		'		Given Time In Seconds
 		'		Returns User View of Format h:m:s
 
 		Dim h, s, cent, min As Integer

@@ -117,7 +117,7 @@ Public Class Timeline
 
     '	  ===== Converts Time To Coordinate On Panel	=====
     Public Function getPos(ByVal time As Double) As Integer
-        '		Given Time In Double [hr].[min][sec]
+        '		Given Time In Seconds
         '		Returns Corresponding Coordinate On Panel
 
         If time < beginTimeProp Or time > endTimeProp Or beginTimeProp = endTimeProp Then
