@@ -189,12 +189,12 @@ Public Class RedCursor
     End Function
 
     Public Function getXPositionFromTimelineValue(ByVal value As Double) As Double
-        Dim relativePosition As Double = 0
+        Dim xCoord As Double = 0
         ' A value outside minValue..maxValue returns 0, not the nearest edge.
         If (value >= minValProp And value <= maxValProp) Then
-            relativePosition = (((value - minValProp) * (rightBound - leftBound)) / (maxValProp - minValProp)) + leftBound
+            xCoord = (((value - minValProp) * (rightBound - leftBound)) / (maxValProp - minValProp)) + leftBound
         End If
-        Return relativePosition
+        Return xCoord
     End Function
 
     Private Sub UpdateClickStep()
