@@ -223,15 +223,15 @@ Public Class Cursor
         DrawText(e)
     End Sub
     Private Sub DrawText(ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim rotatedtext As String
+        Dim timeText As String
         Dim x As Single
-        rotatedtext = TimeConversion.formatTime(valueProp)
+        timeText = TimeConversion.formatTime(valueProp)
         ' Centres the text under the icon: the icon centre minus half the measured text width.
-        x = CType(CursorIcon.Left - e.Graphics.MeasureString(rotatedtext, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
+        x = CType(CursorIcon.Left - e.Graphics.MeasureString(timeText, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
         e.Graphics.TranslateTransform(x, CursorIcon.Top + CursorIcon.Height)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         Using b As New SolidBrush(Me.ForeColor)
-            e.Graphics.DrawString(rotatedtext, Me.Font, b, 0, 0)
+            e.Graphics.DrawString(timeText, Me.Font, b, 0, 0)
         End Using
     End Sub
 
