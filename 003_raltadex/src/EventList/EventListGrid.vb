@@ -399,13 +399,13 @@ Public Class EventListGrid
             Case "EventList.Icon.HideEvent"
                 strUEL = "raltadex.HideEvent.16.ico"
             Case "EventList.Icon.FlashEvent"
-                strUEL = CType("raltadex.Flash.16.nb.ico", String)
+                strUEL = "raltadex.Flash.16.nb.ico"
             Case "EventList.Icon.ImageEvent"
                 strUEL = "raltadex.Image.16.ico"
             Case "EventList.Icon.JavascriptEvent"
                 strUEL = "raltadex.CallJavascript.16.ico"
             Case "EventList.Icon.URLEvent"
-                strUEL = CType("raltadex.LoadURL.16.nb.ico", String)
+                strUEL = "raltadex.LoadURL.16.nb.ico"
             Case "EventList.Icon.TXTHTMLEvent"
                 strUEL = "raltadex.TxtHTML.16.ico"
             Case "EventList.Icon.PDFEvent"
