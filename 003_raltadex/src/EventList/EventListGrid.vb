@@ -113,7 +113,6 @@ Public Class EventListGrid
 
         Dim Keys As New AppSettingsReader
 
-        Dim ReturnValue As System.Data.DataView
 		Dim drow As DataRow
 		Dim dTable As DataTable
 
@@ -250,10 +249,8 @@ Public Class EventListGrid
 			l += 1
 		End While
 
-		ReturnValue = New System.Data.DataView(dTable)
 
-
-		Return ReturnValue
+		Return New System.Data.DataView(dTable)
 	End Function
 
 	''' <summary>
