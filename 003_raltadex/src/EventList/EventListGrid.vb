@@ -310,38 +310,38 @@ Public Class EventListGrid
 	''' </summary>
 	Public Function MyGetImageStreamForRow(ByVal row As Integer) As System.Drawing.Icon
 
-		Dim strUEL As String
+		Dim strResourceName As String
 		Dim event1 As raltadex.Events.BaseEvent
 
         event1 = CType(CType(Me.DataGrid1.DataSource, DataView).Item(row).Item(0), raltadex.Events.BaseEvent)
 
         If (TypeOf event1 Is raltadex.Events.FlashEvent) Then
-            strUEL = "raltadex.Flash.16.nb.ico"
+            strResourceName = "raltadex.Flash.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.ImageEvent) Then
-            strUEL = "raltadex.Image.16.nb.ico"
+            strResourceName = "raltadex.Image.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.TextEvent) Then
-            strUEL = "raltadex.TxtHTML.16.nb.ico"
+            strResourceName = "raltadex.TxtHTML.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.PdfEvent) Then
-            strUEL = "raltadex.PDF.16.nb.ico"
+            strResourceName = "raltadex.PDF.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.TextIncrustationEvent) Then
-            strUEL = "raltadex.IncrustText.16.nb.ico"
+            strResourceName = "raltadex.IncrustText.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.IncrustationEvent) Then
-            strUEL = "raltadex.IncrustImage.16.nb.ico"
+            strResourceName = "raltadex.IncrustImage.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.HideEvent) Then
-            strUEL = "raltadex.HideEvent.16.nb.ico"
+            strResourceName = "raltadex.HideEvent.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.HilightTextEvent) Then
-            strUEL = "raltadex.HilightText.16.nb.ico"
+            strResourceName = "raltadex.HilightText.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.PointImageEvent) Then
-            strUEL = "raltadex.PointImage.16.nb.ico"
+            strResourceName = "raltadex.PointImage.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.JavascriptEvent) Then
-            strUEL = "raltadex.CallJavascript.16.nb.ico"
+            strResourceName = "raltadex.CallJavascript.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.URLEvent) Then
-            strUEL = "raltadex.LoadURL.16.nb.ico"
+            strResourceName = "raltadex.LoadURL.16.nb.ico"
         ElseIf (TypeOf event1 Is raltadex.Events.BaseEvent) Then
-            strUEL = "raltadex.ShowEvent.16.nb.ico"
+            strResourceName = "raltadex.ShowEvent.16.nb.ico"
         End If
 
-        Return (New System.Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(strUEL)))
+        Return (New System.Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(strResourceName)))
 
     End Function
 	''' <summary>
@@ -389,39 +389,39 @@ Public Class EventListGrid
 	Public Function GetEmbeddedIconFromKey(ByVal strKey As String) As String
 
 		Dim Keys As New AppSettingsReader
-	Dim strUEL As String
+	Dim strResourceName As String
 		Select Case strKey
         Case "EventList.Icon.ShowEvent"
-                strUEL = "raltadex.ShowEvent.16.ico"
+                strResourceName = "raltadex.ShowEvent.16.ico"
             Case "EventList.Icon.HideEvent"
-                strUEL = "raltadex.HideEvent.16.ico"
+                strResourceName = "raltadex.HideEvent.16.ico"
             Case "EventList.Icon.FlashEvent"
-                strUEL = "raltadex.Flash.16.nb.ico"
+                strResourceName = "raltadex.Flash.16.nb.ico"
             Case "EventList.Icon.ImageEvent"
-                strUEL = "raltadex.Image.16.ico"
+                strResourceName = "raltadex.Image.16.ico"
             Case "EventList.Icon.JavascriptEvent"
-                strUEL = "raltadex.CallJavascript.16.ico"
+                strResourceName = "raltadex.CallJavascript.16.ico"
             Case "EventList.Icon.URLEvent"
-                strUEL = "raltadex.LoadURL.16.nb.ico"
+                strResourceName = "raltadex.LoadURL.16.nb.ico"
             Case "EventList.Icon.TXTHTMLEvent"
-                strUEL = "raltadex.TxtHTML.16.ico"
+                strResourceName = "raltadex.TxtHTML.16.ico"
             Case "EventList.Icon.PDFEvent"
-                strUEL = "raltadex.PDF.16.ico"
+                strResourceName = "raltadex.PDF.16.ico"
             Case "EventList.Icon.WordEvent"
-                strUEL = "raltadex.Word.16.ico"
+                strResourceName = "raltadex.Word.16.ico"
             Case "EventList.Icon.IncrustImageEvent"
-                strUEL = "raltadex.IncrustImage.16.ico"
+                strResourceName = "raltadex.IncrustImage.16.ico"
             Case "EventList.Icon.IncrustTextEvent"
-                strUEL = "raltadex.IncrustText.16.ico"
+                strResourceName = "raltadex.IncrustText.16.ico"
             Case "EventList.Icon.PointImageEvent"
-                strUEL = "raltadex.PointImage.16.ico"
+                strResourceName = "raltadex.PointImage.16.ico"
             Case "EventList.Icon.HighLightTextEvent"
-                strUEL = "raltadex.HilightText.16.ico"
+                strResourceName = "raltadex.HilightText.16.ico"
 
         End Select
 
 
-        Return strUEL
+        Return strResourceName
 
     End Function
 
