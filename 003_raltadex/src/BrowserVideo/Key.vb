@@ -32,8 +32,8 @@ Public Class Key
                 setNormalColor()
             End If
         End If
-        Me.Height = 13
-        PictureBox1.Height = 13
+        Me.Height = KeyFactory.KEYHEIGHT
+        PictureBox1.Height = KeyFactory.KEYHEIGHT
     End Sub
 
     Public Sub New(ByRef k As Key)

@@ -14,8 +14,8 @@ Public Class Range
 
         'Add any initialization after the InitializeComponent() call
 
-        Me.Height = 13
-        Me.PictureBox1.Height = 13
+        Me.Height = KeyFactory.KEYHEIGHT
+        Me.PictureBox1.Height = KeyFactory.KEYHEIGHT
 
     End Sub
     Public Sub New(ByRef e As BaseEvent, ByVal selected As Boolean)
@@ -29,8 +29,8 @@ Public Class Range
         Else
             setNormalColor()
         End If
-        Me.Height = 13
-        Me.PictureBox1.Height = 13
+        Me.Height = KeyFactory.KEYHEIGHT
+        Me.PictureBox1.Height = KeyFactory.KEYHEIGHT
 
     End Sub
 

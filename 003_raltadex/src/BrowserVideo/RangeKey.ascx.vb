@@ -18,8 +18,8 @@ Public Class RangeKey
 
         'Add any initialization after the InitializeComponent() call
 
-        Me.Height = 13
-        Me.RgPictureBox.Height = 13
+        Me.Height = KeyFactory.KEYHEIGHT
+        Me.RgPictureBox.Height = KeyFactory.KEYHEIGHT
 
     End Sub
     Public Sub New(ByRef e As BaseEvent, ByVal selected As Boolean)
@@ -34,8 +34,8 @@ Public Class RangeKey
         Else
             setNormalColor()
         End If
-        Me.Height = 13
-        Me.RgPictureBox.Height = 13
+        Me.Height = KeyFactory.KEYHEIGHT
+        Me.RgPictureBox.Height = KeyFactory.KEYHEIGHT
     End Sub
 
     Public Sub New(ByRef k As Key)
