@@ -138,7 +138,7 @@ Public Class GreatCursor
         rightBound = zoneWidth - BORDER - objectWidth / 2
     End Sub
 
-    Private Sub CursorIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub GreatCursor_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If IsOverCursor(e) Then
             activated = True
             ' The control follows the mouse, so e.X minus this press point stays the distance
@@ -156,12 +156,12 @@ Public Class GreatCursor
 
     End Function
 
-    Private Sub CursorIcon_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub GreatCursor_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         activated = False
         Me.Cursor = System.Windows.Forms.Cursors.Arrow
     End Sub
 
-    Private Sub CursorIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub GreatCursor_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Dim newVal As Integer
         Dim overshoot As Integer
         newVal = Me.Left + (e.X - lastXCoord)
