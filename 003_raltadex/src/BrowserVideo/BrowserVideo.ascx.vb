@@ -112,7 +112,7 @@ Partial Public Class BrowserVideo
     ''' </summary>
     Public Function resetTimeLine()
 
-        mTimeLineTable(0) = Timeline5
+        mTimeLineTable(defaultTimeLineIndex) = Timeline5
         mTimeLineTable(1) = Timeline2
         Timeline2.Visible = False
         mTimeLineTable(2) = Timeline4
@@ -131,7 +131,7 @@ Partial Public Class BrowserVideo
         Try
             Return mHashTable(correspondingLayoutName)
         Catch
-            Return mTimeLineTable(0)
+            Return mTimeLineTable(defaultTimeLineIndex)
         End Try
     End Function
 
@@ -249,9 +249,9 @@ Partial Public Class BrowserVideo
         RaiseEvent eventMoved(k.mBaseEvent)
     End Sub
 
-    Public Sub _keyFactory_keyMoving(ByRef k As BaseEvent, ByVal currentTime As Double) Handles _keyFactory.KeyMoving
+    Public Sub _keyFactory_keyMoving(ByRef e As BaseEvent, ByVal currentTime As Double) Handles _keyFactory.KeyMoving
 
-        RaiseEvent eventMoving(k, currentTime)
+        RaiseEvent eventMoving(e, currentTime)
 
     End Sub
 

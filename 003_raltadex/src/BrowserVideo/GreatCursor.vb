@@ -10,8 +10,8 @@ Public Class GreatCursor
     Dim zoneRatio As Double
 
     ''' <summary>
-    ''' SetLRBounds uses a literal 73, and the helpers below rebuild the zone width as rightBound +
-    ''' BORDER + Width / 2, so the two numbers must stay equal.
+    ''' SetLRBounds keeps the bounds BORDER inside each end, so the helpers below rebuild the zone
+    ''' width as rightBound + BORDER + Width / 2.
     ''' </summary>
     Const BORDER As Integer = 73
 
@@ -134,11 +134,11 @@ Public Class GreatCursor
         If objectWidth = -1 Then
             objectWidth = Me.Width
         End If
-        leftBound = 73 - objectWidth / 2
-        rightBound = zoneWidth - 73 - objectWidth / 2
+        leftBound = BORDER - objectWidth / 2
+        rightBound = zoneWidth - BORDER - objectWidth / 2
     End Sub
 
-    Private Sub CursorIcon_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub GreatCursor_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If IsOverCursor(e) Then
             activated = True
             ' The control follows the mouse, so e.X minus this press point stays the distance
@@ -156,31 +156,31 @@ Public Class GreatCursor
 
     End Function
 
-    Private Sub CursorIcon_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub GreatCursor_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         activated = False
         Me.Cursor = System.Windows.Forms.Cursors.Arrow
     End Sub
 
-    Private Sub CursorIcon_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub GreatCursor_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Dim newVal As Integer
-        Dim lressage As Integer
+        Dim overshoot As Integer
         newVal = Me.Left + (e.X - lastXCoord)
-        lressage = 0
+        overshoot = 0
         If activated Then
             If (newVal <= rightBound And newVal >= leftBound) Then
                 Me.Left = newVal
             ElseIf (newVal > rightBound) Then
                 ' This is the overshoot past the bound, zero or negative. Left is clamped to the
                 ' bound instead.
-                lressage = rightBound - newVal
+                overshoot = rightBound - newVal
                 Me.Left = rightBound
             ElseIf (newVal < leftBound) Then
-                lressage = newVal - leftBound
+                overshoot = newVal - leftBound
                 Me.Left = leftBound
             End If
             ' UpdateValue already raises valueChanged, so each drag step raises it twice, the
             ' second time with the value recomputed below.
-            UpdateValue(lressage)
+            UpdateValue(overshoot)
             Me.Invalidate()
             Me.Refresh()
 
@@ -214,12 +214,12 @@ Public Class GreatCursor
     Public Function getTimelineValue(ByVal position As System.Drawing.Point, Optional ByVal _width As Double = -1) As Object
         Dim PositionValue As Double
         Dim Value As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         ' This is the inverse of SetLRBounds: rightBound 703 with width 48 gives back 800. On
         ' return the bounds are always left computed for Me.Width, even when _width was given.
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         PositionValue = (position.X - leftBound) / (rightBound - leftBound)
         Value = minValProp + (maxValProp - minValProp) * PositionValue
@@ -227,31 +227,31 @@ Public Class GreatCursor
             ' A position in range also becomes the current value, though the control is not moved.
             valueProp = Value
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return valueProp
     End Function
 
     Private Function getLessCheckedTimelineValue(ByVal xPosition As Integer, Optional ByVal _width As Double = -1) As Object
         Dim PositionValue As Double
         Dim Value As Double
-        Dim dummy As Object
-        dummy = rightBound + BORDER + Me.Width / 2
+        Dim zoneWidth As Object
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         PositionValue = (xPosition - leftBound) / (rightBound - leftBound)
         Value = minValProp + (maxValProp - minValProp) * PositionValue
         If (Value >= minValProp And Value <= maxValProp) Then
             valueProp = Value
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return valueProp
 
     End Function
 
     Public Function getXPositionFromTimelineValue(ByVal value As Double, Optional ByVal _width As Double = -1, Optional ByVal min As Double = -1, Optional ByVal max As Double = -1) As Double
         Dim xCoord As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         ' -1 means use the property, so -1 cannot be passed as a real limit.
         If max = -1 Then
             max = maxValProp
@@ -259,37 +259,37 @@ Public Class GreatCursor
         If min = -1 Then
             min = minValProp
         End If
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         xCoord = 0
         ' Values outside min..max return 0, not a clamped position.
         If value >= min And value <= max Then
             xCoord = (value - min) * (rightBound - leftBound) / (max - min) + leftBound
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return xCoord
     End Function
     Public Function getXPositionFromTimelineValueWithoutMaxCheck(ByVal value As Double, Optional ByVal _width As Double = -1, Optional ByVal min As Double = -1, Optional ByVal max As Double = -1) As Double
         Dim xCoord As Double
-        Dim dummy As Object
+        Dim zoneWidth As Object
         If max = -1 Then
             max = maxValProp
         End If
         If min = -1 Then
             min = minValProp
         End If
-        dummy = rightBound + BORDER + Me.Width / 2
+        zoneWidth = rightBound + BORDER + Me.Width / 2
         If _width <> -1 Then
-            SetLRBounds(dummy, _width)
+            SetLRBounds(zoneWidth, _width)
         End If
         xCoord = 0
         ' There is no upper check, so values above max extrapolate past rightBound.
         If value >= min Then
             xCoord = (value - min) * (rightBound - leftBound) / (max - min) + leftBound
         End If
-        SetLRBounds(dummy, Me.Width)
+        SetLRBounds(zoneWidth, Me.Width)
         Return xCoord
     End Function
     Private Sub UpdateClickStep()
@@ -305,14 +305,14 @@ Public Class GreatCursor
         DrawText(e)
     End Sub
     Private Sub DrawText(ByVal e As System.Windows.Forms.PaintEventArgs)
-        Dim rotatedtext As String
+        Dim timeText As String
         Dim x As Single
-        rotatedtext = TimeConversion.formatTime(valueProp)
-        x = CType(CursorIcon.Left - e.Graphics.MeasureString(rotatedtext, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
+        timeText = TimeConversion.formatTime(valueProp)
+        x = CType(CursorIcon.Left - e.Graphics.MeasureString(timeText, Me.Font).Width / 2 + CursorIcon.Width / 2, Single)
         e.Graphics.TranslateTransform(x, CursorIcon.Top + CursorIcon.Height)
         e.Graphics.TextRenderingHint = System.Drawing.Text.TextRenderingHint.AntiAlias
         Using b As New SolidBrush(Me.ForeColor)
-            e.Graphics.DrawString(rotatedtext, Me.Font, b, 0, 0)
+            e.Graphics.DrawString(timeText, Me.Font, b, 0, 0)
         End Using
     End Sub
 
