@@ -184,7 +184,7 @@ Public Class ApplicationProxy
         ' With no filename, SaveProject has nothing to write to until SaveProjectAs runs.
         mFilename = Nothing
 
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 1)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Loaded)
 
     End Sub
 
@@ -253,7 +253,7 @@ Public Class ApplicationProxy
 
         Me.mProject.Events.CollectionModified = True
 
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 1)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Loaded)
 
         fileChecker = New FileChecker
         fileChecker.Check()
@@ -265,7 +265,7 @@ Public Class ApplicationProxy
         ' Until NewProject or LoadProject runs again, every member that reads mProject fails.
         mProject = Nothing
         mFilename = Nothing
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 0)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Initial)
 
     End Sub
 
@@ -286,7 +286,7 @@ Public Class ApplicationProxy
             mProject.PresentationUse = Value
 
             ' Each setting change moves the application state so the matching screen refreshes.
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
     End Property
@@ -302,7 +302,7 @@ Public Class ApplicationProxy
 
             mProject.Layout = Value
             mDefaultLayout.SetCurrent(mProject.Layout)
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
 
@@ -322,7 +322,7 @@ Public Class ApplicationProxy
             ' change.
             mLayoutBuilder = mProject.GetLayoutBuilder
 
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
     End Property
@@ -339,7 +339,7 @@ Public Class ApplicationProxy
         End Get
         Set(ByVal Value As EncodingJobProxy.AudienceType)
             mProject.EncodingJobProxy.Audience = Value
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
         End Set
     End Property
 
@@ -413,10 +413,10 @@ Public Class ApplicationProxy
 
         If audioOnly = True Then
             'c'est du audio pure
-            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 2)
+            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.LoadedAudio)
         Else
             'c'est de la video
-            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 1)
+            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
         End If
         Return True
     End Function
@@ -486,7 +486,7 @@ Public Class ApplicationProxy
 
         ResizeVideoLayer()
 
-        mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 1)
+        mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
 
     End Sub
 
@@ -521,7 +521,7 @@ Public Class ApplicationProxy
 
         mProject.PublicationTarget = CType(T, Project.PublicationType)
 
-        mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, 0)
+        mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, PublicationSettingsState.PublicationSettingsStateType.Initial)
 
     End Sub
 
@@ -542,7 +542,7 @@ Public Class ApplicationProxy
             mProject.EncodingJobProxy.SetClipInfo(EncodingJob.ClipInfoType.Keywords, Keywords)
             mProject.EncodingJobProxy.SetClipInfo(EncodingJob.ClipInfoType.Description, Description)
 
-            mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, PublicationSettingsState.PublicationSettingsStateType.Initial)
 
         Catch
         End Try
@@ -559,9 +559,9 @@ Public Class ApplicationProxy
             ' State 1 when broadcasting is on, 0 when off; setting the broadcast server always
             ' forces state 1.
             If Value Then
-                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 1)
+                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebAndBroadcast)
             Else
-                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 0)
+                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebServer)
             End If
         End Set
     End Property
@@ -589,7 +589,7 @@ Public Class ApplicationProxy
         mProject.PublicationServerSettings.BroadcastServer.RemoteDirectory = RemoteDirectory
         mProject.PublicationServerSettings.BroadcastServer.RemoteURL = RemoteURL
 
-        mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 1)
+        mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebAndBroadcast)
 
     End Sub
 
@@ -1093,21 +1093,21 @@ Public Class ApplicationProxy
         Select Case mProject.Events.Count
 
             Case 0
-                mAppState.GotoState(ApplicationState.ItemType.Events, 0)
+                mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Initial)
 
             Case 1
-                mAppState.GotoState(ApplicationState.ItemType.Events, 3)
+                mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.LastOne)
 
             Case Else
                 ' Last is tested before First, so that branch decides when both match.
                 If mProject.Events.CurrentEvent.Equals(mProject.Events.Last) Then
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 2)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Last)
 
                 ElseIf mProject.Events.CurrentEvent.Equals(mProject.Events.First) Then
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 1)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.First)
 
                 Else
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 4)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Any)
 
                 End If
 
@@ -1150,7 +1150,7 @@ Public Class ApplicationProxy
     Public Sub UpdateEventChooserState(ByVal position As Double)
         mCurrentPosition = position
 
-        mAppState.GotoState(ApplicationState.ItemType.EventChooser, 0)
+        mAppState.GotoState(ApplicationState.ItemType.EventChooser, EventChooserState.EventChooserStateType.MultiPurpose)
 
     End Sub
 
@@ -1303,12 +1303,12 @@ Public Class ApplicationProxy
             Me.mProgressRatio = Value
             ' Every ratio update shows or refreshes the progress state; ProgressHide returns it to
             ' 0.
-            Me.mAppState.GotoState(ApplicationState.ItemType.Progress, 1)
+            Me.mAppState.GotoState(ApplicationState.ItemType.Progress, ProgressState.ProgressStateType.Progress)
         End Set
     End Property
 
     Public Sub ProgressHide()
-        Me.mAppState.GotoState(ApplicationState.ItemType.Progress, 0)
+        Me.mAppState.GotoState(ApplicationState.ItemType.Progress, ProgressState.ProgressStateType.Hidden)
     End Sub
 
 
