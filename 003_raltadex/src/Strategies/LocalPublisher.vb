@@ -213,19 +213,19 @@ endtry:
 
                         ' The whole group runs as one event, starting at the key's KeyBegin and
                         ' lasting ce.Length.
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), dlm, ce.KeyBegin, ce.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, dlm, ce.KeyBegin, ce.Length)
                     End If
                 End If
 
                 If Not bAddAnEvent Then
                     If TypeOf nextevent Is raltadex.Events.FlashEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.ImageEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.TextEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.PdfEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.TextIncrustationEvent Then
                         Dim tie As raltadex.Events.TextIncrustationEvent = CType(nextevent, raltadex.Events.TextIncrustationEvent)
 
@@ -246,7 +246,7 @@ endtry:
                         Dim hevt As raltadex.Events.HideEvent = CType(nextevent, raltadex.Events.HideEvent)
                         Dim enum1 As System.Collections.IEnumerator = hevt.Dependencies.GetEnumerator
                         If enum1.MoveNext Then
-                            mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & CStr(enum1.Current) & "','','hide');", nextevent.Begin, nextevent.Length)
+                            mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & CStr(enum1.Current) & "','','hide');", nextevent.Begin, nextevent.Length)
                         End If
                     ElseIf TypeOf nextevent Is raltadex.Events.PointImageEvent Then
 
@@ -261,7 +261,7 @@ endtry:
 
                         Dim js2 As String = "&&" & postjs & "&&javascript:MM_PointImage('" & dep & "', " & pie.Point.X & "," & pie.Point.Y & " );"
 
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), js2, nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, js2, nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.HilightTextEvent Then
 
                         Dim enum1 As System.Collections.IEnumerator = nextevent.Dependencies.GetEnumerator
@@ -272,13 +272,13 @@ endtry:
                             ' first dependency.
                             dep = "iframe_" & enum1.Current
                         End If
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_HilightText('" & nextevent.Name & "','" & dep & "');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_HilightText('" & nextevent.Name & "','" & dep & "');", nextevent.Begin, nextevent.Length)
 
                     ElseIf TypeOf nextevent Is raltadex.Events.JavascriptEvent Then
                         Dim jsevent As raltadex.Events.JavascriptEvent = CType(nextevent, raltadex.Events.JavascriptEvent)
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:" & jsevent.JSCall & ";", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:" & jsevent.JSCall & ";", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.URLEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show')", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show')", nextevent.Begin, nextevent.Length)
                     End If
                 End If
             End While
