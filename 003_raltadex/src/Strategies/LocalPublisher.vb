@@ -53,14 +53,14 @@ Namespace Strategies
         End Property
 
         Public Sub Publish() Implements Publisher.Publish
-            Dim chain As New System.Configuration.AppSettingsReader
+            Dim appConfig As New System.Configuration.AppSettingsReader
             mFinished = False
 
             ' Progress moves 0 to 0.2, 0.4 and 0.6 as each site step finishes, and reaches 1.0
             ' before encoding starts. It is reset to 0 for the encoding phase, which OnProgress
             ' drives.
             raltadex.Application.ApplicationProxy.GetInstance.ProgressTitle = ""
-            raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = chain.GetValue("PublisherCompose.Text", GetType(System.String))
+            raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = appConfig.GetValue("PublisherCompose.Text", GetType(System.String))
             raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = 0
 
             mSiteMap.Build()
@@ -101,7 +101,7 @@ endtry:
                 mProducer.StartJob()
                 raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = 0
                 raltadex.Application.ApplicationProxy.GetInstance.ProgressTitle = ""
-                raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = chain.GetValue("PublisherEncode.Text", GetType(System.String))
+                raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = appConfig.GetValue("PublisherEncode.Text", GetType(System.String))
 
                 ' Waits until the job has been marked finished and the producer has stopped.
                 ' DoEvents pumps messages on this thread, which is what lets OnProgress and
