@@ -54,20 +54,20 @@ Namespace Strategies
 			mWriter.WriteStartElement("body")
 
 			' Events
-            Dim Enum_Renamed As System.Collections.IEnumerator = mAppProxy.Events.GetEnumerator
+            Dim oEvent As System.Collections.IEnumerator = mAppProxy.Events.GetEnumerator
             ' Events are written in enumeration order, so their divs follow that order in the
             ' page. Event types not listed below are skipped silently.
-            While Enum_Renamed.MoveNext
-                If TypeOf Enum_Renamed.Current Is raltadex.Events.ImageEvent Then
-                    WriteImageElement(CType(Enum_Renamed.Current, raltadex.Events.ImageEvent))
-                ElseIf TypeOf Enum_Renamed.Current Is raltadex.Events.PdfEvent Then
-                    WritePdfElement(CType(Enum_Renamed.Current, raltadex.Events.PdfEvent))
-                ElseIf TypeOf Enum_Renamed.Current Is raltadex.Events.TextEvent Then
-                    WriteTextElement(CType(Enum_Renamed.Current, raltadex.Events.TextEvent))
-                ElseIf TypeOf Enum_Renamed.Current Is raltadex.Events.FlashEvent Then
-                    WriteFlashElement(CType(Enum_Renamed.Current, raltadex.Events.FlashEvent))
-                ElseIf TypeOf Enum_Renamed.Current Is raltadex.Events.URLEvent Then
-                    WriteURLElement(CType(Enum_Renamed.Current, raltadex.Events.URLEvent))
+            While oEvent.MoveNext
+                If TypeOf oEvent.Current Is raltadex.Events.ImageEvent Then
+                    WriteImageElement(CType(oEvent.Current, raltadex.Events.ImageEvent))
+                ElseIf TypeOf oEvent.Current Is raltadex.Events.PdfEvent Then
+                    WritePdfElement(CType(oEvent.Current, raltadex.Events.PdfEvent))
+                ElseIf TypeOf oEvent.Current Is raltadex.Events.TextEvent Then
+                    WriteTextElement(CType(oEvent.Current, raltadex.Events.TextEvent))
+                ElseIf TypeOf oEvent.Current Is raltadex.Events.FlashEvent Then
+                    WriteFlashElement(CType(oEvent.Current, raltadex.Events.FlashEvent))
+                ElseIf TypeOf oEvent.Current Is raltadex.Events.URLEvent Then
+                    WriteURLElement(CType(oEvent.Current, raltadex.Events.URLEvent))
                 End If
             End While
 
