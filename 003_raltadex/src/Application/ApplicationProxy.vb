@@ -1187,7 +1187,7 @@ Public Class ApplicationProxy
         Dim previewDirectory As String = Path.GetTempPath & "Preview\"
 
         'save current project name
-        Dim ProjectName As String = mProject.ProjectName
+        Dim savedProjectName As String = mProject.ProjectName
 
         'set the project name to _preview
         mProject.ProjectName = mProject.ProjectName & "_preview"
@@ -1201,7 +1201,7 @@ Public Class ApplicationProxy
 
 
         'restore current project name
-        mProject.ProjectName() = ProjectName
+        mProject.ProjectName() = savedProjectName
 
     End Sub
 
