@@ -1214,11 +1214,11 @@ Public Class ApplicationProxy
 
 
                 'Do our FTP connect/disconnect test.
-                Dim ftpTestError As New FtpTransfer
-                Call ftpTestError.CheckWebParameters()
+                Dim ftpTest As New FtpTransfer
+                Call ftpTest.CheckWebParameters()
                 ' Broadcast parameters are checked only when broadcasting is enabled.
                 If mProject.PublicationServerSettings.BroadcastEnabled = True Then
-                    Call ftpTestError.CheckBroadcastParameters()
+                    Call ftpTest.CheckBroadcastParameters()
                 End If
 
             Catch ax As FTPError
