@@ -1252,18 +1252,18 @@ Public Class ApplicationProxy
     ''' </summary>
     Public Function GetPublishDirectory() As String
 
-        Dim publisher As String = ""
+        Dim publishDirectory As String = ""
 
         Select Case mProject.PublicationTarget
             Case Project.PublicationType.Local
-                publisher = mProject.LocalFolderName + "\" + mProject.ProjectName
+                publishDirectory = mProject.LocalFolderName + "\" + mProject.ProjectName
 
             Case Project.PublicationType.Online
-                publisher = mAppDirectory + "\" + mProject.ProjectName
+                publishDirectory = mAppDirectory + "\" + mProject.ProjectName
 
         End Select
 
-        Return publisher
+        Return publishDirectory
     End Function
 
     Public Sub Cancel()
