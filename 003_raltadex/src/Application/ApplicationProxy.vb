@@ -1195,7 +1195,7 @@ Public Class ApplicationProxy
 
 
         ' SetProducer must have been called first, since the stored producer is passed on as is.
-        Me.mPublisher.SetProducer(Me.tmpProducer)
+        Me.mPublisher.SetProducer(Me.mProducer)
 
         mPublisher.Publish()
 
@@ -1240,7 +1240,7 @@ Public Class ApplicationProxy
 
         End If
 
-        Me.mPublisher.SetProducer(Me.tmpProducer)
+        Me.mPublisher.SetProducer(Me.mProducer)
         mPublisher.Publish()
 
     End Sub
@@ -1322,9 +1322,9 @@ Public Class ApplicationProxy
         End Set
     End Property
 
-    Dim tmpProducer As AxHelixProducerLib.AxHelixProducer
+    Dim mProducer As AxHelixProducerLib.AxHelixProducer
     Public Sub SetProducer(ByRef Prod As AxHelixProducerLib.AxHelixProducer)
-        tmpProducer = Prod
+        mProducer = Prod
     End Sub
 
 End Class
