@@ -405,7 +405,7 @@ Public Class ApplicationProxy
         ' Only shrinks. A video that already fits keeps its size, and one that is too large is
         ' fitted with its aspect ratio kept, e.g. 640 / 480 = 1.333. A video of a wider ratio than
         ' the region takes the region's width, any other its height.
-        If CInt(width) > presW Or CInt(height) > presH Then
+        If width > presW Or height > presH Then
             mProject.EncodingJobProxy.SetResizeMode(presW, presH, True, width / height, width / height > presW / presH)
         End If
 
@@ -498,7 +498,7 @@ Public Class ApplicationProxy
     ''' </summary>
     Private Sub ResizeVideoLayer()
 
-        Dim width As Integer = CInt(mProject.EncodingJobProxy.OutputWidth)
+        Dim width As Integer = mProject.EncodingJobProxy.OutputWidth
         Dim height As Integer = mProject.EncodingJobProxy.OutputHeight
         Dim size As Size = mProject.GetLayoutSize
 
@@ -513,13 +513,13 @@ Public Class ApplicationProxy
 
     Public ReadOnly Property PublicationTarget() As Project.PublicationType
         Get
-            Return CType(mProject.PublicationTarget, Project.PublicationType)
+            Return mProject.PublicationTarget
         End Get
     End Property
 
     Public Sub SetPublicationTarget(ByVal T As Project.PublicationType)
 
-        mProject.PublicationTarget = CType(T, Project.PublicationType)
+        mProject.PublicationTarget = T
 
         mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, PublicationSettingsState.PublicationSettingsStateType.Initial)
 
