@@ -187,10 +187,8 @@ Namespace Strategies
 
     Sub WriteFlashElement(ByVal e As Events.FlashEvent)
       mAppProxy.DefaultLayout.SetCurrent(mAppProxy.Layout)
-      Dim layer As Layout.Layer
 
-      Dim layerResized As Layout.Layer = ResizeLayer(e.Layer)
-      layer = layerResized
+      Dim layer As Layout.Layer = ResizeLayer(e.Layer)
       mWriter.WriteStartElement("div")
       mWriter.WriteAttributeString("id", e.Name)
       mWriter.WriteAttributeString("style", LayerStyleToString(layer, True))
@@ -240,8 +238,7 @@ Namespace Strategies
     ''' unique on the page.
     ''' </summary>
     Sub WriteURLElement(ByVal e As Events.URLEvent)
-      Dim layerResized As Layout.Layer = ResizeLayer(e.Layer)
-      Dim layer As Layout.Layer = layerResized
+      Dim layer As Layout.Layer = ResizeLayer(e.Layer)
 
       mWriter.WriteStartElement("div")
       mWriter.WriteAttributeString("id", e.Name)
@@ -274,8 +271,7 @@ Namespace Strategies
     End Sub
 
     Sub WriteImageElement(ByVal e As Events.ImageEvent)
-      Dim layerResized As Layout.Layer = ResizeLayer(e.Layer)
-      Dim layer As Layout.Layer = layerResized
+      Dim layer As Layout.Layer = ResizeLayer(e.Layer)
 
       mWriter.WriteStartElement("div")
       mWriter.WriteAttributeString("id", e.Name)
@@ -365,8 +361,7 @@ Namespace Strategies
 
 
     Sub WriteTextElement(ByVal e As Events.TextEvent)
-      Dim layerResized As Layout.Layer = ResizeLayer(e.Layer)
-      Dim layer As Layout.Layer = layerResized
+      Dim layer As Layout.Layer = ResizeLayer(e.Layer)
       Dim fileInfo As New FileInfo(mFilename)
       ' Only the file name is kept, so two text events with the same file name write the same file
       ' in contents.
@@ -435,9 +430,7 @@ Namespace Strategies
     End Function
 
     Function LayerStyleAddBackgroundImage(ByVal imgURL As String) As String
-      Dim result As String
-      result = "background-image: url(" & imgURL & "); background-repeat: repeat; background-position: 0 0;"
-      Return result
+      Return "background-image: url(" & imgURL & "); background-repeat: repeat; background-position: 0 0;"
     End Function
 
 #End Region
@@ -457,8 +450,7 @@ Namespace Strategies
       newWidth = (l.Region.Width / 100) * webPresentation.Width
       newHeight = (l.Region.Height / 100) * webPresentation.Height
       Dim newRegion As New Rectangle(newLeft, newTop, newWidth, newHeight)
-      Dim layerResized As New Layout.Layer(l.Name, newRegion, 0, "")
-      Return layerResized
+      Return New Layout.Layer(l.Name, newRegion, 0, "")
     End Function
 
   End Class
