@@ -125,7 +125,6 @@ endtry:
             ' The job is written to a temp file and read back as text. The writer is closed first
             ' so that the whole document is on disk before it is read; the file is then deleted.
             Dim tempfile As String = System.IO.Path.GetTempFileName
-            Dim jobstring As String = ""
             Dim xtw As New XmlTextWriter(tempfile, System.Text.Encoding.UTF8)
             xtw.Formatting = Formatting.Indented
             mAppProxy.EncodingJobProxy.ToXml(xtw)
@@ -133,8 +132,7 @@ endtry:
             xtw.Close()
 
             Dim sr As System.IO.StreamReader = System.IO.File.OpenText(tempfile)
-            jobstring = sr.ReadToEnd
-            mProducer.JobXMLString = jobstring
+            mProducer.JobXMLString = sr.ReadToEnd
             sr.Close()
             System.IO.File.Delete(tempfile)
         End Sub
@@ -303,7 +301,7 @@ endtry:
         End Sub
 
         Private Sub mProducer_OnProgress(ByVal sender As Object, ByVal e As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEvent) Handles mProducer.OnProgress
-            Dim prog As Integer = e.lPercentProgress, progressinfo As String = e.bstrProgressXMLInfo, eventtype As HelixProducerLib.eProducerCrtlEventType = e.eEventType
+            Dim prog As Integer = e.lPercentProgress
             ' lPercentProgress runs from 0 to 100, so 45 shows as 0.45.
             If Not mFinished Then raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = prog / 100
             If Not mFinished AndAlso prog >= mStopRatio Then
