@@ -271,9 +271,7 @@ Namespace Strategies
                 mWriter.WriteAttributeString("src", e.File.Path)
             End If
 
-            Dim m As Application.ApplicationProxy = Application.ApplicationProxy.GetInstance
-
-            If m.ImageEventsDoResize Then
+            If Application.ApplicationProxy.GetInstance.ImageEventsDoResize Then
 
                 ' Always loads from the local Path, even when a URL is used as src, so the file
                 ' has to exist on disk.
