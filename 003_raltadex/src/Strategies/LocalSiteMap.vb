@@ -24,8 +24,7 @@ Namespace Strategies
 		End Sub
 
 		Public Sub BuildDirectory()
-			Dim mAppProxy As Application.ApplicationProxy = Application.ApplicationProxy.GetInstance()
-			Dim mApplicationDirectory As String = mAppProxy.ApplicationDirectory
+			Dim appDirectory As String = Application.ApplicationProxy.GetInstance().ApplicationDirectory
 			
 			System.IO.Directory.CreateDirectory(mDirectory)
 			System.IO.Directory.CreateDirectory(mDirectory + "\js")
@@ -33,7 +32,7 @@ Namespace Strategies
             System.IO.Directory.CreateDirectory(mDirectory + "\contents")
             ' True overwrites an existing copy. CreateDirectory does nothing for folders that
             ' already exist.
-            File.Copy(mApplicationDirectory + "\Template\js\mm_include.js", mDirectory + "\js\mm_include.js", True)
+            File.Copy(appDirectory + "\Template\js\mm_include.js", mDirectory + "\js\mm_include.js", True)
 		End Sub
 
 		''' <summary>

@@ -23,14 +23,13 @@ Namespace Strategies
 		End Sub
 
 		Public Sub BuildDirectory()
-			Dim mAppProxy As Application.ApplicationProxy = Application.ApplicationProxy.GetInstance()
-			Dim mApplicationDirectory As String = mAppProxy.ApplicationDirectory
+			Dim appDirectory As String = Application.ApplicationProxy.GetInstance().ApplicationDirectory
 
 			System.IO.Directory.CreateDirectory(mDirectory)
 			System.IO.Directory.CreateDirectory(mDirectory + "\js")
 			' True overwrites an existing copy, so every build refreshes the script.
 			' CreateDirectory does nothing for a folder that already exists.
-			File.Copy(mApplicationDirectory + "\Template\js\mm_include.js", mDirectory + "\js\mm_include.js", True)
+			File.Copy(appDirectory + "\Template\js\mm_include.js", mDirectory + "\js\mm_include.js", True)
 			System.IO.Directory.CreateDirectory(mDirectory + "\video")
 		End Sub
 
