@@ -424,10 +424,7 @@ Public Class ApplicationProxy
     'return false if the video is too small for the last event
     ' (since the video load la presentation duration du preview, les evenement out of range ya plus lieu d'exister)
     Private Function checkLastEventAgainstVideoSize(ByVal length As Double) As Boolean
-        Dim len As Integer
-
-        len = Events.Count
-        If len > 0 Then
+        If Events.Count > 0 Then
 
             ' Only the last event is compared. An event starting exactly at the new length also
             ' refuses the video.
@@ -794,9 +791,7 @@ Public Class ApplicationProxy
     Public Function IsPositionOk(ByVal e As BaseEvent) As Boolean
 
 
-        Dim eList As EventsCollection = GetInstance.Events
-
-        Dim enumerator As IEnumerator = eList.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New Predicate, e.Begin, 1))
+        Dim enumerator As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New Predicate, e.Begin, 1))
 
 
         While enumerator.MoveNext
@@ -823,11 +818,9 @@ Public Class ApplicationProxy
         Dim matchedComposed As ComposedEvent
 
 
-        Dim eList As EventsCollection = GetInstance.Events
-
         'SUPER ALGO DE MERDE !!!
 
-        Dim enumerator As IEnumerator = eList.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
+        Dim enumerator As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
 
         ' A neighbour with a key competes for the closest match. A neighbour without a key only
         ' sets isComposedInPosition, so a matching key always wins over building a new one.
@@ -891,9 +884,7 @@ Public Class ApplicationProxy
             Dim tmpCompo As ComposedEvent
 
 
-            Dim eList_ As EventsCollection = GetInstance.Events
-
-            Dim enumerator_ As IEnumerator = eList_.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
+            Dim enumerator_ As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
 
             While enumerator_.MoveNext
 
