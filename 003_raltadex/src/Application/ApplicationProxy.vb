@@ -373,7 +373,7 @@ Public Class ApplicationProxy
 
         ' Checked before any field changes, so a refused video leaves the project and the encoding
         ' job as they were.
-        If Not checkLastEventAgainstVideoSize(length) Then
+        If Not checkLastEventAgainstVideoLength(length) Then
             SetError("Video duration too small, please delete out of range events.")
             Return False
         End If
@@ -423,7 +423,7 @@ Public Class ApplicationProxy
 
     'return false if the video is too small for the last event
     ' (since the video load la presentation duration du preview, les evenement out of range ya plus lieu d'exister)
-    Private Function checkLastEventAgainstVideoSize(ByVal length As Double) As Boolean
+    Private Function checkLastEventAgainstVideoLength(ByVal length As Double) As Boolean
         If Events.Count > 0 Then
 
             ' Only the last event is compared. An event starting exactly at the new length also
