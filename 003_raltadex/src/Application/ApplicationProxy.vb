@@ -475,10 +475,10 @@ Public Class ApplicationProxy
 
     End Property
 
-    Public Sub SetResizeMode(ByVal Width As Integer, ByVal Height As Integer, ByVal MaintainAspectRation As Boolean, ByVal AspectRatio As Double, ByVal keepWidth As Boolean)
+    Public Sub SetResizeMode(ByVal Width As Integer, ByVal Height As Integer, ByVal MaintainAspectRatio As Boolean, ByVal AspectRatio As Double, ByVal keepWidth As Boolean)
 
 
-        mProject.EncodingJobProxy.SetResizeMode(Width, Height, MaintainAspectRation, AspectRatio, keepWidth)
+        mProject.EncodingJobProxy.SetResizeMode(Width, Height, MaintainAspectRatio, AspectRatio, keepWidth)
 
 
         ResizeVideoLayer()
