@@ -16,8 +16,8 @@ Public Class ProgressStateHidden
 End Class
 
 ''' <summary>
-''' Starts hidden. Each GotoState builds a new State and notifies the Progress item, even if S
-''' matches no case.
+''' Starts hidden. GotoState builds a new State for Hidden or Progress, and notifies the Progress
+''' item even if S matches no case.
 ''' </summary>
 Public Class ProgressState
     Inherits ItemState
