@@ -46,9 +46,9 @@ Namespace Strategies
 
             ' Opened once the address is made, so a failure there leaves no file open. False
             ' overwrites any existing .ram file.
-            Dim mWriter As StreamWriter = New StreamWriter(GetRamFilename(mFile), False)
-            mWriter.Write(s)
-            mWriter.Close()
+            Dim writer As StreamWriter = New StreamWriter(GetRamFilename(mFile), False)
+            writer.Write(s)
+            writer.Close()
 
         End Sub
 
