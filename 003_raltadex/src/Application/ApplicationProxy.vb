@@ -1192,7 +1192,7 @@ Public Class ApplicationProxy
 
 
         'restore current project name
-        mProject.ProjectName() = savedProjectName
+        mProject.ProjectName = savedProjectName
 
     End Sub
 
