@@ -1212,9 +1212,9 @@ Public Class ApplicationProxy
                     Call ftpTest.CheckBroadcastParameters()
                 End If
 
-            Catch ax As FTPError
+            Catch ex As FTPError
 
-                FtpTransfer.SetErrorMessage(ax.ErrorCode)
+                FtpTransfer.SetErrorMessage(ex.ErrorCode)
                 Exit Sub
             End Try
         End If
