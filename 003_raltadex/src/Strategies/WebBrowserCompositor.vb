@@ -133,7 +133,7 @@ Namespace Strategies
       Dim layerVideo As Layout.Layer
       ' Must run before current is read, or the video layer would come from another layout.
       mAppProxy.DefaultLayout.SetCurrent(mAppProxy.Layout)
-      layerVideo = mAppProxy.DefaultLayout.current.GetLayerByName("Audio/Video")
+      layerVideo = mAppProxy.DefaultLayout.current.GetLayerByName(VIDEO_REGION_NAME)
       Dim layerVideoResized As Layout.Layer = ResizeLayer(layerVideo)
       Dim fileRam As FileInfo
       ' The embeds refer to the .ram file by name under video/, so it must be published into that
