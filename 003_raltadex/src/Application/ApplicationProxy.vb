@@ -184,7 +184,7 @@ Public Class ApplicationProxy
         ' With no filename, SaveProject has nothing to write to until SaveProjectAs runs.
         mFilename = Nothing
 
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 1)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Loaded)
 
     End Sub
 
@@ -253,7 +253,7 @@ Public Class ApplicationProxy
 
         Me.mProject.Events.CollectionModified = True
 
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 1)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Loaded)
 
         fileChecker = New FileChecker
         fileChecker.Check()
@@ -265,7 +265,7 @@ Public Class ApplicationProxy
         ' Until NewProject or LoadProject runs again, every member that reads mProject fails.
         mProject = Nothing
         mFilename = Nothing
-        mAppState.GotoState(ApplicationState.ItemType.Menu1, 0)
+        mAppState.GotoState(ApplicationState.ItemType.Menu1, Menu1State.Menu1StateType.Initial)
 
     End Sub
 
@@ -286,7 +286,7 @@ Public Class ApplicationProxy
             mProject.PresentationUse = Value
 
             ' Each setting change moves the application state so the matching screen refreshes.
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
     End Property
@@ -302,7 +302,7 @@ Public Class ApplicationProxy
 
             mProject.Layout = Value
             mDefaultLayout.SetCurrent(mProject.Layout)
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
 
@@ -322,7 +322,7 @@ Public Class ApplicationProxy
             ' change.
             mLayoutBuilder = mProject.GetLayoutBuilder
 
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
 
         End Set
     End Property
@@ -339,7 +339,7 @@ Public Class ApplicationProxy
         End Get
         Set(ByVal Value As EncodingJobProxy.AudienceType)
             mProject.EncodingJobProxy.Audience = Value
-            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.LayoutSettings, LayoutSettingsState.LayoutSettingsStateType.Initial)
         End Set
     End Property
 
@@ -373,7 +373,7 @@ Public Class ApplicationProxy
 
         ' Checked before any field changes, so a refused video leaves the project and the encoding
         ' job as they were.
-        If Not checkLastEventAgainstVideoSize(length) Then
+        If Not checkLastEventAgainstVideoLength(length) Then
             SetError("Video duration too small, please delete out of range events.")
             Return False
         End If
@@ -405,7 +405,7 @@ Public Class ApplicationProxy
         ' Only shrinks. A video that already fits keeps its size, and one that is too large is
         ' fitted with its aspect ratio kept, e.g. 640 / 480 = 1.333. A video of a wider ratio than
         ' the region takes the region's width, any other its height.
-        If CInt(width) > presW Or CInt(height) > presH Then
+        If width > presW Or height > presH Then
             mProject.EncodingJobProxy.SetResizeMode(presW, presH, True, width / height, width / height > presW / presH)
         End If
 
@@ -413,21 +413,18 @@ Public Class ApplicationProxy
 
         If audioOnly = True Then
             'c'est du audio pure
-            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 2)
+            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.LoadedAudio)
         Else
             'c'est de la video
-            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 1)
+            mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
         End If
         Return True
     End Function
 
     'return false if the video is too small for the last event
     ' (since the video load la presentation duration du preview, les evenement out of range ya plus lieu d'exister)
-    Private Function checkLastEventAgainstVideoSize(ByVal length As Double) As Boolean
-        Dim len As Integer
-
-        len = Events.Count
-        If len > 0 Then
+    Private Function checkLastEventAgainstVideoLength(ByVal length As Double) As Boolean
+        If Events.Count > 0 Then
 
             ' Only the last event is compared. An event starting exactly at the new length also
             ' refuses the video.
@@ -478,15 +475,15 @@ Public Class ApplicationProxy
 
     End Property
 
-    Public Sub SetResizeMode(ByVal Width As Integer, ByVal Height As Integer, ByVal MaintainAspectRation As Boolean, ByVal AspectRatio As Double, ByVal keepWidth As Boolean)
+    Public Sub SetResizeMode(ByVal Width As Integer, ByVal Height As Integer, ByVal MaintainAspectRatio As Boolean, ByVal AspectRatio As Double, ByVal keepWidth As Boolean)
 
 
-        mProject.EncodingJobProxy.SetResizeMode(Width, Height, MaintainAspectRation, AspectRatio, keepWidth)
+        mProject.EncodingJobProxy.SetResizeMode(Width, Height, MaintainAspectRatio, AspectRatio, keepWidth)
 
 
         ResizeVideoLayer()
 
-        mAppState.GotoState(ApplicationState.ItemType.VideoSettings, 1)
+        mAppState.GotoState(ApplicationState.ItemType.VideoSettings, VideoSettingsState.VideoSettingsStateType.Loaded)
 
     End Sub
 
@@ -498,7 +495,7 @@ Public Class ApplicationProxy
     ''' </summary>
     Private Sub ResizeVideoLayer()
 
-        Dim width As Integer = CInt(mProject.EncodingJobProxy.OutputWidth)
+        Dim width As Integer = mProject.EncodingJobProxy.OutputWidth
         Dim height As Integer = mProject.EncodingJobProxy.OutputHeight
         Dim size As Size = mProject.GetLayoutSize
 
@@ -513,15 +510,15 @@ Public Class ApplicationProxy
 
     Public ReadOnly Property PublicationTarget() As Project.PublicationType
         Get
-            Return CType(mProject.PublicationTarget, Project.PublicationType)
+            Return mProject.PublicationTarget
         End Get
     End Property
 
     Public Sub SetPublicationTarget(ByVal T As Project.PublicationType)
 
-        mProject.PublicationTarget = CType(T, Project.PublicationType)
+        mProject.PublicationTarget = T
 
-        mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, 0)
+        mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, PublicationSettingsState.PublicationSettingsStateType.Initial)
 
     End Sub
 
@@ -542,7 +539,7 @@ Public Class ApplicationProxy
             mProject.EncodingJobProxy.SetClipInfo(EncodingJob.ClipInfoType.Keywords, Keywords)
             mProject.EncodingJobProxy.SetClipInfo(EncodingJob.ClipInfoType.Description, Description)
 
-            mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, 0)
+            mAppState.GotoState(ApplicationState.ItemType.PublicationSettings, PublicationSettingsState.PublicationSettingsStateType.Initial)
 
         Catch
         End Try
@@ -559,9 +556,9 @@ Public Class ApplicationProxy
             ' State 1 when broadcasting is on, 0 when off; setting the broadcast server always
             ' forces state 1.
             If Value Then
-                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 1)
+                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebAndBroadcast)
             Else
-                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 0)
+                mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebServer)
             End If
         End Set
     End Property
@@ -589,7 +586,7 @@ Public Class ApplicationProxy
         mProject.PublicationServerSettings.BroadcastServer.RemoteDirectory = RemoteDirectory
         mProject.PublicationServerSettings.BroadcastServer.RemoteURL = RemoteURL
 
-        mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, 1)
+        mAppState.GotoState(ApplicationState.ItemType.PublicationServerSettings, PublicationServerSettingsState.PublicationServerSettingsStateType.WebAndBroadcast)
 
     End Sub
 
@@ -794,9 +791,7 @@ Public Class ApplicationProxy
     Public Function IsPositionOk(ByVal e As BaseEvent) As Boolean
 
 
-        Dim eList As EventsCollection = GetInstance.Events
-
-        Dim enumerator As IEnumerator = eList.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New Predicate, e.Begin, 1))
+        Dim enumerator As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New Predicate, e.Begin, 1))
 
 
         While enumerator.MoveNext
@@ -823,11 +818,9 @@ Public Class ApplicationProxy
         Dim matchedComposed As ComposedEvent
 
 
-        Dim eList As EventsCollection = GetInstance.Events
-
         'SUPER ALGO DE MERDE !!!
 
-        Dim enumerator As IEnumerator = eList.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
+        Dim enumerator As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
 
         ' A neighbour with a key competes for the closest match. A neighbour without a key only
         ' sets isComposedInPosition, so a matching key always wins over building a new one.
@@ -891,9 +884,7 @@ Public Class ApplicationProxy
             Dim tmpCompo As ComposedEvent
 
 
-            Dim eList_ As EventsCollection = GetInstance.Events
-
-            Dim enumerator_ As IEnumerator = eList_.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
+            Dim enumerator_ As IEnumerator = GetInstance.Events.GetEnumeratorWithPredicate(New BeginsAtTimePredicate(New InheritedTypePredicate(New ComposedEvent), e.Begin, 1))
 
             While enumerator_.MoveNext
 
@@ -1093,21 +1084,21 @@ Public Class ApplicationProxy
         Select Case mProject.Events.Count
 
             Case 0
-                mAppState.GotoState(ApplicationState.ItemType.Events, 0)
+                mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Initial)
 
             Case 1
-                mAppState.GotoState(ApplicationState.ItemType.Events, 3)
+                mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.LastOne)
 
             Case Else
                 ' Last is tested before First, so that branch decides when both match.
                 If mProject.Events.CurrentEvent.Equals(mProject.Events.Last) Then
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 2)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Last)
 
                 ElseIf mProject.Events.CurrentEvent.Equals(mProject.Events.First) Then
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 1)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.First)
 
                 Else
-                    mAppState.GotoState(ApplicationState.ItemType.Events, 4)
+                    mAppState.GotoState(ApplicationState.ItemType.Events, EventsState.EventsStateType.Any)
 
                 End If
 
@@ -1150,7 +1141,7 @@ Public Class ApplicationProxy
     Public Sub UpdateEventChooserState(ByVal position As Double)
         mCurrentPosition = position
 
-        mAppState.GotoState(ApplicationState.ItemType.EventChooser, 0)
+        mAppState.GotoState(ApplicationState.ItemType.EventChooser, EventChooserState.EventChooserStateType.MultiPurpose)
 
     End Sub
 
@@ -1187,7 +1178,7 @@ Public Class ApplicationProxy
         Dim previewDirectory As String = Path.GetTempPath & "Preview\"
 
         'save current project name
-        Dim ProjectName As String = mProject.ProjectName
+        Dim savedProjectName As String = mProject.ProjectName
 
         'set the project name to _preview
         mProject.ProjectName = mProject.ProjectName & "_preview"
@@ -1195,13 +1186,13 @@ Public Class ApplicationProxy
 
 
         ' SetProducer must have been called first, since the stored producer is passed on as is.
-        Me.mPublisher.SetProducer(Me.tmpProducer)
+        Me.mPublisher.SetProducer(Me.mProducer)
 
         mPublisher.Publish()
 
 
         'restore current project name
-        mProject.ProjectName() = ProjectName
+        mProject.ProjectName = savedProjectName
 
     End Sub
 
@@ -1214,16 +1205,16 @@ Public Class ApplicationProxy
 
 
                 'Do our FTP connect/disconnect test.
-                Dim ftpTestError As New FtpTransfer
-                Call ftpTestError.CheckWebParameters()
+                Dim ftpTest As New FtpTransfer
+                Call ftpTest.CheckWebParameters()
                 ' Broadcast parameters are checked only when broadcasting is enabled.
                 If mProject.PublicationServerSettings.BroadcastEnabled = True Then
-                    Call ftpTestError.CheckBroadcastParameters()
+                    Call ftpTest.CheckBroadcastParameters()
                 End If
 
-            Catch ax As FTPError
+            Catch ex As FTPError
 
-                FtpTransfer.SetErrorMessage(ax.ErrorCode)
+                FtpTransfer.SetErrorMessage(ex.ErrorCode)
                 Exit Sub
             End Try
         End If
@@ -1240,7 +1231,7 @@ Public Class ApplicationProxy
 
         End If
 
-        Me.mPublisher.SetProducer(Me.tmpProducer)
+        Me.mPublisher.SetProducer(Me.mProducer)
         mPublisher.Publish()
 
     End Sub
@@ -1252,18 +1243,18 @@ Public Class ApplicationProxy
     ''' </summary>
     Public Function GetPublishDirectory() As String
 
-        Dim publisher As String = ""
+        Dim publishDirectory As String = ""
 
         Select Case mProject.PublicationTarget
             Case Project.PublicationType.Local
-                publisher = mProject.LocalFolderName + "\" + mProject.ProjectName
+                publishDirectory = mProject.LocalFolderName + "\" + mProject.ProjectName
 
             Case Project.PublicationType.Online
-                publisher = mAppDirectory + "\" + mProject.ProjectName
+                publishDirectory = mAppDirectory + "\" + mProject.ProjectName
 
         End Select
 
-        Return publisher
+        Return publishDirectory
     End Function
 
     Public Sub Cancel()
@@ -1303,12 +1294,12 @@ Public Class ApplicationProxy
             Me.mProgressRatio = Value
             ' Every ratio update shows or refreshes the progress state; ProgressHide returns it to
             ' 0.
-            Me.mAppState.GotoState(ApplicationState.ItemType.Progress, 1)
+            Me.mAppState.GotoState(ApplicationState.ItemType.Progress, ProgressState.ProgressStateType.Progress)
         End Set
     End Property
 
     Public Sub ProgressHide()
-        Me.mAppState.GotoState(ApplicationState.ItemType.Progress, 0)
+        Me.mAppState.GotoState(ApplicationState.ItemType.Progress, ProgressState.ProgressStateType.Hidden)
     End Sub
 
 
@@ -1322,9 +1313,9 @@ Public Class ApplicationProxy
         End Set
     End Property
 
-    Dim tmpProducer As AxHelixProducerLib.AxHelixProducer
+    Dim mProducer As AxHelixProducerLib.AxHelixProducer
     Public Sub SetProducer(ByRef Prod As AxHelixProducerLib.AxHelixProducer)
-        tmpProducer = Prod
+        mProducer = Prod
     End Sub
 
 End Class

@@ -53,14 +53,14 @@ Namespace Strategies
         End Property
 
         Public Sub Publish() Implements Publisher.Publish
-            Dim chain As New System.Configuration.AppSettingsReader
+            Dim appConfig As New System.Configuration.AppSettingsReader
             mFinished = False
 
             ' Progress moves 0 to 0.2, 0.4 and 0.6 as each site step finishes, and reaches 1.0
             ' before encoding starts. It is reset to 0 for the encoding phase, which OnProgress
             ' drives.
             raltadex.Application.ApplicationProxy.GetInstance.ProgressTitle = ""
-            raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = chain.GetValue("PublisherCompose.Text", GetType(System.String))
+            raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = appConfig.GetValue("PublisherCompose.Text", GetType(System.String))
             raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = 0
 
             mSiteMap.Build()
@@ -101,7 +101,7 @@ endtry:
                 mProducer.StartJob()
                 raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = 0
                 raltadex.Application.ApplicationProxy.GetInstance.ProgressTitle = ""
-                raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = chain.GetValue("PublisherEncode.Text", GetType(System.String))
+                raltadex.Application.ApplicationProxy.GetInstance.ProgressMessage = appConfig.GetValue("PublisherEncode.Text", GetType(System.String))
 
                 ' Waits until the job has been marked finished and the producer has stopped.
                 ' DoEvents pumps messages on this thread, which is what lets OnProgress and
@@ -125,7 +125,6 @@ endtry:
             ' The job is written to a temp file and read back as text. The writer is closed first
             ' so that the whole document is on disk before it is read; the file is then deleted.
             Dim tempfile As String = System.IO.Path.GetTempFileName
-            Dim jobstring As String = ""
             Dim xtw As New XmlTextWriter(tempfile, System.Text.Encoding.UTF8)
             xtw.Formatting = Formatting.Indented
             mAppProxy.EncodingJobProxy.ToXml(xtw)
@@ -133,8 +132,7 @@ endtry:
             xtw.Close()
 
             Dim sr As System.IO.StreamReader = System.IO.File.OpenText(tempfile)
-            jobstring = sr.ReadToEnd
-            mProducer.JobXMLString = jobstring
+            mProducer.JobXMLString = sr.ReadToEnd
             sr.Close()
             System.IO.File.Delete(tempfile)
         End Sub
@@ -213,19 +211,19 @@ endtry:
 
                         ' The whole group runs as one event, starting at the key's KeyBegin and
                         ' lasting ce.Length.
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), dlm, ce.KeyBegin, ce.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, dlm, ce.KeyBegin, ce.Length)
                     End If
                 End If
 
                 If Not bAddAnEvent Then
                     If TypeOf nextevent Is raltadex.Events.FlashEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.ImageEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.TextEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.PdfEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show');", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.TextIncrustationEvent Then
                         Dim tie As raltadex.Events.TextIncrustationEvent = CType(nextevent, raltadex.Events.TextIncrustationEvent)
 
@@ -246,7 +244,7 @@ endtry:
                         Dim hevt As raltadex.Events.HideEvent = CType(nextevent, raltadex.Events.HideEvent)
                         Dim enum1 As System.Collections.IEnumerator = hevt.Dependencies.GetEnumerator
                         If enum1.MoveNext Then
-                            mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & CStr(enum1.Current) & "','','hide');", nextevent.Begin, nextevent.Length)
+                            mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & CStr(enum1.Current) & "','','hide');", nextevent.Begin, nextevent.Length)
                         End If
                     ElseIf TypeOf nextevent Is raltadex.Events.PointImageEvent Then
 
@@ -261,7 +259,7 @@ endtry:
 
                         Dim js2 As String = "&&" & postjs & "&&javascript:MM_PointImage('" & dep & "', " & pie.Point.X & "," & pie.Point.Y & " );"
 
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), js2, nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, js2, nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.HilightTextEvent Then
 
                         Dim enum1 As System.Collections.IEnumerator = nextevent.Dependencies.GetEnumerator
@@ -272,13 +270,13 @@ endtry:
                             ' first dependency.
                             dep = "iframe_" & enum1.Current
                         End If
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_HilightText('" & nextevent.Name & "','" & dep & "');", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_HilightText('" & nextevent.Name & "','" & dep & "');", nextevent.Begin, nextevent.Length)
 
                     ElseIf TypeOf nextevent Is raltadex.Events.JavascriptEvent Then
                         Dim jsevent As raltadex.Events.JavascriptEvent = CType(nextevent, raltadex.Events.JavascriptEvent)
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:" & jsevent.JSCall & ";", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:" & jsevent.JSCall & ";", nextevent.Begin, nextevent.Length)
                     ElseIf TypeOf nextevent Is raltadex.Events.URLEvent Then
-                        mProducer.AddRealMediaEvent(CType(0, HelixProducerLib.eRMEventType), "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show')", nextevent.Begin, nextevent.Length)
+                        mProducer.AddRealMediaEvent(HelixProducerLib.eRMEventType.eRMEventTypeURL, "&&" & postjs & "&&javascript:MM_showHideLayers('" & nextevent.Name & "','','show')", nextevent.Begin, nextevent.Length)
                     End If
                 End If
             End While
@@ -303,7 +301,7 @@ endtry:
         End Sub
 
         Private Sub mProducer_OnProgress(ByVal sender As Object, ByVal e As AxHelixProducerLib._IProducerCtrlEvents_OnProgressEvent) Handles mProducer.OnProgress
-            Dim prog As Integer = e.lPercentProgress, progressinfo As String = e.bstrProgressXMLInfo, eventtype As HelixProducerLib.eProducerCrtlEventType = e.eEventType
+            Dim prog As Integer = e.lPercentProgress
             ' lPercentProgress runs from 0 to 100, so 45 shows as 0.45.
             If Not mFinished Then raltadex.Application.ApplicationProxy.GetInstance.ProgressRatio = prog / 100
             If Not mFinished AndAlso prog >= mStopRatio Then
